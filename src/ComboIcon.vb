@@ -1,0 +1,59 @@
+Imports System.Drawing.Drawing2D
+
+Namespace GalneNia
+Public Class ComboIcon
+    Inherits ComboBox
+    Dim ListaImg1 As New Windows.Forms.ImageList
+    Public Property ImageList() As Windows.Forms.ImageList
+        Get
+            Return ListaImg1
+
+        End Get
+        Set(ByVal Value As Windows.Forms.ImageList)
+            ListaImg1 = Value
+        End Set
+    End Property
+
+    Sub New()
+        MyBase.New()
+        ' Owner drawing makes the control call OnDrawItem for each entry, with every entry the
+        ' same height.
+        DrawMode = Windows.Forms.DrawMode.OwnerDrawFixed
+    End Sub
+    Protected Overrides Sub OnDrawItem(ByVal e As System.Windows.Forms.DrawItemEventArgs)
+        e.DrawBackground()
+        e.DrawFocusRectangle()
+        Dim cbItem As New ComboBoxIconItem
+        Dim imgSize As New Size
+        imgSize = ListaImg1.ImageSize
+        Dim textBounds As New Rectangle
+        textBounds = e.Bounds
+
+        Try
+            ' Entries that are not ComboBoxIconItem, and an index of -1, throw here, and the Catch
+            ' then draws plain text instead.
+            cbItem = Items(e.Index)
+            If cbItem.ImageIndex <> -1 Then
+                ImageList.Draw(e.Graphics, textBounds.Left, textBounds.Top, cbItem.ImageIndex)
+                ' Text starts one image width to the right of the icon. For example, 16-pixel
+                ' images put it at Left + 16.
+                e.Graphics.DrawString(cbItem.Text, e.Font, New _
+                SolidBrush(e.ForeColor), textBounds.Left + imgSize.Width, textBounds.Top)
+            Else
+                e.Graphics.DrawString(cbItem.Text, e.Font, New _
+                SolidBrush(e.ForeColor), textBounds.Left, textBounds.Top)
+            End If
+        Catch ex As Exception
+            If e.Index <> -1 Then
+                e.Graphics.DrawString(Items(e.Index).ToString, e.Font, New SolidBrush(e.ForeColor), textBounds.Left, textBounds.Top)
+            Else
+                ' Index -1 has no entry, so the control's own Text is drawn.
+                e.Graphics.DrawString(Text, e.Font, New SolidBrush(e.ForeColor), textBounds.Left, textBounds.Top)
+            End If
+        End Try
+
+        MyBase.OnDrawItem(e)
+    End Sub
+
+End Class
+End Namespace
