@@ -31,7 +31,7 @@ Module Forecast
         Dim lnCycleAvg As Long
         Dim lnTmpCycles As Long, lnPosInCycle As Double
         Const Alpha As Double = 0.05, Beta As Double = 0.05, Gamma As Double = 0.05
-        Dim dtDateTemp As String = Year(Fecha) & "-" & Month(Fecha) & "-" & Day(Fecha)
+        Dim dtDateTemp As String = Year(Fecha) & "-" & Month(Fecha) & "-" & DateAndTime.Day(Fecha)
 
 
         If rsWinters.Rows.Count > 0 Then

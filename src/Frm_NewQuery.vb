@@ -34,5 +34,16 @@ Partial Public Class Frm_NewQuery
         InitializeComponent()
     End Sub
 
+    Public Sub INI(ByVal map As GMapControl)
+        _myDORVANEXMap = map
+    End Sub
+
+    Private Function Build_Query() As String
+        Return ""
+    End Function
+
+    Private Sub Load_DGWV1()
+    End Sub
+
 End Class
 End Namespace

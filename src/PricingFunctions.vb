@@ -4,7 +4,7 @@ Module PricingFunctions
     Public Function FechaMysql(ByVal Fecha As DateTime) As String
         ' Month and day are not zero-padded: month 3 and day 5 are written as 3 and 5, not 03 and
         ' 05.
-        Return Year(Fecha) & "-" & Month(Fecha) & "-" & Day(Fecha)
+        Return Year(Fecha) & "-" & Month(Fecha) & "-" & DateAndTime.Day(Fecha)
 
     End Function
 

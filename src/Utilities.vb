@@ -4,7 +4,7 @@ Module Utilities
     ''' <summary>
     ''' Only DBNull is replaced. Nothing and empty strings are returned unchanged.
     ''' </summary>
-    Public Function NZ(ByVal S, ByVal Def)
+    Public Function NZ(ByVal S, Optional ByVal Def = Nothing)
         If IsDBNull(S) Then
             Return Def
         Else

@@ -13,7 +13,7 @@ Module Winters2
 
         ArrayN = 0
         Dim strDateT As String
-        strDateT = Year(Fecha) & "-" & Month(Fecha) & "-" & Day(Fecha)
+        strDateT = Year(Fecha) & "-" & Month(Fecha) & "-" & DateAndTime.Day(Fecha)
         strSQL = "SELECT Date, Volume " & _
               "FROM VOLUME " & _
               "WHERE ((VOLUME > 0) AND (PRODUCT_ID= " & PRODID & ") AND (DATE<'" & strDateT & "') AND (EDS_ID= " & EDSID & ")) " & _

@@ -40,7 +40,7 @@ Partial Public Class frmImportPricesPanama
                 ' date problem and ends the import.
                 Dim maxDateDB As Date = BD.ConsultView("Select max(Date) from PRICE WHERE DATE IS NOT NULL").Rows(0).Item(0)
                 Dim numberError As Boolean = False
-                For x = 0 To dsPrice.Tables(0).Rows.Count - 1
+                For x As Integer = 0 To dsPrice.Tables(0).Rows.Count - 1
                     ' Rows with a blank date skip the date checks and are still staged.
                     If dsPrice.Tables(0).Rows(x).Item("Fecha").ToString.Length > 0 Then
                         If (Not IsDate(dsPrice.Tables(0).Rows(x).Item("Fecha"))) Then

@@ -63,5 +63,13 @@ Partial Public Class frmImportPricesPanama
     Dim xlBook As Excel.Workbook
     Dim xlworksheet As Excel.Worksheet
 
+    ''' <summary>
+    ''' Copies the saved forecasts onto the VOLUME rows that have no target yet.
+    ''' </summary>
+    Private Sub updateSavedForcasted()
+        BD.ConsultUpdate("update VOLUME inner join VOLUME_FORECASTED on VOLUME.EDS_ID=VOLUME_FORECASTED.EDS_ID and VOLUME.Product_ID=VOLUME_FORECASTED.Product_ID and VOLUME.Date=VOLUME_FORECASTED.Date " & _
+                         "set VOLUME.Target_Volume=VOLUME_FORECASTED.Target_Volume,VOLUME.AVG1=VOLUME_FORECASTED.AVG1 where VOLUME.Target_Volume is null or VOLUME.Target_Volume=0")
+    End Sub
+
 End Class
 End Namespace

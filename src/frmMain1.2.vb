@@ -17,7 +17,7 @@ Partial Public Class frmMain1
                 ' The image key is the file name without its folder, for example "C:\Logos\a.png"
                 ' becomes "a.png". Any failure stops loading the remaining files, and the list
                 ' keeps the images added so far.
-                il.Images.Add(file.Substring(file.LastIndexOf("\") + 1).ToString, Image.FromFile(file).GetThumbnailImage(16, 16, New Image.GetThumbnailImageAbort(AddressOf CallBack), IntPtr.Zero)) 'It adds the file as image
+                il.Images.Add(file.Substring(file.LastIndexOf("\") + 1).ToString, Image.FromFile(file).GetThumbnailImage(16, 16, New Image.GetThumbnailImageAbort(AddressOf MycallBack), IntPtr.Zero)) 'It adds the file as image
             Next
         Catch ex As Exception
             MsgBox(ex.Message)

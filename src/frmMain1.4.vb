@@ -793,6 +793,8 @@ Partial Public Class frmMain1
         End Try
 
     End Sub
+    Private Sub CreateGrapSubmarket(ByVal zgc As ZedGraphControl, ByVal Level As Integer, ByVal LevelFilter As String)
+    End Sub
 End Class
 
 End Namespace

@@ -52,6 +52,13 @@ Partial Public Class frmMain1
     Dim ctl As ctlMain
     Dim TodayDate As Date
     Dim versionUnregister As Boolean
+    Dim PriceSO As ZedGraph.DataSourcePointList
+    Dim m_SelectedStyle As DataGridViewCellStyle
+    Dim inactivityMonitor As UserInactivityMonitoring.IInactivityMonitor
+    Dim lbl1, lbl2, lbl3, lbl4, lbl5, lbl6, lbl7 As New Label
+    Dim flagTab As Boolean = True
+    Dim tabPageSave2, tabPageSave3, tabPageSave4, tabPageSave5 As TabPage
+    Dim flagCheckNode As Boolean
 
     ''' <summary>
     ''' Rebuilds the station tree from scratch, with the application name as root and region,

@@ -22,7 +22,7 @@ Partial Public Class frmOnePAGER
                     Dim mview2 As DataView = tabComboDORVANEX.DefaultView.Table.DefaultView
                     mview2.RowFilter = "[LK_GRP_NAME] = '" & comboBCGa.LookUp & "'"
                     If mview2.Count > 0 Then
-                        FillComboBox(comboBCGa, mview2.ToTable)
+                        FillComboBox(comboBCGa, mview2.ToTable, False)
                         If comboBCGa.Tag <> "" Then
                             comboBCGa.SelectedValue = IIf(IsDBNull(dr.Item(comboBCGa.Tag)), 0, dr.Item(comboBCGa.Tag))
                         End If
@@ -51,18 +51,18 @@ Partial Public Class frmOnePAGER
 
                 ElseIf TypeOf mCombo Is TextBox Then 'For TextBox
                     ' A leading "#" marks a numeric field; the column name is the tag without it.
-                    If Left(mCombo.Tag, 1) = "#" Then 'Is it Numeric?
+                    If Strings.Left(mCombo.Tag, 1) = "#" Then 'Is it Numeric?
                         If mCombo.Tag.ToString.ToUpper = "#LATY_NUM" Or mCombo.Tag.ToString.ToUpper = "#LONX_NUM" Then
-                            mCombo.Text = NZ(dr.Item(Right(mCombo.Tag, (Len(mCombo.Tag) - 1))), 0)
+                            mCombo.Text = NZ(dr.Item(Strings.Right(mCombo.Tag, (Len(mCombo.Tag) - 1))), 0)
                         Else
                             ' A null value becomes 0. Other values are shown rounded with group
                             ' separators, so 1234567.8 shows as "1,234,568" in en-US.
-                            Dim latxint As Double = Double.Parse(NZ(dr.Item(Right(mCombo.Tag, (Len(mCombo.Tag) - 1))), 0))
+                            Dim latxint As Double = Double.Parse(NZ(dr.Item(Strings.Right(mCombo.Tag, (Len(mCombo.Tag) - 1))), 0))
                             mCombo.Text = latxint.ToString("N0", System.Globalization.CultureInfo.CurrentCulture.NumberFormat)
                         End If
 
-                        If NZ(dr.Item(Right(mCombo.Tag, Len(mCombo.Tag) - 1))) <> NZ(dr2.Item(Right(mCombo.Tag, Len(mCombo.Tag) - 1))) Then
-                            ToolTip1.SetToolTip(mCombo, NZ(dr2.Item(Right(mCombo.Tag, (Len(mCombo.Tag) - 1))), 0))
+                        If NZ(dr.Item(Strings.Right(mCombo.Tag, Len(mCombo.Tag) - 1))) <> NZ(dr2.Item(Strings.Right(mCombo.Tag, Len(mCombo.Tag) - 1))) Then
+                            ToolTip1.SetToolTip(mCombo, NZ(dr2.Item(Strings.Right(mCombo.Tag, (Len(mCombo.Tag) - 1))), 0))
                             mCombo.ForeColor = Color.Blue
 
                         End If
