@@ -288,9 +288,9 @@ CREATE TABLE IF NOT EXISTS `LK` (
 );
 
 CREATE TABLE IF NOT EXISTS `HOLIDAYS` (
-  `Name` VARCHAR(255) DEFAULT NULL,
+  `Name` VARCHAR(255) NOT NULL,
   `Date` DATE NOT NULL,
-  PRIMARY KEY (`Date`)
+  PRIMARY KEY (`Date`, `Name`)
 );
 
 -- Price ceilings: periods (PRICES_CEILING), areas (AREA_PRICE_CEILING, referred to by
@@ -1340,10 +1340,10 @@ CREATE TABLE IF NOT EXISTS `OUTL_Match_Precios` (
   PRIMARY KEY (`id`)
 );
 
--- Read (SELECT *) by the RO_Entry error check, which uses no column of it.
+-- Read (SELECT *) by the RO_Entry error check, which uses no column of it: a field name and
+-- its error message, as in QCONTROL's error list.
 CREATE TABLE IF NOT EXISTS `Errores` (
   `ID` INT NOT NULL AUTO_INCREMENT,
-  `EDS_ID` INT DEFAULT NULL,
   `Field` VARCHAR(100) DEFAULT NULL,
   `Message` VARCHAR(255) DEFAULT NULL,
   PRIMARY KEY (`ID`)
