@@ -652,7 +652,16 @@ Namespace Syncfusion.Windows.Forms.Grid.Grouping
         ''' <summary>Moves the column at visible position fromIndex to visible position toIndex.</summary>
         Public Sub Move(ByVal fromIndex As Integer, ByVal toIndex As Integer)
             Dim cols = Ordered()
-            cols(fromIndex).DisplayIndex = cols(toIndex).DisplayIndex
+            Dim all = owner.Grid.Columns.Cast(Of DataGridViewColumn)().OrderBy(Function(c) c.DisplayIndex).ToList()
+            Dim moved = cols(fromIndex), target = cols(toIndex)
+            all.Remove(moved)
+            all.Insert(all.IndexOf(target) + If(fromIndex < toIndex, 1, 0), moved)
+            ' Each column in turn goes to the end. Mono takes an index past the end (any equal index
+            ' would tie in its unstable sort); .NET takes only the last one.
+            Dim last = If(Type.GetType("Mono.Runtime") Is Nothing, all.Count - 1, all.Count)
+            For Each c In all
+                c.DisplayIndex = last
+            Next
         End Sub
     End Class
 
