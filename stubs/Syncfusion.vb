@@ -264,9 +264,33 @@ Namespace Syncfusion.Windows.Forms.Tools
         Public Sub New()
             MyBase.New(New CheckBox())
             CheckBox.BackColor = Color.Transparent
-            CheckBox.AutoSize = True
+            CheckBox.AutoSize = False
             AddHandler CheckBox.CheckedChanged, Sub(s, e) OnCheckedChanged(e)
+            AddHandler CheckBox.TextChanged, Sub(s, e) Size = MyBase.Size
+            AddHandler CheckBox.FontChanged, Sub(s, e) Size = MyBase.Size
+            ' The host raises Click for a click on the box on .NET but not on Mono.
+            AddHandler CheckBox.Click, Sub(s, e)
+                                           If Not clickRaised Then OnClick(e)
+                                           clickRaised = False
+                                       End Sub
         End Sub
+
+        Private clickRaised As Boolean
+
+        Protected Overrides Sub OnClick(ByVal e As EventArgs)
+            clickRaised = True
+            MyBase.OnClick(e)
+        End Sub
+
+        ''' <summary>Wide enough for the text in the font at hand.</summary>
+        Public Shadows Property Size As Size
+            Get
+                Return MyBase.Size
+            End Get
+            Set(ByVal value As Size)
+                MyBase.Size = New Size(Math.Max(value.Width, TextRenderer.MeasureText(CheckBox.Text, CheckBox.Font).Width + 24), value.Height)
+            End Set
+        End Property
 
         Public ReadOnly Property CheckBox As CheckBox
             Get
