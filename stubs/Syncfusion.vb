@@ -946,10 +946,8 @@ Namespace Syncfusion.Windows.Forms.Grid.Grouping
 
         ''' <summary>Sizes the header band for the stacked header rows and the summary band below.</summary>
         Friend Sub LayoutParts()
-            If StackedLevels > 0 Then
-                Grid.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing
-                Grid.ColumnHeadersHeight = LevelHeight * (StackedLevels + 1)
-            End If
+            Grid.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing
+            Grid.ColumnHeadersHeight = LevelHeight * (StackedLevels + 1)
             summaryBar.Height = Grid.RowTemplate.Height * TableDescriptor.SummaryRows.Count + 1
             summaryBar.Visible = TableDescriptor.SummaryRows.Count > 0
             Grid.Invalidate()
@@ -1157,6 +1155,7 @@ Namespace Syncfusion.GridHelperClasses
             If TypeOf v Is String Then Return "'" & CStr(v).Replace("'", "''") & "'"
             If TypeOf v Is DateTime Then Return "#" & CDate(v).ToString("MM/dd/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "#"
             If TypeOf v Is Boolean Then Return If(CBool(v), "true", "false")
+            If TypeOf v Is Double OrElse TypeOf v Is Single Then Return CDbl(v).ToString("R", Globalization.CultureInfo.InvariantCulture)
             If TypeOf v Is IConvertible Then Return Convert.ToString(v, Globalization.CultureInfo.InvariantCulture)
             Return "'" & v.ToString().Replace("'", "''") & "'"
         End Function
