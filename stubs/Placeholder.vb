@@ -1,0 +1,2 @@
+Namespace StubsPlaceholder
+End Namespace
