@@ -1,2 +1,0 @@
-Namespace StubsPlaceholder
-End Namespace
