@@ -211,7 +211,7 @@ Namespace GMap.NET.WindowsForms
         End Sub
 
         Friend Sub Repaint()
-            If m_control IsNot Nothing Then m_control.Invalidate()
+            If m_control IsNot Nothing AndAlso Not m_control.IsDisposed Then m_control.Invalidate()
         End Sub
     End Class
 
