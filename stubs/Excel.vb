@@ -545,17 +545,17 @@ Namespace Microsoft.Office.Interop.Excel
             Using w As XmlWriter = XmlWriter.Create(file, settings)
                 w.WriteStartDocument()
                 w.WriteProcessingInstruction("mso-application", "progid=""Excel.Sheet""")
-                w.WriteStartElement("Workbook", Ns)
+                w.WriteStartElement("", "Workbook", Ns)
                 w.WriteAttributeString("xmlns", "ss", Nothing, Ns)
-                w.WriteStartElement("Styles", Ns)
+                w.WriteStartElement("", "Styles", Ns)
                 WriteStyle(w, "b", True, False)
                 WriteStyle(w, "d", False, True)
                 WriteStyle(w, "bd", True, True)
                 w.WriteEndElement()
                 For Each ws As Worksheet In wb.Worksheets.List
-                    w.WriteStartElement("Worksheet", Ns)
-                    w.WriteAttributeString("Name", Ns, ws.Name)
-                    w.WriteStartElement("Table", Ns)
+                    w.WriteStartElement("", "Worksheet", Ns)
+                    w.WriteAttributeString("ss", "Name", Ns, ws.Name)
+                    w.WriteStartElement("", "Table", Ns)
                     Dim rows As New SortedSet(Of Integer)(ws.BoldRows)
                     For Each k As Long In ws.Cells.Keys
                         Dim r, c As Integer
@@ -563,30 +563,30 @@ Namespace Microsoft.Office.Interop.Excel
                         rows.Add(r)
                     Next
                     For Each r As Integer In rows
-                        w.WriteStartElement("Row", Ns)
-                        w.WriteAttributeString("Index", Ns, r.ToString(CultureInfo.InvariantCulture))
-                        If ws.BoldRows.Contains(r) Then w.WriteAttributeString("StyleID", Ns, "b")
+                        w.WriteStartElement("", "Row", Ns)
+                        w.WriteAttributeString("ss", "Index", Ns, r.ToString(CultureInfo.InvariantCulture))
+                        If ws.BoldRows.Contains(r) Then w.WriteAttributeString("ss", "StyleID", Ns, "b")
                         For Each kv As KeyValuePair(Of Long, Object) In ws.Cells
                             Dim rr, c As Integer
                             Worksheet.SplitKey(kv.Key, rr, c)
                             If rr <> r Then Continue For
-                            w.WriteStartElement("Cell", Ns)
-                            w.WriteAttributeString("Index", Ns, c.ToString(CultureInfo.InvariantCulture))
+                            w.WriteStartElement("", "Cell", Ns)
+                            w.WriteAttributeString("ss", "Index", Ns, c.ToString(CultureInfo.InvariantCulture))
                             Dim style As String = If(ws.IsBold(r, c), "b", "") & If(TypeOf kv.Value Is Date, "d", "")
-                            If style <> "" Then w.WriteAttributeString("StyleID", Ns, style)
-                            w.WriteStartElement("Data", Ns)
+                            If style <> "" Then w.WriteAttributeString("ss", "StyleID", Ns, style)
+                            w.WriteStartElement("", "Data", Ns)
                             Select Case True
                                 Case TypeOf kv.Value Is Double
-                                    w.WriteAttributeString("Type", Ns, "Number")
+                                    w.WriteAttributeString("ss", "Type", Ns, "Number")
                                     w.WriteString(CDbl(kv.Value).ToString("R", CultureInfo.InvariantCulture))
                                 Case TypeOf kv.Value Is Boolean
-                                    w.WriteAttributeString("Type", Ns, "Boolean")
+                                    w.WriteAttributeString("ss", "Type", Ns, "Boolean")
                                     w.WriteString(If(CBool(kv.Value), "1", "0"))
                                 Case TypeOf kv.Value Is Date
-                                    w.WriteAttributeString("Type", Ns, "DateTime")
+                                    w.WriteAttributeString("ss", "Type", Ns, "DateTime")
                                     w.WriteString(CDate(kv.Value).ToString("yyyy-MM-ddTHH:mm:ss.fff", CultureInfo.InvariantCulture))
                                 Case Else
-                                    w.WriteAttributeString("Type", Ns, "String")
+                                    w.WriteAttributeString("ss", "Type", Ns, "String")
                                     w.WriteString(CStr(kv.Value))
                             End Select
                             w.WriteEndElement()
@@ -603,16 +603,16 @@ Namespace Microsoft.Office.Interop.Excel
         End Sub
 
         Private Shared Sub WriteStyle(ByVal w As XmlWriter, ByVal id As String, ByVal bold As Boolean, ByVal isDate As Boolean)
-            w.WriteStartElement("Style", Ns)
-            w.WriteAttributeString("ID", Ns, id)
+            w.WriteStartElement("", "Style", Ns)
+            w.WriteAttributeString("ss", "ID", Ns, id)
             If bold Then
-                w.WriteStartElement("Font", Ns)
-                w.WriteAttributeString("Bold", Ns, "1")
+                w.WriteStartElement("", "Font", Ns)
+                w.WriteAttributeString("ss", "Bold", Ns, "1")
                 w.WriteEndElement()
             End If
             If isDate Then
-                w.WriteStartElement("NumberFormat", Ns)
-                w.WriteAttributeString("Format", Ns, "General Date")
+                w.WriteStartElement("", "NumberFormat", Ns)
+                w.WriteAttributeString("ss", "Format", Ns, "General Date")
                 w.WriteEndElement()
             End If
             w.WriteEndElement()
