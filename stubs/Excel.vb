@@ -1,7 +1,7 @@
 ' Stand-in for Microsoft.Office.Interop.Excel (Excel, the host program, is not available here). It keeps in
 ' memory the cells the program gives it and, on SaveAs, writes the workbook as SpreadsheetML 2003 XML (one
 ' Worksheet per sheet with its rows and cells), which Excel and LibreOffice open and which Workbooks.Open
-' reads back. A file it can't read (e.g. an .xlsm/.dorvanex workbook with macros) opens as an empty
+' reads back. A file it can't read (e.g. an .xlsm workbook with macros, like the program's forecast workbook) opens as an empty
 ' workbook whose sheets are created when first named. Application.Run does nothing: the macros are the
 ' host's, and what they would compute is not computed here.
 ' CreateObject("Excel.Application") finds Application through its ProgId under Mono.
