@@ -56,4 +56,23 @@ Public Class ComboIcon
     End Sub
 
 End Class
+
+' An entry of ComboIcon: the text and the ImageList index of its icon (-1 = none).
+Public Class ComboBoxIconItem
+    Public Text As String
+    Public ImageIndex As Integer = -1
+
+    Sub New()
+    End Sub
+
+    Sub New(ByVal text As String, ByVal imageIndex As Integer)
+        Me.Text = text
+        Me.ImageIndex = imageIndex
+    End Sub
+
+    ' The combo shows and selects its entries by this text.
+    Public Overrides Function ToString() As String
+        Return Text
+    End Function
+End Class
 End Namespace

@@ -107,6 +107,17 @@ HANDLER:
         MsgBox(Err.Description & " / " & Err.HelpFile)
     End Sub
 
+    Private Sub RO_Entry_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+        Dim msg As MsgBoxResult = MsgBox("Desea guardar los cambios ? ", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, " Cerrando Formulario ")
+        If msg = MsgBoxResult.Yes Then
+            If NEW_RECORD Then
+                Insert_Attributes_to_EDS()
+            Else
+                Save_Attributes_to_EDS()
+            End If
+        End If
+    End Sub
+
     ''' <summary>
     ''' Only direct children of each tab page are disabled. Controls inside panels or group boxes on
     ''' a tab stay editable.
