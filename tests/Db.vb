@@ -1,0 +1,39 @@
+Imports MySql.Data.MySqlClient
+
+''' <summary>
+''' Rows for the tests, written straight to the local MariaDB through the program's Login connection.
+''' </summary>
+Module Db
+    Public Function Exec(ByVal sql As String, ParamArray values() As Object) As Integer
+        Using conn As New MySqlConnection(System.Configuration.ConfigurationManager.ConnectionStrings("Login").ConnectionString)
+            conn.Open()
+            Using cmd As New MySqlCommand(sql, conn)
+                For i As Integer = 0 To values.Length - 1
+                    cmd.Parameters.AddWithValue("@p" & i, values(i))
+                Next
+                Return cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Function
+
+    Public Function Scalar(ByVal sql As String) As Object
+        Using conn As New MySqlConnection(System.Configuration.ConfigurationManager.ConnectionStrings("Login").ConnectionString)
+            conn.Open()
+            Using cmd As New MySqlCommand(sql, conn)
+                Return cmd.ExecuteScalar()
+            End Using
+        End Using
+    End Function
+
+    ''' <summary>Points BD at the client database, as a login does.</summary>
+    Public Sub UseClient()
+        BD.ChangeBD("demo", "127.0.0.1", "root", "", "3306")
+    End Sub
+
+    ''' <summary>Empties the client database's tables named.</summary>
+    Public Sub Clear(ParamArray tables() As String)
+        For Each t In tables
+            Exec("DELETE FROM demo." & t)
+        Next
+    End Sub
+End Module
