@@ -27,8 +27,13 @@ Module Db
 
     ''' <summary>Points BD at the client database, as a login does.</summary>
     Public Sub UseClient()
-        BD.ChangeBD("demo", "127.0.0.1", "root", "", "3306")
+        BD.ChangeBD("demo", "127.0.0.1", "root", "", Port)
     End Sub
+
+    ''' <summary>The server's port, as the Login connection names it.</summary>
+    Public Function Port() As String
+        Return New MySqlConnectionStringBuilder(System.Configuration.ConfigurationManager.ConnectionStrings("Login").ConnectionString).Port.ToString
+    End Function
 
     ''' <summary>Empties the client database's tables named.</summary>
     Public Sub Clear(ParamArray tables() As String)

@@ -4,10 +4,10 @@ Public Class LoginTests
         Db.Exec("DELETE FROM pricing_login.USERS_MODEL")
         Db.Exec("DELETE FROM pricing_login.USERS")
         Db.Exec("DELETE FROM pricing_login.INFO_")
-        Db.Exec("INSERT INTO pricing_login.INFO_ (ID_, Name_, name_Display, SOURCE_, UID_, PWD_, PORT_) VALUES (1, 'demo', 'Demo', '127.0.0.1', 'root', @p0, '3306')", FuncionEncriptacion.EncriptarStr(""))
+        Db.Exec("INSERT INTO pricing_login.INFO_ (ID_, Name_, name_Display, SOURCE_, UID_, PWD_, PORT_) VALUES (1, 'demo', 'Demo', '127.0.0.1', 'root', @p0, @p1)", FuncionEncriptacion.EncriptarStr(""), Db.Port)
         Db.Exec("INSERT INTO pricing_login.USERS (USERS_ID, User_Login, user_password, user_level, user_name, empresa, APP_ID) VALUES (7, 'ana', @p0, 1, 'Ana', 'Dorvanex', 3)", FuncionEncriptacion.EncriptarStr("secret"))
         Db.Exec("INSERT INTO pricing_login.USERS_MODEL (USER_ID, MODEL_ID) VALUES (7, 1)")
-        BD.ChangeBD("pricing_login", "127.0.0.1", "root", "", "3306")
+        BD.ChangeBD("pricing_login", "127.0.0.1", "root", "", Db.Port)
     End Sub
 
     <Fact>
