@@ -4,7 +4,7 @@ Namespace GalneNia
 Partial Public Class frmMain1
     Inherits Syncfusion.Windows.Forms.MetroForm
 
-    Private Sub TreeView_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TreeView_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Dim il As New System.Windows.Forms.ImageList '<= Create new instance
         il.TransparentColor = Color.Blue
@@ -17,7 +17,7 @@ Partial Public Class frmMain1
                 ' The image key is the file name without its folder, for example "C:\Logos\a.png"
                 ' becomes "a.png". Any failure stops loading the remaining files, and the list
                 ' keeps the images added so far.
-                il.Images.Add(file.Substring(file.LastIndexOf("\") + 1).ToString, Image.FromFile(file).GetThumbnailImage(16, 16, New Image.GetThumbnailImageAbort(AddressOf MycallBack), IntPtr.Zero)) 'It adds the file as image
+                il.Images.Add(IO.Path.GetFileName(file), Image.FromFile(file).GetThumbnailImage(16, 16, New Image.GetThumbnailImageAbort(AddressOf MycallBack), IntPtr.Zero)) 'It adds the file as image
             Next
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -39,6 +39,7 @@ Partial Public Class frmMain1
         AddHandler inactivityMonitor.Elapsed, AddressOf TimeElapsed
         AddHandler inactivityMonitor.Reactivated, AddressOf Reactivated
         inactivityMonitor.Enabled = True
+        Timer1.Start()
         WriteOutput("Monitor enabled")
 
         Dim A As DataTable
@@ -263,6 +264,12 @@ Partial Public Class frmMain1
         Next
         Load2()
         FillComboBox(cboProducts, ctl.returnAllProducts, False, "")
+        Dim prodName(6) As String
+        For Each p As DataRow In BD.ConsultView("select Prod_ID, PROD_NAME from PRODUCT where Prod_ID between 1 and 6").Rows
+            prodName(p(0)) = UCase(p(1))
+        Next
+        prod1name = prodName(1) : prod2name = prodName(2) : prod3name = prodName(3)
+        prod4name = prodName(4) : prod5name = prodName(5) : prod6name = prodName(6)
 
         Dim YEARS As DataTable 'By year combobox
         ' The year is selected twice so the table has two columns carrying the same value.
@@ -283,7 +290,7 @@ Partial Public Class frmMain1
         TreeView1.BackColor = Color.LightSteelBlue
 
     End Sub
-    Private Sub treeView1_NodeMouseHover(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeNodeMouseHoverEventArgs)
+    Private Sub treeView1_NodeMouseHover(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeNodeMouseHoverEventArgs) Handles TreeView1.NodeMouseHover
 
         ' Every node needs a Tag, otherwise ToString throws here.
         ToolTip1.SetToolTip(TreeView1, e.Node.Tag.ToString())

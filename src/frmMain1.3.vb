@@ -11,7 +11,7 @@ Partial Public Class frmMain1
     ''' Rows are read from this field and appended into the dts argument. Blank rows inserted into
     ''' dts also count toward positions and Rows.Count there.
     ''' </summary>
-    Private dtsInfo As dtsMyInfo.MyInfoDataTable
+    Private dtsInfo As New dtsMyInfo.MyInfoDataTable
     Private flagAcomodarGrillas As Boolean
 
 

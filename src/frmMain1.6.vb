@@ -9,8 +9,8 @@ Namespace GalneNia
 Partial Public Class frmMain1
     Inherits Syncfusion.Windows.Forms.MetroForm
 
-    Private KC_Graph_Name() As String
-    Private ctlGraph As ctlGraphic
+    Private KC_Graph_Name(8) As String
+    Private ctlGraph As New ctlGraphic
 
     ''' <summary>
     ''' Hides all nine station boxes and then shows the first N_Eds of them. Any value outside 1 to
@@ -347,7 +347,7 @@ Partial Public Class frmMain1
     ''' <summary>
     ''' Both chart controls get the same bounds, so they occupy the same area of the tab.
     ''' </summary>
-    Private Sub Form1_Resize(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Form1_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         SetSize(zg1)
         SetSize(zcgVolumenObjetivo)
     End Sub

@@ -20,7 +20,7 @@ Partial Public Class frmMain1
    
     Private Tree_Level As Byte
 
-    Dim ColumnaMiles As DataGridViewColumn
+    Dim ColumnaMiles As New DataGridViewColumn
 
     Dim prod1name As String
     Dim prod2name As String

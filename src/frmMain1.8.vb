@@ -13,7 +13,7 @@ Partial Public Class frmMain1
 #Region " Variables "
 
 #Region " Variables GRID CUSTOM VARIABLES "
-    Private ColumnDate As DataGridViewColumn
+    Private ColumnDate As New DataGridViewColumn
 
     'OTHER 
 #End Region

@@ -49,7 +49,7 @@ Partial Public Class frmMain1
 
     Dim Submarket As String
     Dim Market As String
-    Dim ctl As ctlMain
+    Dim ctl As New ctlMain
     Dim TodayDate As Date
     Dim versionUnregister As Boolean
     Dim PriceSO As ZedGraph.DataSourcePointList
