@@ -292,8 +292,8 @@ Partial Public Class frmMain1
     End Sub
     Private Sub treeView1_NodeMouseHover(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeNodeMouseHoverEventArgs) Handles TreeView1.NodeMouseHover
 
-        ' Every node needs a Tag, otherwise ToString throws here.
-        ToolTip1.SetToolTip(TreeView1, e.Node.Tag.ToString())
+        ' Only station nodes carry a Tag (their EDS_ID); the others show no tip.
+        ToolTip1.SetToolTip(TreeView1, e.Node.Tag & "")
     End Sub
     Private Sub TreeView1_NodeMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles TreeView1.NodeMouseClick
 
