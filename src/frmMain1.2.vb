@@ -331,7 +331,7 @@ Partial Public Class frmMain1
                 selection = cboProducts.SelectedValue
                 FillComboBox(cboProducts, ctl.returnAllProductsByModelEDS_ID, False, "")
                 FillComboBox(cboProducts, ctl.returnAllProducts, False, "")
-                cboProducts.SelectedValue = selection
+                cboProducts.SelectedValue = CStr(selection)
 
                 CheckErrores(Val(e.Node.Tag), ToDTP.Value, e.Node.Text)
             End If
@@ -406,7 +406,7 @@ Partial Public Class frmMain1
         B = cboProducts.SelectedValue
         chbSO.Visible = True
 
-        cboProducts.SelectedValue = B
+        cboProducts.SelectedValue = CStr(B)
 
         EDS_NOMBRE = name
         Me.Text = "Outlet: " & EDS_NOMBRE & " (" & Estacion & ")"

@@ -383,8 +383,7 @@ Partial Public Class frmMain1
 
     Private Sub ToolStripButton9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbCollapse.Click
 
-        ' Tag holds 1 while the tree panel is shown and 0 while it is collapsed. If Tag starts as
-        ' anything other than 1, the first click runs the Else branch and leaves the panel shown.
+        ' Tag holds 1 while the tree panel is shown and 0 while it is collapsed.
         If tsbCollapse.Tag = 1 Then
             Me.SplitContainer1.Panel1Collapsed = True
             tsbCollapse.Image = My.Resources.restore

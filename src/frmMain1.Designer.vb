@@ -1544,7 +1544,7 @@ Partial Class frmMain1
         Me.tsbCollapse.Image = My.Resources.Resources.collapse
         resources.ApplyResources(Me.tsbCollapse, "tsbCollapse")
         Me.tsbCollapse.Name = "tsbCollapse"
-        Me.tsbCollapse.Tag = "0"
+        Me.tsbCollapse.Tag = "1"
         '
         'tsbRefreshTree
         '
@@ -1560,7 +1560,7 @@ Partial Class frmMain1
         Me.tsbCheckBox.Image = My.Resources.Resources.Check
         resources.ApplyResources(Me.tsbCheckBox, "tsbCheckBox")
         Me.tsbCheckBox.Name = "tsbCheckBox"
-        Me.tsbCheckBox.Tag = "0"
+        Me.tsbCheckBox.Tag = "1"
         '
         'ToolStripButton2
         '
