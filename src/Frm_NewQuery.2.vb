@@ -100,7 +100,7 @@ Partial Public Class Frm_NewQuery
         Me.LoadQueryID = 0
         With DataGridView1
             .ClearSelection()
-            .DataSource = vbNull
+            .DataSource = Nothing
             .Columns.Clear()
         End With
 
@@ -237,7 +237,7 @@ Partial Public Class Frm_NewQuery
 
     End Sub
 
-    Private Sub TS_BTN_CREATE_LAYER_Click(sender As Object, e As EventArgs)
+    Private Sub TS_BTN_CREATE_LAYER_Click(sender As Object, e As EventArgs) Handles TS_BTN_CREATE_LAYER.Click, CreateLayerToolStripMenuItem1.Click
         'Create here a new layer to plot on the ne
         'This layer will require coordinates and a key field: outl_id
         'this event will create a new Layer on the map so that znyone can use it 
@@ -297,7 +297,7 @@ Partial Public Class Frm_NewQuery
             Dim All_layers_used As Boolean = False
             '--------------------------------------------------------------------------
             For i = 0 To _myDORVANEXMap.Overlays.Count - 1
-                If _myDORVANEXMap.Overlays(i).Id = "TMP_Layer_1" And _myDORVANEXMap.Overlays(i).Markers.Count = 0 Then
+                If _myDORVANEXMap.Overlays(i).Id = "TMP_LAYER_1" And _myDORVANEXMap.Overlays(i).Markers.Count = 0 Then
                     lay_idx = i
                     v(1) = True
                     If _myDORVANEXMap.Overlays(i).Markers.Count = 0 Then

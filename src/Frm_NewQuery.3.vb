@@ -135,15 +135,15 @@ Partial Public Class Frm_NewQuery
         _Occurences = 0
         FindAll(0, UCase("SELECT"), FROM_STR_RT)
         _Occurences = 0
-        FindAll(0, UCase("AS "), Select_str_RT)
+        FindAll(0, UCase("AS "), FROM_STR_RT)
         _Occurences = 0
-        FindAll(0, ",", Select_str_RT)
+        FindAll(0, ",", FROM_STR_RT)
         _Occurences = 0
-        FindAll(0, ".", Select_str_RT)
+        FindAll(0, ".", FROM_STR_RT)
         _Occurences = 0
-        FindAll(0, "=", Select_str_RT)
+        FindAll(0, "=", FROM_STR_RT)
         _Occurences = 0
-        FindAll(0, "'", Select_str_RT)
+        FindAll(0, "'", FROM_STR_RT)
         ' Restores the caret and plain style after FindAll has moved the selection.
         FROM_STR_RT.Select(position, 0)
         FROM_STR_RT.SelectionColor = Color.Black
@@ -263,7 +263,7 @@ Partial Public Class Frm_NewQuery
 
     End Sub
 
-    Private Sub StreetViewToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub StreetViewToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles StreetViewToolStripMenuItem.Click
 
         Dim id As Integer = Get_id_if_any()
         If id > 0 Then

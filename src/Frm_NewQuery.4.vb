@@ -214,7 +214,7 @@ Partial Public Class Frm_NewQuery
         End If
     End Function
 
-    Private Sub FotoToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub FotoToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles FotoToolStripMenuItem.Click
         Dim rid As Integer = Get_id_if_any()
         If rid > 0 Then
             Dim PHOTOS As New MyPhotos
@@ -224,7 +224,7 @@ Partial Public Class Frm_NewQuery
         End If
     End Sub
 
-    Private Sub DatosToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DatosToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DatosToolStripMenuItem.Click
         Dim rid As Integer = Get_id_if_any()
         Dim ONE_PAGER As frmOnePAGER
         ONE_PAGER = New frmOnePAGER()
@@ -232,7 +232,7 @@ Partial Public Class Frm_NewQuery
         ONE_PAGER.Show()
     End Sub
 
-    Private Sub MapaToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MapaToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MapaToolStripMenuItem.Click
         Dim MyResponce As New DataTable
         Dim dr As DataRow
         Dim rid As Integer = Get_id_if_any()
@@ -315,7 +315,7 @@ Partial Public Class Frm_NewQuery
 
     Private Sub DataGridView1_CurrentCellDirtyStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView1.CurrentCellDirtyStateChanged
         Try
-            If DataGridView1.Columns(DataGridView1.CurrentCellAddress.X).Name = "Select" Then
+            If DataGridView1.Columns(DataGridView1.CurrentCellAddress.X).Name = "Selected_Item" Then
 
                 Dim chk As DataGridViewCheckBoxCell = DataGridView1.CurrentRow.Cells(DataGridView1.CurrentCellAddress.X)
                 If DataGridView1.IsCurrentCellDirty Then
@@ -335,7 +335,7 @@ Partial Public Class Frm_NewQuery
         mouseLocation = location
     End Sub
 
-    Private Sub ToolStripButton4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TS_btn_CollapseGrid.Click
         ' Tag 1 means the grid panel is showing. Any other Tag, including none, restores it.
         If TS_btn_CollapseGrid.Tag = 1 Then
             SplitContainerAdv1.Panel2Collapsed = True
@@ -474,7 +474,7 @@ Partial Public Class Frm_NewQuery
 
     End Sub
 
-    Private Sub TS_MENUItem_SAVE_TABLE_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub TS_MENUItem_SAVE_TABLE_Click(ByVal sender As Object, ByVal e As EventArgs) Handles TS_MENUItem_SAVE_TABLE.Click
         TS_StatusLabel1.Text = ""
         Try
             ' The table is looked up by the exact text of the FROM box. A name not in ds leaves t

@@ -22,7 +22,7 @@ Partial Public Class Frm_NewQuery
             For Each DGV_Row As DataGridViewRow In DataGridView1.Rows
                 Dim checkbox As Boolean = DGV_Row.Cells("Selected_Item").Value
                 If checkbox = "1" Then
-                    If DataGridView1.Columns.Contains("LATY_NUM") And DataGridView1.Columns.Contains("LATY_NUM") Then
+                    If DataGridView1.Columns.Contains("LATY_NUM") And DataGridView1.Columns.Contains("LONX_NUM") Then
 
                         Dim Outlet_Location As New PointLatLng(DGV_Row.Cells("LATY_NUM").Value, DGV_Row.Cells("LONX_NUM").Value)
                         Dim radius As Double = 3
@@ -76,7 +76,7 @@ Partial Public Class Frm_NewQuery
         End If
     End Function
 
-    Private Sub TS_btn_copytoClipboard_Click(sender As Object, e As EventArgs)
+    Private Sub TS_btn_copytoClipboard_Click(sender As Object, e As EventArgs) Handles TS_btn_copytoClipboard.Click
         Me.DataGridView1.ClipboardCopyMode = DataGridViewClipboardCopyMode.EnableAlwaysIncludeHeaderText
         Me.DataGridView1.SelectAll()
         Dim dataObj As DataObject = Me.DataGridView1.GetClipboardContent()
@@ -89,7 +89,7 @@ Partial Public Class Frm_NewQuery
 
     End Sub
 
-    Private Sub ToolStripButton1_Click(sender As Object, e As EventArgs)
+    Private Sub ToolStripButton1_Click(sender As Object, e As EventArgs) Handles ToolStripButton1.Click
         Try
             If Not cbo_DT Is Nothing Then
             Else
@@ -100,14 +100,14 @@ Partial Public Class Frm_NewQuery
         End Try
     End Sub
 
-    Private Sub RouteToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub RouteToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RouteToolStripMenuItem.Click
 
     End Sub
 
-    Private Sub TS_CKBX_PROD_Click(sender As Object, e As EventArgs)
+    Private Sub TS_CKBX_PROD_Click(sender As Object, e As EventArgs) Handles TS_CKBX_PROD.Click
         If TS_CKBX_PROD.Checked Then
-            DataGridView1.ContextMenuStrip = Me.ContextMenuStrip2
             TS_CKBX_GEO.Checked = False
+            DataGridView1.ContextMenuStrip = Me.ContextMenuStrip2
             Dim Grigviewcount As Integer = DataGridView1.Columns.Count
             For i As Integer = 0 To Grigviewcount
                 If DataGridView1.Columns.Contains("Selected_Item") Then
@@ -167,7 +167,7 @@ Partial Public Class Frm_NewQuery
         End Try
     End Sub
 
-    Private Sub PlotToolStripMenuItem2_Click(sender As Object, e As EventArgs)
+    Private Sub PlotToolStripMenuItem2_Click(sender As Object, e As EventArgs) Handles PlotToolStripMenuItem2.Click
         Try
             Dim putAdr As [String] = DataGridView1.Rows(mouseLocation.RowIndex).Cells("ADDRESS").Value & "," & DataGridView1.Rows(mouseLocation.RowIndex).Cells("City").Value & "," & DataGridView1.Rows(mouseLocation.RowIndex).Cells("State").Value & "," & DataGridView1.Rows(mouseLocation.RowIndex).Cells("Country").Value
             If putAdr = "" Then
@@ -209,11 +209,11 @@ Partial Public Class Frm_NewQuery
     End Sub
 
 
-    Private Sub ToolStripButton2_Click_1(sender As Object, e As EventArgs)
+    Private Sub ToolStripButton2_Click_1(sender As Object, e As EventArgs) Handles TS_btn_leaflet.Click
 
     End Sub
 
-    Private Sub NewSiteSearchToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub NewSiteSearchToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles NewSiteSearchToolStripMenuItem.Click
         Create_New_EDS()
     End Sub
     Private Sub Create_New_EDS()

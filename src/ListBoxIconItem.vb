@@ -1,6 +1,10 @@
 Namespace GalneNia
+''' <summary>
+''' How an outlet is drawn on the map. Passed as Outlet_Square_Theme's Tactic_Increment, where 0
+''' keeps the plain caption box that the other callers get.
+''' </summary>
 Public Enum enumTipoPosto
-    Squares_with_brands_inside_circle = 1
+    Squares_with_brands_inside_circle = 0
 End Enum
 
 ''' <summary>
