@@ -18,15 +18,8 @@ Public Class QueryTests
         Db.Exec("INSERT INTO demo.OUTL (OUTL_ID, OUTL_NAME, LATY_NUM, LONX_NUM, P1_BR_NAME, TYPE_OF_OPERATION) VALUES (11, 'North', 4.5, -74.1, 'BLUE', 5), (12, 'South', 4.6, -74.2, 'RED', 1), (13, 'East', 4.7, -74.3, 'GREEN', 1)")
         ApplicationEmpresaUser = "DORVANEX"
         Active_Product = 1
-        ' The map form fills photoList and the logos folder before the builder opens.
+        ' The map form fills photoList before the builder opens.
         If photoList.Images.Count = 0 Then photoList.Images.Add(New Bitmap(22, 22))
-        Dim logos As String = IO.Path.Combine(IO.Path.GetTempPath(), "query-logos") & IO.Path.DirectorySeparatorChar
-        IO.Directory.CreateDirectory(logos)
-        For Each n In {"blue", "gray_small", "green", "yellow", "orange", "red", "black_small"}
-            Call New Bitmap(18, 18).Save(logos & n & ".png", Imaging.ImageFormat.Png)
-        Next
-        Call New Bitmap(40, 30).Save(logos & "DORVANEXLogo.jpg", Imaging.ImageFormat.Jpeg)
-        Logos_Dir = logos
         map = New GMapControl
         Dim f As New Frm_NewQuery
         f.Show()
