@@ -385,7 +385,7 @@ Partial Public Class frmMain1
 
     Public Sub Populate_from_Tree_Selection(ByVal EDS_ID As Integer, ByVal name As String)
 
-        Dim B As Integer
+        Dim B As Object
         If cboProducts.SelectedValue Is Nothing Then
             If (cboProducts.Items.Count > 0) Then
                 cboProducts.SelectedIndex = 0

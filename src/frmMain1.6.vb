@@ -9,7 +9,7 @@ Namespace GalneNia
 Partial Public Class frmMain1
     Inherits Syncfusion.Windows.Forms.MetroForm
 
-    Private KC_Graph_Name(8) As String
+    Private KC_Graph_Name(9) As String
     Private ctlGraph As New ctlGraphic
 
     ''' <summary>

@@ -1,0 +1,82 @@
+Imports System.Reflection
+
+''' <summary>
+''' The station jobs of the main window (graphs, optimisation, model, data, goals, alarms, reports,
+''' tabs), run through frmMain1 on rows each test makes: own station 100 (submarket CENTRO) with
+''' competitors 101 and 102, ten days of prices, volumes, costs and goals up to 2024-03-10.
+''' </summary>
+Public Class StationJobsTests
+
+    Private Sub Seed()
+        Db.Clear("MODEL", "PRICE", "VOLUME", "COST", "RULES", "PRODUCT", "VOLUME_OBJ", "MODEL_VOLUME_OBJ", "APPROVED", "BUDGET", "OUTL", "PRICE_TACTICS")
+        Db.Exec("UPDATE demo.SETTINGS SET CLIENT_NAME='DEMO', CURRENCY='$', VOLUME_UNIT='L'")
+        Db.Exec("INSERT INTO demo.PRODUCT (Prod_ID, PROD_NAME, Split, Display_Order) VALUES (1,'Regular',1,1),(2,'Super',2,2),(3,'Diesel',3,3)")
+        Db.Exec("INSERT INTO demo.MODEL (Country,Region,Market,Submarket,EDS_ID,KC_ID,Brand,Name,SORT_ORDER,Active,KC_P1,KC_P2,KC_P3,E_EC1,E_EC2,E_EC3,Lower_Bound,Upper_Bound,Impact_SO,Email) VALUES " &
+                "('PANAMA','NORTE','DEMO','CENTRO',100,100,'DEMO','Estacion Centro',0,1,1,1,1,-3.5,-3.5,-3,0.9,1.1,1,'centro@example.com')," &
+                "('PANAMA','NORTE','DEMO','CENTRO',100,101,'SHELL','Shell Avenida',1,1,1,1,1,-3.5,-3.5,-3,0.9,1.1,1,NULL)," &
+                "('PANAMA','NORTE','DEMO','CENTRO',100,102,'TEXACO','Texaco Plaza',2,1,1,1,1,-2.5,-2.5,-2,0.9,1.1,1,NULL)")
+        Db.Exec("INSERT INTO demo.OUTL (OUTL_ID, OUTL_NAME, P1_BR_NAME, TYPE_OF_OPERATION) VALUES (100,'Estacion Centro','DEMO',5),(101,'Shell Avenida','SHELL',5),(102,'Texaco Plaza','TEXACO',5),(103,'Puma Norte','PUMA',5)")
+        Db.Exec("INSERT INTO demo.RULES (EDS_ID,Product_ID,Benchmark,RULE_PROD,Range1,Range2,ChangeMin,ChangeMax) VALUES (100,1,'Average',1,-50,50,10,100),(100,2,'LOWEST',2,-50,50,10,100),(100,3,'HIGHEST',3,-50,50,10,100)")
+        ' Day n = 1..10 is 2024-03-n: price 3500 + 150*product + offset(100: 0, 101: 20, 102: -10) + 5*n;
+        ' volume 3600 - 500*product + 40*n, target 3700 - 500*product; cost 3200 + 150*product.
+        Db.Exec("INSERT INTO demo.PRICE (KC_ID, Product_ID, Date, PRICE) WITH RECURSIVE d(n) AS (SELECT 1 UNION ALL SELECT n+1 FROM d WHERE n<10) " &
+                "SELECT k.kc, p.pid, '2024-03-01' + INTERVAL n-1 DAY, 3500 + p.pid*150 + k.off + n*5 FROM d, (SELECT 100 kc, 0 off UNION SELECT 101, 20 UNION SELECT 102, -10) k, (SELECT 1 pid UNION SELECT 2 UNION SELECT 3) p")
+        Db.Exec("INSERT INTO demo.VOLUME (EDS_ID, Product_ID, Date, Volume, Target_Volume, Rolling_Avg_Volume) WITH RECURSIVE d(n) AS (SELECT 1 UNION ALL SELECT n+1 FROM d WHERE n<10) " &
+                "SELECT 100, p.pid, '2024-03-01' + INTERVAL n-1 DAY, 3600 - p.pid*500 + n*40, 3700 - p.pid*500, 3650 - p.pid*500 FROM d, (SELECT 1 pid UNION SELECT 2 UNION SELECT 3) p")
+        Db.Exec("INSERT INTO demo.COST (EDS_ID, Product_ID, Date, Total_Cost, Cost_Before_Taxes) WITH RECURSIVE d(n) AS (SELECT 1 UNION ALL SELECT n+1 FROM d WHERE n<10) " &
+                "SELECT 100, p.pid, '2024-03-01' + INTERVAL n-1 DAY, 3200 + p.pid*150, 3000 + p.pid*150 FROM d, (SELECT 1 pid UNION SELECT 2 UNION SELECT 3) p")
+        Db.Exec("INSERT INTO demo.VOLUME_OBJ (EDS_ID, Product_ID, Date, VolumeGoal, VolumeGoalUpper, VolumeGoalLower) WITH RECURSIVE d(n) AS (SELECT 1 UNION ALL SELECT n+1 FROM d WHERE n<10) " &
+                "SELECT 100, p.pid, '2024-03-01' + INTERVAL n-1 DAY, 3000 - p.pid*500, 3300 - p.pid*500, 2700 - p.pid*500 FROM d, (SELECT 1 pid UNION SELECT 2 UNION SELECT 3) p")
+        Db.UseClient()
+        ApplicationEmpresaUser = "DORVANEX"
+    End Sub
+
+    ''' <summary>Opens the main window as the program does and selects the node named.</summary>
+    Private Function Open(ByVal d As Dialogs, ByVal node As String) As frmMain1
+        Dim f As New frmMain1
+        f.Show()
+        Application.DoEvents()
+        f.TreeView1.ExpandAll()
+        f.TreeView1.SelectedNode = Find(f.TreeView1.Nodes, node)
+        Return f
+    End Function
+
+    Private Function Find(ByVal nodes As TreeNodeCollection, ByVal text As String) As TreeNode
+        For Each n As TreeNode In nodes
+            If n.Text.Trim = text Then Return n
+            Dim c = Find(n.Nodes, text)
+            If c IsNot Nothing Then Return c
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>Clicks a button as a user does: its tab is brought to the front first.</summary>
+    Private Sub Click(ByVal b As Control)
+        Dim c As Control = b
+        Do While c IsNot Nothing
+            If TypeOf c Is TabPage AndAlso TypeOf c.Parent Is TabControl Then CType(c.Parent, TabControl).SelectedTab = CType(c, TabPage)
+            c = c.Parent
+        Loop
+        Application.DoEvents()
+        CType(b, Button).PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    Private Function Field(ByVal f As frmMain1, ByVal name As String) As Object
+        Return GetType(frmMain1).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
+    End Function
+
+    <Fact>
+    Public Sub GraphAStation()
+        Seed()
+        Using d As New Dialogs, f = Open(d, "Estacion Centro")
+            f.cboProducts.SelectedIndex = 0
+            f.fromDTP.Value = #3/1/2024#
+            Click(f.Refresh_Graph)
+            Dim pane = f.zg1.GraphPane
+            Dim names = pane.CurveList.Select(Function(c) c.Label.Text).ToList
+            IO.File.WriteAllText("/tmp/sj/p.txt", String.Join("|", names) & vbLf & String.Join("|", d.Shown) & vbLf & f.fromDTP.Value & " " & f.ToDTP.Value & " " & f.cboProducts.SelectedValue)
+            Assert.Empty(d.Shown)
+        End Using
+    End Sub
+End Class
