@@ -41,9 +41,8 @@ Partial Public Class frmMain1
         Dim selectedNode As TreeNode = TreeView1.SelectedNode
         ' Submarket keeps the untrimmed text, while the chart gets the trimmed text.
         Submarket = selectedNode.Text
-        ' The level is shifted by one, so a root node charts at level 1 and its children at level
-        ' 2; deeper nodes chart nothing.
-        Tree_Level = selectedNode.Level + 1
+        ' The node's level is the chart's level, as What_to_Graph passes it.
+        Tree_Level = selectedNode.Level
         If Tree_Level = 0 Then
             Tree_Level = 1
             CreateGrapSubmarket(zg1, Tree_Level, selectedNode.Text.Trim)
@@ -54,8 +53,7 @@ Partial Public Class frmMain1
             CreateGrapSubmarket(zg1, Tree_Level, selectedNode.Text.Trim)
             SetSize(zg1)
 
-        ElseIf Tree_Level = 2 Then
-            Tree_Level = 2
+        ElseIf Tree_Level >= 2 Then
             CreateGrapSubmarket(zg1, Tree_Level, selectedNode.Text.Trim)
             SetSize(zg1)
         End If

@@ -793,7 +793,114 @@ Partial Public Class frmMain1
         End Try
 
     End Sub
+    ''' <summary>
+    ''' The aggregate chart of a tree level: Level is the node's level (1 Region, 2 Market,
+    ''' 3 Submarket) and names the MODEL column that LevelFilter is matched against. Volume, rolling
+    ''' average, goal and cost are the level's own stations averaged per brand and date; each brand
+    ''' of the level gets one average price curve, drawn when its KC box is checked.
+    ''' </summary>
     Private Sub CreateGrapSubmarket(ByVal zgc As ZedGraphControl, ByVal Level As Integer, ByVal LevelFilter As String)
+        Try
+            Dim LevelName() As String = {"Country", "Region", "Market", "Submarket"}
+            Dim myPane As GraphPane = zgc.GraphPane
+            myPane.CurveList.Clear()
+            myPane.GraphObjList.Clear()
+            zgc.IsShowPointValues = True
+            myPane.Title.Text = "Price Trends & Volume Performance" & " - " & LevelFilter & " - " & cboProducts.Text
+            myPane.XAxis.Title.Text = "Date"
+            myPane.YAxis.Title.Text = SettingVOLUME_UNIT
+            myPane.Y2Axis.Title.Text = SettingCURRENCY
+
+            Dim Product As Integer = cboProducts.SelectedValue
+            Dim Curve As LineItem
+
+            If chbGoal.Checked Then
+                Dim goalDT As DataTable = ctlGraph.returnVolumeOBJbyProductDateModel(fromDTP.Value, ToDTP.Value, Product, LevelName(Level), LevelFilter).Tables(0)
+                Curve = myPane.AddCurve("Volume Goal", New DataSourcePointList With {.DataSource = goalDT, .XDataMember = "Fecha", .YDataMember = "VolumeGoal", .TagDataMember = "VolumeGoal"}, Color.Orange, SymbolType.Default)
+                Curve.Symbol.Fill = New Fill(Color.Orange)
+                Curve.Line.Width = 3
+                Curve.Line.IsSmooth = True
+                Curve = myPane.AddCurve("Lower Bound", New DataSourcePointList With {.DataSource = goalDT, .XDataMember = "Fecha", .YDataMember = "Lower", .TagDataMember = "Lower"}, Color.Blue, SymbolType.Default)
+                Curve.Line.Width = 3
+                Curve = myPane.AddCurve("Upper Bound", New DataSourcePointList With {.DataSource = goalDT, .XDataMember = "Fecha", .YDataMember = "Upper", .TagDataMember = "Upper"}, Color.Blue, SymbolType.Default)
+                Curve.Line.Width = 3
+            End If
+
+            If chb7dayRollingAVG.Checked Then
+                Dim raDT As DataTable = ctlGraph.returnVolumeRollinAvgbyProductDateModel(fromDTP.Value, ToDTP.Value, Product, LevelName(Level), LevelFilter).Tables(0)
+                Curve = myPane.AddCurve("Volume 7DRA", New DataSourcePointList With {.DataSource = raDT, .XDataMember = "Fecha", .YDataMember = "Rolling_Avg_Volume", .TagDataMember = "Rolling_Avg_Volume"}, Color.Black, SymbolType.Default)
+                Curve.Line.Width = 3
+                Curve.Symbol.Fill = New Fill(Color.Black)
+            End If
+
+            If chbCost.Checked Then
+                Dim costDT As DataTable = ctlGraph.returnCostByProductDateModel(fromDTP.Value, ToDTP.Value, Product, LevelName(Level), LevelFilter).Tables(0)
+                Curve = myPane.AddCurve("Cost", New DataSourcePointList With {.DataSource = costDT, .XDataMember = "Fecha", .YDataMember = "Cost", .TagDataMember = "Cost"}, Color.RoyalBlue, SymbolType.Circle)
+                Curve.Line.Width = 3
+                Curve.IsY2Axis = True
+            End If
+
+            ' One curve per brand (and product, when all prices are shown), in the query's order;
+            ' the nth group takes the KCn box, colour and label, at most nine.
+            Dim KCBox() As CheckBox = {KC1, KC1, KC2, KC3, KC4, KC5, KC6, KC7, KC8, KC9}
+            Dim KCColor() As Color = {Color.Green, Color.Green, Color.Brown, Color.Blue, Color.Teal, Color.Violet, Color.SandyBrown, Color.SlateGray, Color.Tomato, Color.Turquoise}
+            Dim curve_cont As Integer = 0
+            For i As Integer = 1 To 9
+                KC_Graph_Name(i) = ""
+            Next
+            Dim priceDT As DataTable = ctlGraph.returnPriceByProductDateModel2(fromDTP.Value, ToDTP.Value, Product, LevelName(Level), LevelFilter, chbAllPricesFull.Checked).Tables(0)
+            Dim group As String = Nothing
+            Dim KC_List As PointPairList = Nothing
+            For Each Row As DataRow In priceDT.Rows
+                If Row("Brand") & "-" & Row("Product_ID") <> group Then
+                    If curve_cont = 9 Then Exit For
+                    curve_cont += 1
+                    group = Row("Brand") & "-" & Row("Product_ID")
+                    KC_Graph_Name(curve_cont) = Row("Brand") & IIf(chbAllPricesFull.Checked, "-" & Row("Product_ID"), "")
+                    KC_List = New PointPairList
+                    If KCBox(curve_cont).Checked Then
+                        Curve = myPane.AddCurve(KC_Graph_Name(curve_cont), KC_List, KCColor(curve_cont), SymbolType.Square)
+                        Logo_Line(Row("Brand"), Curve)
+                        Curve.Line.Width = 2
+                        Curve.IsY2Axis = True
+                    End If
+                End If
+                KC_List.Add(New XDate(CType(Row("Fecha"), DateTime).Date).XLDate, Row("Price"), CStr(Row("N_Outl")) & " outlets")
+            Next
+            Turn_kC_On_off(curve_cont)
+
+            If chbVolume.Checked Then
+                Dim volDT As DataTable = ctlGraph.returnVolumebyProductDateModel1(fromDTP.Value, ToDTP.Value, Product, LevelName(Level), LevelFilter).Tables(0)
+                Dim myBar As BarItem = myPane.AddBar("Actual " & cboProducts.Text, New DataSourcePointList With {.DataSource = volDT, .XDataMember = "Fecha", .YDataMember = "Volume", .TagDataMember = "Volume"}, Color.LightBlue)
+                myBar.Bar.Fill = New Fill(Color.LightBlue, Color.White, Color.LightBlue)
+            End If
+
+            myPane.Legend.IsVisible = Not TS_CKBX_Legend.Checked
+            myPane.XAxis.Type = AxisType.Date
+            myPane.XAxis.MajorGrid.IsVisible = True
+            myPane.XAxis.Scale.FontSpec.Angle = 90
+            myPane.XAxis.Scale.MinorUnit = DateUnit.Day
+            myPane.XAxis.Scale.MajorStep = 7
+            myPane.XAxis.Scale.FontSpec.Size = 6
+            myPane.XAxis.Scale.Format = "ddd-MMM-dd-yy"
+            myPane.XAxis.Scale.Min = fromDTP.Value.ToOADate
+            myPane.XAxis.Scale.Max = ToDTP.Value.ToOADate
+            myPane.YAxis.Scale.FontSpec.FontColor = Color.Red
+            myPane.YAxis.Title.FontSpec.FontColor = Color.Red
+            myPane.YAxis.Scale.Min = 0
+            myPane.Y2Axis.IsVisible = True
+            myPane.Y2Axis.Scale.FontSpec.FontColor = Color.Blue
+            myPane.Y2Axis.Title.FontSpec.FontColor = Color.Blue
+            myPane.Y2Axis.MajorGrid.IsVisible = True
+            myPane.Y2Axis.Scale.MinAuto = True
+            myPane.Chart.Fill = New Fill(Color.White, Color.Khaki, 45.0F)
+            myPane.Fill = New Fill(Color.White, Color.SteelBlue, Color.White, 45.0F)
+
+            zgc.AxisChange()
+            zgc.Invalidate()
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
     End Sub
 End Class
 

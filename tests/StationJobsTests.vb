@@ -66,6 +66,10 @@ Public Class StationJobsTests
         Return GetType(frmMain1).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
     End Function
 
+    Private Function Curve(ByVal f As frmMain1, ByVal label As String) As ZedGraph.CurveItem
+        Return f.zg1.GraphPane.CurveList.Single(Function(c) c.Label.Text = label)
+    End Function
+
     <Fact>
     Public Sub GraphAStation()
         Seed()
@@ -73,10 +77,43 @@ Public Class StationJobsTests
             f.cboProducts.SelectedIndex = 0
             f.fromDTP.Value = #3/1/2024#
             Click(f.Refresh_Graph)
-            Dim pane = f.zg1.GraphPane
-            Dim names = pane.CurveList.Select(Function(c) c.Label.Text).ToList
-            IO.File.WriteAllText("/tmp/sj/p.txt", String.Join("|", names) & vbLf & String.Join("|", d.Shown) & vbLf & f.fromDTP.Value & " " & f.ToDTP.Value & " " & f.cboProducts.SelectedValue)
             Assert.Empty(d.Shown)
+            ' Own price, competitors' prices and Regular volume of 2024-03-01 .. 03-10.
+            Assert.Equal(10, Curve(f, "Price SO").Points.Count)
+            Assert.Equal(3655, Curve(f, "Price SO").Points(0).Y)
+            Assert.Equal(3720, Curve(f, "SHELL-Shell Avenida").Points(9).Y)
+            Assert.Equal(3690, Curve(f, "TEXACO-Texaco Plaza").Points(9).Y)
+            Assert.Equal(3140, Curve(f, "Actual Regular").Points(0).Y)
+            Assert.Equal(2500 + 2000, Curve(f, "Volume Goal").Points(0).Y)
+            ' Info grids: the last day's price and volume of Regular, competitors of that day.
+            Assert.Equal(3700, CInt(f.dgvMyInfoPrice.Rows(0).Cells("Price").Value))
+            Assert.Equal(3500, CInt(f.dgvMyInfoVolume.Rows(0).Cells("Volume").Value))
+            Assert.True(f.dgvCompetitors.RowCount > 0)
+            Assert.Equal("Estacion Centro", Field(f, "EDS_NOMBRE"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub GraphASubmarketAndAMarket()
+        Seed()
+        Using d As New Dialogs, f = Open(d, "CENTRO")
+            f.cboProducts.SelectedIndex = 0
+            f.fromDTP.Value = #3/1/2024#
+            f.chbCost.Checked = True
+            Click(f.Refresh_Graph)
+            Assert.Empty(d.Shown)
+            Assert.Equal(3140, Curve(f, "Actual Regular").Points(0).Y)
+            Assert.Equal(3150 + 2650, Curve(f, "Volume 7DRA").Points(0).Y)
+            Assert.Equal(3655, Curve(f, "DEMO").Points(0).Y)
+            Assert.Equal(3720, Curve(f, "SHELL").Points(9).Y)
+            Assert.Equal(3150, Curve(f, "Cost").Points(0).Y)
+            ' The market through the tree's menu: same stations, so the same numbers.
+            f.TreeView1.SelectedNode = Find(f.TreeView1.Nodes, "DEMO")
+            f.tsmSubmercadoGraficar.PerformClick()
+            Assert.Empty(d.Shown)
+            Assert.Contains("DEMO", f.zg1.GraphPane.Title.Text)
+            Assert.Equal(3140, Curve(f, "Actual Regular").Points(0).Y)
+            Assert.Equal(3690, Curve(f, "TEXACO").Points(9).Y)
         End Using
     End Sub
 End Class
