@@ -929,7 +929,7 @@ Module PricingFunctions
                     sql = "Select MAX(PRICE) from PRICE inner join MODEL on (MODEL.KC_ID=PRICE.KC_ID) where Active=1 and  EDS_ID= " + EDS_ID.ToString() + " and MODEL.KC_ID<>MODEL.EDS_ID AND Product_ID= " & ProductID & "  And date='" & Utilities.AssembleDate(TodaysDate) & "'"
                     isPrice = True
                 Case "COST"
-                    sql = "Select Total_Cost from COST inner join MODEL on MODEL.EDS_ID=COST.EDS_ID where Active=1 and EDS_ID= " + EDS_ID.ToString() + " AND Product_ID= " & ProductID & "  And date='" & Utilities.AssembleDate(TodaysDate) & "'"
+                    sql = "Select Total_Cost from COST inner join MODEL on MODEL.EDS_ID=COST.EDS_ID where Active=1 and COST.EDS_ID= " + EDS_ID.ToString() + " AND Product_ID= " & ProductID & "  And date='" & Utilities.AssembleDate(TodaysDate) & "'"
                     isPrice = True
                 Case Else
                     ' Val gives 0 for text that does not start with a number, so an unknown
@@ -951,9 +951,8 @@ Module PricingFunctions
                 End If
             End If
             If isPrice Then
-                ' isPrice decides which ByRef parameter receives the value: Driver for HIGHEST and
-                ' COST, DRIVERS_PRICE for all the others.
-                Driver = RST.Rows(0)(0)
+                ' Every benchmark's value is the driver price.
+                DRIVERS_PRICE = RST.Rows(0)(0)
             Else
                 DRIVERS_PRICE = RST.Rows(0)(0)
             End If

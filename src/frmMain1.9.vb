@@ -77,7 +77,7 @@ Partial Public Class frmMain1
                       "(Select PRICE from PRICE inner join MODEL on MODEL.KC_ID=PRICE.KC_ID where Active=1 and " & _
                       " MODEL.EDS_ID= RULES.EDS_ID and MODEL.KC_ID<>MODEL.EDS_ID AND PRoduct_ID= RULES.PRODUCT_ID And date='" & Utilities.AssembleDate(TodayDate) & "' ORDER BY PRICE DESC LIMIT 1), " & _
                       " if(Benchmark=""Average""," & _
-                      "(Select PRICE from PRICE inner join MODEL on MODEL.KC_ID=PRICE.KC_ID where Active=1 and MODEL.EDS_ID= RULES.EDS_ID and MODEL.KC_ID<>MODEL.EDS_ID AND PRoduct_ID= RULES.PRODUCT_ID And date='" & Utilities.AssembleDate(TodayDate) & "'), " & _
+                      "(Select AVG(PRICE) from PRICE inner join MODEL on MODEL.KC_ID=PRICE.KC_ID where Active=1 and MODEL.EDS_ID= RULES.EDS_ID and MODEL.KC_ID<>MODEL.EDS_ID AND PRoduct_ID= RULES.PRODUCT_ID And date='" & Utilities.AssembleDate(TodayDate) & "'), " & _
                        " if(Benchmark=""Grade1""," & _
                       "(Select PRICE from PRICE inner join MODEL on MODEL.KC_ID=PRICE.KC_ID where Active=1 and " & _
                       " MODEL.EDS_ID= RULES.EDS_ID and MODEL.KC_ID=MODEL.EDS_ID AND PRoduct_ID= RULES.PRODUCT_ID And date='" & Utilities.AssembleDate(TodayDate) & "'), " & _

@@ -13,8 +13,8 @@ Public Class StationJobsTests
         Db.Exec("INSERT INTO demo.PRODUCT (Prod_ID, PROD_NAME, Split, Display_Order) VALUES (1,'Regular',1,1),(2,'Super',2,2),(3,'Diesel',3,3)")
         Db.Exec("INSERT INTO demo.MODEL (Country,Region,Market,Submarket,EDS_ID,KC_ID,Brand,Name,SORT_ORDER,Active,KC_P1,KC_P2,KC_P3,E_EC1,E_EC2,E_EC3,Lower_Bound,Upper_Bound,Impact_SO,Email) VALUES " &
                 "('PANAMA','NORTE','DEMO','CENTRO',100,100,'DEMO','Estacion Centro',0,1,1,1,1,-3.5,-3.5,-3,0.9,1.1,1,'centro@example.com')," &
-                "('PANAMA','NORTE','DEMO','CENTRO',100,101,'SHELL','Shell Avenida',1,1,1,1,1,-3.5,-3.5,-3,0.9,1.1,1,NULL)," &
-                "('PANAMA','NORTE','DEMO','CENTRO',100,102,'TEXACO','Texaco Plaza',2,1,1,1,1,-2.5,-2.5,-2,0.9,1.1,1,NULL)")
+                "('PANAMA','NORTE','DEMO','CENTRO',100,101,'SHELL','Shell Avenida',1,1,1,1,1,3.5,3.5,3,0.9,1.1,1,NULL)," &
+                "('PANAMA','NORTE','DEMO','CENTRO',100,102,'TEXACO','Texaco Plaza',2,1,1,1,1,2.5,2.5,2,0.9,1.1,1,NULL)")
         Db.Exec("INSERT INTO demo.OUTL (OUTL_ID, OUTL_NAME, P1_BR_NAME, TYPE_OF_OPERATION) VALUES (100,'Estacion Centro','DEMO',5),(101,'Shell Avenida','SHELL',5),(102,'Texaco Plaza','TEXACO',5),(103,'Puma Norte','PUMA',5)")
         Db.Exec("INSERT INTO demo.RULES (EDS_ID,Product_ID,Benchmark,RULE_PROD,Range1,Range2,ChangeMin,ChangeMax) VALUES (100,1,'Average',1,-50,50,10,100),(100,2,'LOWEST',2,-50,50,10,100),(100,3,'HIGHEST',3,-50,50,10,100)")
         ' Day n = 1..10 is 2024-03-n: price 3500 + 150*product + offset(100: 0, 101: 20, 102: -10) + 5*n;
@@ -60,6 +60,11 @@ Public Class StationJobsTests
         Application.DoEvents()
         CType(b, Button).PerformClick()
         Application.DoEvents()
+    End Sub
+
+    ''' <summary>Raises a control's event as the control itself does (On… is Protected).</summary>
+    Private Sub Raise(ByVal c As Control, ByVal method As String, ByVal e As EventArgs)
+        c.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(c, {e})
     End Sub
 
     Private Function Field(ByVal f As frmMain1, ByVal name As String) As Object
@@ -114,6 +119,52 @@ Public Class StationJobsTests
             Assert.Contains("DEMO", f.zg1.GraphPane.Title.Text)
             Assert.Equal(3140, Curve(f, "Actual Regular").Points(0).Y)
             Assert.Equal(3690, Curve(f, "TEXACO").Points(9).Y)
+        End Using
+    End Sub
+    ''' <summary>Opens the station, graphs it (Populate) and leaves the window open for the job.</summary>
+    Private Function OpenStation(ByVal d As Dialogs) As frmMain1
+        Dim f = Open(d, "Estacion Centro")
+        f.cboProducts.SelectedIndex = 0
+        f.fromDTP.Value = #3/1/2024#
+        Click(f.Refresh_Graph)
+        Return f
+    End Function
+
+    Private Function Recommended(ByVal product As Integer) As Object
+        Return Db.Scalar("SELECT Recommended_Price FROM demo.PRICE WHERE KC_ID=100 AND Date='2024-03-10' AND Product_ID=" & product)
+    End Function
+
+    <Fact>
+    Public Sub OptimiseOverrideAndApprove()
+        Seed()
+        Using d As New Dialogs, f = OpenStation(d)
+            f.tbOpt.PerformClick()
+            Assert.Empty(d.Shown)
+            ' Ranges: Average of 3720, 3690 -> 3655..3755; LOWEST of 3870, 3840 -> 3790..3890;
+            ' HIGHEST of 4020, 3990 -> 3970..4070. Raising the price keeps the volume above the goals
+            ' here, so the best margin is each range's top.
+            Assert.Equal(3755, CInt(Recommended(1)))
+            Assert.Equal(3890, CInt(Recommended(2)))
+            Assert.Equal(4070, CInt(Recommended(3)))
+            Dim price = f.dgvMyInfoPrice
+            Assert.Equal(3755, CInt(price.Rows(0).Cells("PriceRecom").Value))
+            Assert.Equal("OPT", price.Rows(0).Cells("Metodo").Value)
+            ' The user lowers Regular's price to 3690 and recalculates.
+            price.Rows(0).Cells("PriceRecom").Value = 3690
+            Raise(price, "OnCellEndEdit", New DataGridViewCellEventArgs(price.Columns("PriceRecom").Index, 0))
+            Assert.Equal("Ovr.", price.Rows(0).Cells("Metodo").Value)
+            Assert.True(f.tbReCalc.Enabled)
+            f.tbReCalc.PerformClick()
+            Dim dp As Single = (3690 - 3700) / 3700
+            Dim eq As Single = Field(f, "Equi1"), target As Single = Field(f, "Target1")
+            Dim vol As Single = dp * -3.5 * eq * Math.Exp(Math.Abs(-3.5 * dp) / 2.5) + target
+            Assert.Equal(vol, CSng(f.dgvMyInfoVolume.Rows(0).Cells("VolumeRecom").Value), 1)
+            Assert.Equal(CSng((3690 - 3350) / 1000 * 3.7854118 * vol), CSng(f.dgvMyInfoMarge.Rows(0).Cells("MargeRecom").Value), 0)
+            ' Approve: PRICE.Approved_Price of the day takes the recommended prices.
+            f.ToolStripButton6.PerformClick()
+            Assert.Equal({"Save it"}, d.Shown)
+            Assert.Equal(3690, CInt(Db.Scalar("SELECT Approved_Price FROM demo.PRICE WHERE KC_ID=100 AND Date='2024-03-10' AND Product_ID=1")))
+            Assert.Equal(4070, CInt(Db.Scalar("SELECT Approved_Price FROM demo.PRICE WHERE KC_ID=100 AND Date='2024-03-10' AND Product_ID=3")))
         End Using
     End Sub
 End Class
