@@ -354,12 +354,12 @@ Public Class clsVOLUME
         End Try
     End Sub
     ''' <summary>
-    ''' This deletes from PRICE by station, product and date. When nothing is removed it shows a
+    ''' This deletes the volume row of the station, product and date. When nothing is removed it shows a
     ''' message but still returns 1; it returns 0 only on an exception.
     ''' </summary>
     Public Function Delete() As Integer
         Try
-            If BD.ConsultDelete("PRICE", "EDS_ID=" & EDS_ID & " and Product_ID =" & Product_ID & "  and Date='" & AssembleDate(Date_) & "'") = 0 Then
+            If BD.ConsultDelete("VOLUME", "EDS_ID=" & EDS_ID & " and Product_ID =" & Product_ID & "  and Date='" & AssembleDate(Date_) & "'") = 0 Then
                 MsgBox("Can't delete , is in use")
             End If
             Return 1

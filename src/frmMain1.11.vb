@@ -114,7 +114,7 @@ Partial Public Class frmMain1
             tabPageSave4 = tsbMAIN.TabPages("tab4")
             tsbMAIN.TabPages.Remove(tabPageSave4)
             tabPageSave5 = tsbMAIN.TabPages("tab5")
-            TabControl1.TabPages.Remove(tabPageSave5)
+            tsbMAIN.TabPages.Remove(tabPageSave5)
             flagTab = False
         End If
     End Sub

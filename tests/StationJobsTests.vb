@@ -11,10 +11,10 @@ Public Class StationJobsTests
         Db.Clear("MODEL", "PRICE", "VOLUME", "COST", "RULES", "PRODUCT", "VOLUME_OBJ", "MODEL_VOLUME_OBJ", "APPROVED", "BUDGET", "OUTL", "PRICE_TACTICS")
         Db.Exec("UPDATE demo.SETTINGS SET CLIENT_NAME='DEMO', CURRENCY='$', VOLUME_UNIT='L'")
         Db.Exec("INSERT INTO demo.PRODUCT (Prod_ID, PROD_NAME, Split, Display_Order) VALUES (1,'Regular',1,1),(2,'Super',2,2),(3,'Diesel',3,3)")
-        Db.Exec("INSERT INTO demo.MODEL (Country,Region,Market,Submarket,EDS_ID,KC_ID,Brand,Name,SORT_ORDER,Active,KC_P1,KC_P2,KC_P3,E_EC1,E_EC2,E_EC3,Lower_Bound,Upper_Bound,Impact_SO,Email) VALUES " &
-                "('PANAMA','NORTE','DEMO','CENTRO',100,100,'DEMO','Estacion Centro',0,1,1,1,1,-3.5,-3.5,-3,0.9,1.1,1,'centro@example.com')," &
-                "('PANAMA','NORTE','DEMO','CENTRO',100,101,'SHELL','Shell Avenida',1,1,1,1,1,3.5,3.5,3,0.9,1.1,1,NULL)," &
-                "('PANAMA','NORTE','DEMO','CENTRO',100,102,'TEXACO','Texaco Plaza',2,1,1,1,1,2.5,2.5,2,0.9,1.1,1,NULL)")
+        Db.Exec("INSERT INTO demo.MODEL (Country,Region,Market,Submarket,EDS_ID,KC_ID,Brand,Name,SORT_ORDER,Active,KC_P1,KC_P2,KC_P3,E_EC1,E_EC2,E_EC3,E_EC4,E_EC5,E_EC6,Lower_Bound,Upper_Bound,Impact_SO,Email) VALUES " &
+                "('PANAMA','NORTE','DEMO','CENTRO',100,100,'DEMO','Estacion Centro',0,1,1,1,1,-3.5,-3.5,-3,0,0,0,0.9,1.1,1,'centro@example.com')," &
+                "('PANAMA','NORTE','DEMO','CENTRO',100,101,'SHELL','Shell Avenida',1,1,1,1,1,3.5,3.5,3,0,0,0,0.9,1.1,1,NULL)," &
+                "('PANAMA','NORTE','DEMO','CENTRO',100,102,'TEXACO','Texaco Plaza',2,1,1,1,1,2.5,2.5,2,0,0,0,0.9,1.1,1,NULL)")
         Db.Exec("INSERT INTO demo.OUTL (OUTL_ID, OUTL_NAME, P1_BR_NAME, TYPE_OF_OPERATION) VALUES (100,'Estacion Centro','DEMO',5),(101,'Shell Avenida','SHELL',5),(102,'Texaco Plaza','TEXACO',5),(103,'Puma Norte','PUMA',5)")
         Db.Exec("INSERT INTO demo.RULES (EDS_ID,Product_ID,Benchmark,RULE_PROD,Range1,Range2,ChangeMin,ChangeMax) VALUES (100,1,'Average',1,-50,50,10,100),(100,2,'LOWEST',2,-50,50,10,100),(100,3,'HIGHEST',3,-50,50,10,100)")
         ' Day n = 1..10 is 2024-03-n: price 3500 + 150*product + offset(100: 0, 101: 20, 102: -10) + 5*n;
@@ -165,6 +165,171 @@ Public Class StationJobsTests
             Assert.Equal({"Save it"}, d.Shown)
             Assert.Equal(3690, CInt(Db.Scalar("SELECT Approved_Price FROM demo.PRICE WHERE KC_ID=100 AND Date='2024-03-10' AND Product_ID=1")))
             Assert.Equal(4070, CInt(Db.Scalar("SELECT Approved_Price FROM demo.PRICE WHERE KC_ID=100 AND Date='2024-03-10' AND Product_ID=3")))
+        End Using
+    End Sub
+    ''' <summary>Answers an InputBox with the text given.</summary>
+    Private Sub Answer(ByVal d As Dialogs, ByVal text As String)
+        d.OnForm = Sub(frm)
+                       Dim box = AllControls(frm).OfType(Of TextBox).First
+                       box.Text = text
+                       frm.DialogResult = DialogResult.OK
+                   End Sub
+    End Sub
+
+    Private Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(AllControls(x)))
+    End Function
+
+    Private Sub Edit(ByVal g As DataGridView, ByVal row As Integer, ByVal column As String, ByVal value As Object)
+        g.Rows(row).Cells(column).Value = value
+        Raise(g, "OnCellEndEdit", New DataGridViewCellEventArgs(g.Columns(column).Index, row))
+    End Sub
+
+    <Fact>
+    Public Sub ModelEditAddDeleteAndElasticities()
+        Seed()
+        Db.Exec("INSERT INTO demo.PRICE_TACTICS (SO_ID, CO_ID, REF_PROD, VOL_CHANGE) VALUES (100, 103, 1, 0.2)")
+        Using d As New Dialogs, f = OpenStation(d)
+            Assert.Equal(3, f.dgvModel.RowCount)
+            f.ToolStripButton1.PerformClick()
+            Assert.False(f.dgvModel.Columns("E_EC1").ReadOnly)
+            Assert.True(f.tbSave.Enabled)
+            ' Shell (row 1) gets elasticity 4 and a range 30 wide on Regular's rule.
+            Dim row = Enumerable.Range(0, 3).First(Function(r) f.dgvModel.Rows(r).Cells("KC_ID").Value = 101)
+            Edit(f.dgvModel, row, "E_EC1", 4)
+            Assert.Equal("Change", f.dgvModel.Rows(row).Tag)
+            Edit(f.dgvModelBenchmark, 0, "Rango2", 30)
+            f.tbSave.PerformClick()
+            Assert.Equal(4.0, CDbl(Db.Scalar("SELECT E_EC1 FROM demo.MODEL WHERE EDS_ID=100 AND KC_ID=101")))
+            Assert.Equal(30.0, CDbl(Db.Scalar("SELECT Range2 FROM demo.RULES WHERE EDS_ID=100 AND Product_ID=1")))
+            ' Add outlet 103 (Puma) as competitor: impact from PRICE_TACTICS.
+            Answer(d, "103")
+            Click(f.butAddModel)
+            Assert.Equal(0.2, CDbl(Db.Scalar("SELECT Impact_SO FROM demo.MODEL WHERE EDS_ID=100 AND KC_ID=103")))
+            Assert.Equal("PUMA", Db.Scalar("SELECT Brand FROM demo.MODEL WHERE EDS_ID=100 AND KC_ID=103"))
+            Assert.Equal(4, f.dgvModel.RowCount)
+            ' 102 is a rule's benchmark: it stays; 103 goes.
+            Db.Exec("UPDATE demo.RULES SET Benchmark='102' WHERE EDS_ID=100 AND Product_ID=3")
+            Answer(d, "102")
+            Click(f.Button7)
+            Assert.Equal(1L, CLng(Db.Scalar("SELECT COUNT(*) FROM demo.MODEL WHERE EDS_ID=100 AND KC_ID=102")))
+            Answer(d, "103")
+            Click(f.Button7)
+            Assert.Equal(0L, CLng(Db.Scalar("SELECT COUNT(*) FROM demo.MODEL WHERE EDS_ID=100 AND KC_ID=103")))
+            Assert.Contains("this eds is use as benchmark in the Rules, please remove it first", d.Shown)
+            ' Elasticities from Impact_SO: 101 and 102 weigh 1 each of 2, own E_EC1 -3.5.
+            Click(f.butCalcElasticity)
+            Assert.Equal(1.75, CDbl(Db.Scalar("SELECT E_EC1 FROM demo.MODEL WHERE EDS_ID=100 AND KC_ID=101")), 4)
+            Assert.Equal(-2 * Math.Round(4.5 / 6.5 * 1.75, 4), CDbl(Db.Scalar("SELECT E_EC2 FROM demo.MODEL WHERE EDS_ID=100 AND KC_ID=100")), 4)
+            Click(f.Button4)
+            Assert.Equal(3, f.dgvModel.RowCount)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DataShowEditAndSave()
+        Seed()
+        Using d As New Dialogs, f = OpenStation(d)
+            f.rbVolumen.Checked = True
+            Click(f.butDataGenerate)
+            ' Newest first: 2024-03-10, Regular volume 3500, cost 3350.
+            Assert.Equal(10, f.dgvData.RowCount)
+            Assert.Equal(3500, CInt(f.dgvData.Rows(0).Cells("Volumen").Value))
+            Assert.Equal(3350, CInt(f.dgvData.Rows(0).Cells("Costo").Value))
+            Click(f.butDataEdit)
+            Edit(f.dgvData, 0, "Volumen", 3555)
+            Edit(f.dgvData, 0, "Costo", 3333)
+            Click(f.butDataSave)
+            Assert.Equal(3555, CInt(Db.Scalar("SELECT Volume FROM demo.VOLUME WHERE EDS_ID=100 AND Product_ID=1 AND Date='2024-03-10'")))
+            Assert.Equal(3333, CInt(Db.Scalar("SELECT Total_Cost FROM demo.COST WHERE EDS_ID=100 AND Product_ID=1 AND Date='2024-03-10'")))
+            ' Prices: one column per station of the model.
+            f.rbPrices.Checked = True
+            Click(f.butDataGenerate)
+            Dim shell = f.dgvData.Columns.Cast(Of DataGridViewColumn).First(Function(c) c.HeaderText.Contains("Shell"))
+            Dim r = Enumerable.Range(0, f.dgvData.RowCount).First(Function(x) CDate(f.dgvData.Rows(x).Cells("Fecha").Value) = #3/10/2024#)
+            Assert.Equal(3720, CInt(f.dgvData.Rows(r).Cells(shell.Index).Value))
+            Click(f.butDataEdit)
+            Edit(f.dgvData, r, shell.Name, 3730)
+            Click(f.butDataSave)
+            Assert.Equal(3730, CInt(Db.Scalar("SELECT PRICE FROM demo.PRICE WHERE KC_ID=101 AND Product_ID=1 AND Date='2024-03-10'")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub VolumeGoals()
+        Seed()
+        Using d As New Dialogs, f = OpenStation(d)
+            Click(f.UpdateVolGoal)
+            ' Average daily volume of Regular and Super (paired) over 03-01 .. 03-10: 3320 + 2820.
+            Assert.Equal(3320.0 + 2820.0, CDbl(f.txtAvg_Volume.Text), 0)
+            Click(f.AdjVolGoal)
+            Assert.Empty(d.Shown)
+            Assert.NotEmpty(f.zcgVolumenObjetivo.GraphPane.CurveList)
+            f.txtAvg_Volume.Text = "3000"
+            Click(f.butUpdateModelVolOBJ)
+            Assert.Equal(3000.0, CDbl(Db.Scalar("SELECT VolumeGoal FROM demo.MODEL_VOLUME_OBJ WHERE EDS_ID=100 AND Product_ID=1")))
+            Click(f.butUpdateVolOBJ)
+            Assert.Equal(3000.0, CDbl(Db.Scalar("SELECT VolumeGoal FROM demo.VOLUME_OBJ WHERE EDS_ID=100 AND Product_ID=1 AND Date='2024-03-10'")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AlarmsOfASubmarket()
+        Seed()
+        Db.Exec("UPDATE demo.PRICE SET PRICE=PRICE+100 WHERE KC_ID=101 AND Date='2024-03-10' AND Product_ID=1")
+        Using d As New Dialogs, f = Open(d, "CENTRO")
+            f.cboProducts.SelectedIndex = 0
+            Click(f.butBrands)
+            Assert.True(f.CheckedListBox1.Visible)
+            f.CheckedListBox1.SetItemChecked(f.CheckedListBox1.Items.IndexOf("SHELL"), True)
+            Click(f.butAlarm)
+            Assert.Empty(d.Shown)
+            Assert.True(f.dgvPricesChanged.RowCount > 0)
+            f.dgvPricesChanged.SelectAll()
+            Click(f.butCopyClipboard)
+            Click(f.tbAlarm2)
+            Assert.Empty(d.Shown)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Reports()
+        Seed()
+        Db.Exec("INSERT INTO demo.BUDGET (EDS_ID, Product_ID, Date, MargenPPTO, VolumenPPTO) VALUES (100, 1, '2024-03-01', 1000, 90000)")
+        Using d As New Dialogs, f = OpenStation(d)
+            f.cboReportMonth.SelectedIndex = 2
+            f.cboReportYear.Text = "2024"
+            f.cboMonthlyMarginMonth.SelectedIndex = 2
+            f.cboMonthlyMarginYear.Text = "2024"
+            Click(f.Button1)
+            Assert.Empty(d.Shown)
+            Assert.True(f.dgvReport.RowCount > 0)
+            Click(f.butMontlyMargin)
+            Assert.Empty(d.Shown)
+            Assert.True(f.dgvMonthlyMargin.RowCount > 0)
+            Click(f.butZeroAxes)
+            Assert.Empty(d.Shown)
+            Assert.True(f.dgvVsSO.RowCount > 0)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TabsFollowTheTreeLevel()
+        Seed()
+        Using d As New Dialogs, f = Open(d, "DEMO")
+            Dim tabs = f.tsbMAIN.TabPages.Count
+            ' A right click on the market hides the station tabs (model, data, goals, opt. tables).
+            Raise(f.TreeView1, "OnNodeMouseClick", New TreeNodeMouseClickEventArgs(f.TreeView1.SelectedNode, MouseButtons.Right, 1, 0, 0))
+            Assert.Empty(d.Shown)
+            Assert.Equal(tabs - 4, f.tsbMAIN.TabPages.Count)
+            Assert.False(f.tsbMAIN.TabPages.Contains(f.Tab5))
+            ' A station brings them back.
+            f.TreeView1.SelectedNode = Find(f.TreeView1.Nodes, "Estacion Centro")
+            f.cboProducts.SelectedIndex = 0
+            Click(f.Refresh_Graph)
+            Assert.Empty(d.Shown)
+            Assert.Equal(tabs, f.tsbMAIN.TabPages.Count)
+            Assert.True(f.tsbMAIN.TabPages.Contains(f.Tab5))
         End Using
     End Sub
 End Class
