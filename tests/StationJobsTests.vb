@@ -332,4 +332,43 @@ Public Class StationJobsTests
             Assert.True(f.tsbMAIN.TabPages.Contains(f.Tab5))
         End Using
     End Sub
+    <Fact>
+    Public Sub BenchmarksGiveTheDriverPrice()
+        Seed()
+        Db.Exec("INSERT INTO demo.PRICE (KC_ID, Product_ID, Date, PRICE) VALUES (101, 4, '2024-03-10', 3400), (102, 4, '2024-03-10', 3380)")
+        Dim expected As New Dictionary(Of String, Integer) From {
+            {"Average", (3720 + 3690) \ 2}, {"LOWEST", 3690}, {"HIGHEST", 3720}, {"Grade1", 3850},
+            {"LWSTG1F", 3380}, {"COST", 3350}, {"101", 3870}}
+        For Each kv In expected
+            Dim driver As String = "", price As String = ""
+            Assert.True(PricingFunctions.subBenchmark(driver, price, 2, kv.Key, 1, 100, #3/10/2024#), kv.Key)
+            Assert.Equal(kv.Value, CInt(price))
+        Next
+        ' No competitor price that day: no driver.
+        Assert.False(PricingFunctions.subBenchmark("", "", 1, "HIGHEST", 1, 100, #3/11/2024#))
+    End Sub
+
+    <Fact>
+    Public Sub PriceSaveWarnsOnMovesAboveThreePercent()
+        Seed()
+        Dim ctl As New ctlMain
+        ' Shell's Regular was 3715 on 03-09.
+        Assert.Equal("", ctl.SavePrice("Shell", 1, #3/10/2024#, 101, "3800"))
+        Assert.Contains("mayor al 3%", ctl.SavePrice("Shell", 1, #3/10/2024#, 101, "3830"))
+        Assert.Contains("menor al 3%", ctl.SavePrice("Shell", 1, #3/10/2024#, 101, "3600"))
+        Assert.Equal(3600, CInt(Db.Scalar("SELECT PRICE FROM demo.PRICE WHERE KC_ID=101 AND Product_ID=1 AND Date='2024-03-10'")))
+    End Sub
+
+    <Fact>
+    Public Sub EmptiedVolumeIsDeleted()
+        Seed()
+        Dim ctl As New ctlMain
+        ctl.SetEDS_ID(100)
+        Using d As New Dialogs
+            ctl.SaveVolume(1, #3/10/2024#, "")
+            Assert.Empty(d.Shown)
+        End Using
+        Assert.Equal(0L, CLng(Db.Scalar("SELECT COUNT(*) FROM demo.VOLUME WHERE EDS_ID=100 AND Product_ID=1 AND Date='2024-03-10'")))
+        Assert.Equal(30L, CLng(Db.Scalar("SELECT COUNT(*) FROM demo.PRICE WHERE KC_ID=100")))
+    End Sub
 End Class
