@@ -29,7 +29,7 @@ Module Utilities
 
 #Region "LOGOS_N_IMAGES"
     Public Photos_Dir As String = ""
-    Public Logos_Dir As String = System.AppDomain.CurrentDomain.BaseDirectory & "\Images\"
+    Public Logos_Dir As String = IO.Path.Combine(System.AppDomain.CurrentDomain.BaseDirectory, "Images") & IO.Path.DirectorySeparatorChar
     ''' <summary>
     ''' The array has nine slots, indices 0 to 8, and Key_Num searches all of them.
     ''' </summary>
