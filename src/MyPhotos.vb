@@ -59,7 +59,7 @@ Public Class MyPhotos
         If Web_Exist(Photos_Dir & nSubjectNum & "A.JPG") Then
             PictureBox1.Image = GetImageFromURL(Photos_Dir & nSubjectNum & "A.JPG")
         Else
-            PictureBox1.Image = System.Drawing.Image.FromFile(Logos_Dir & "DORVANEXLogo.JPG")
+            PictureBox1.Image = System.Drawing.Image.FromFile(Logos_Dir & "DORVANEXLogo.jpg")
             MsgBox("No Picture available for outlet " & nSubjectNum)
         End If
     End Sub

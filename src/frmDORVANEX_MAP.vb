@@ -248,6 +248,10 @@ Public Class frmDORVANEX_MAP
         IS_MAP_LOADED = True
     End Sub
 
+    Private Sub frmDORVANEX_MAP_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        IS_MAP_LOADED = False
+    End Sub
+
     Private Sub tsZoom1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsZoom1.Click, tsZoom2.Click, tsZoom3.Click, tsZoom4.Click, tsZoom5.Click, tsZoom6.Click, tsZoom7.Click, tsZoom8.Click, tsZoom9.Click, tsZoom10.Click, tsZoom11.Click,
 tsZoom12.Click, tsZoom13.Click, tsZoom14.Click, tsZoom15.Click, tsZoom16.Click, tsZoom17.Click, tsZoom18.Click, tsZoom19.Click, tsZoom20.Click, tsZoom21.Click, tsZoomMenos.Click, tsZoomMas.Click
 

@@ -24,7 +24,7 @@ Partial Public Class frmOnePAGER
                     If mview2.Count > 0 Then
                         FillComboBox(comboBCGa, mview2.ToTable, False)
                         If comboBCGa.Tag <> "" Then
-                            comboBCGa.SelectedValue = IIf(IsDBNull(dr.Item(comboBCGa.Tag)), 0, dr.Item(comboBCGa.Tag))
+                            comboBCGa.SelectedValue = IIf(IsDBNull(dr.Item(comboBCGa.Tag)), 0, dr.Item(comboBCGa.Tag)).ToString
                         End If
                     End If
                     If NZ(dr.Item(comboBCGa.Tag)) <> NZ(dr2.Item(comboBCGa.Tag)) Then
