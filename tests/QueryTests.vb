@@ -275,7 +275,7 @@ Public Class QueryTests
 
     <Fact>
     Public Sub OutletMenuDataAndPhotoOpenTheirForms()
-        Using f = Open()
+        Using f = Open(), d As New Dialogs
             Query(f, "OUTL_ID, OUTL_NAME", "OUTL")
             RunAndTick(f)
             Hover(f, 1)
