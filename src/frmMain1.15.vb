@@ -424,7 +424,7 @@ Partial Public Class frmMain1
         "and MODEL.KC_ID<>MODEL.EDS_ID " & _
         "AND PRoduct_ID= RULES.PRODUCT_ID " & _
         "And date='" & AssembleDate(TodayDate) & "' ORDER BY PRICE DESC LIMIT 1), " & _
-        "if(Benchmark=""Average"",(Select PRICE from PRICE inner join MODEL on MODEL.KC_ID=PRICE.KC_ID " & _
+        "if(Benchmark=""Average"",(Select AVG(PRICE) from PRICE inner join MODEL on MODEL.KC_ID=PRICE.KC_ID " & _
         "where Active=1 " & _
         "and MODEL.EDS_ID= RULES.EDS_ID " & _
         "and MODEL.KC_ID<>MODEL.EDS_ID " & _
