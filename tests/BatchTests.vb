@@ -52,24 +52,101 @@ Public Class BatchTests
         Return c.Cast(Of TreeNode).SelectMany(Function(n) {n}.Concat(Nodes(n.Nodes)))
     End Function
 
+    ''' <summary>The main window after a batch optimisation of both own stations.</summary>
+    Private Function Optimised(ByVal d As Dialogs) As frmMain1
+        Dim f = Main(d)
+        Station(f, 100).Checked = True
+        Station(f, 200).Checked = True
+        f.tsbMAIN.SelectedTab = f.TabPage8
+        f.ButOPTGeneral.PerformClick()
+        Return f
+    End Function
+
+    Private Function Yesterday(ByVal sql As String) As Object
+        Return Db.Scalar(sql.Replace("@day", "CURDATE() - INTERVAL 1 DAY"))
+    End Function
+
     <Fact>
     Public Sub BatchOptimisationFillsBothGrids()
         Seed()
-        Using d As New Dialogs, f = Main(d)
-            Station(f, 100).Checked = True
-            Station(f, 200).Checked = True
-            f.tsbMAIN.SelectedTab = f.TabPage8
-            f.ButOPTGeneral.PerformClick()
-            Console.WriteLine("SHOWN: " & String.Join(" | ", d.Shown))
-            For Each r As DataGridViewRow In f.dgvOptSub.Rows
-                Console.WriteLine(String.Join(";", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(If(IsDBNull(c.Value), "", c.Value)))))
-            Next
+        Using d As New Dialogs, f = Optimised(d)
             Dim rows = f.dgvOptSub.Rows.Cast(Of DataGridViewRow).Where(Function(r) Convert.ToString(r.Cells("ProductID").Value) = "100/Estacion Centro").ToList
             Assert.Equal(3, rows.Count)
-            Assert.Contains(rows(0).Cells("Metodo").Value, {"OPT", "OUT", "TOP", "Match"})
+            Assert.Equal("OPT", rows(0).Cells("Metodo").Value)
             Assert.Equal(6, f.dgvOptSub.Rows.Cast(Of DataGridViewRow).Count(Function(r) Convert.ToString(r.Cells("Metodo").Value) <> ""))
             Assert.Equal({"FINISHED"}, d.Shown)
             Assert.Same(f.dgvOptSub.DataSource, f.GridGroupingControl2.DataSource)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub ApprovedBatchIsSaved()
+        Seed()
+        Using d As New Dialogs, f = Optimised(d)
+            f.Button6.PerformClick()
+            f.butSaveBatchOpt.PerformClick()
+            Assert.Equal(6L, Yesterday("SELECT COUNT(*) FROM demo.APPROVED WHERE APPROVED=1 AND Date=@day"))
+            Dim rec = f.dgvOptSub.Rows.Cast(Of DataGridViewRow).First(Function(r) Convert.ToString(r.Cells("ProductID").Value) = "200/Estacion Sur").Cells("PriceRecom").Value
+            Assert.Equal(CDbl(rec), CDbl(Yesterday("SELECT Approved_Price FROM demo.PRICE WHERE KC_ID=200 AND Product_ID=1 AND Date=@day")))
+            Assert.Equal(CDbl(rec), CDbl(Yesterday("SELECT Recommended_Price FROM demo.PRICE WHERE KC_ID=200 AND Product_ID=1 AND Date=@day")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DetailOptimisesTheRightClickedStation()
+        Seed()
+        Using d As New Dialogs, f = Optimised(d)
+            Dim row = f.dgvOptSub.Rows.Cast(Of DataGridViewRow).First(Function(r) Convert.ToString(r.Cells("ProductID").Value) = "200/Estacion Sur")
+            Dim e As New DataGridViewCellMouseEventArgs(0, row.Index, 5, 5, New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0))
+            f.GetType().GetMethod("dgvOptSub_CellMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f.dgvOptSub, e})
+            f.tsmiBatchDetalle.PerformClick()
+            f.cmsBatchOPT.Close()
+            Assert.Equal("Outlet Estacion Sur(200)", f.lblStationName.Text)
+        End Using
+    End Sub
+    Private Function SaveButton(ByVal c As Control) As Button
+        For Each x As Control In c.Controls
+
+            If TypeOf x Is Button AndAlso x.Text.Replace("&", "") = "Save" Then Return x
+            Dim b = SaveButton(x)
+            If b IsNot Nothing Then Return b
+        Next
+        Return Nothing
+    End Function
+
+    <Fact>
+    Public Sub ExportWritesTheDaysApprovedPrices()
+        Seed()
+        Dim dir = Path.Combine(Path.GetTempPath(), "export" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(dir)
+        Dim old = Environment.CurrentDirectory
+        Environment.CurrentDirectory = dir
+        Try
+            Using d As New Dialogs, f = Optimised(d)
+                f.Button6.PerformClick()
+                f.butSaveBatchOpt.PerformClick()
+                d.OnForm = Sub(frm) SaveButton(frm).PerformClick()
+                f.btn_Generate_Excel.PerformClick()
+                Assert.Contains("Wish to open Excel file?", d.Shown)
+            End Using
+        Finally
+            Environment.CurrentDirectory = old
+        End Try
+        Dim file = Directory.GetFiles(dir).Single()
+        Dim doc As New XmlDocument
+        doc.Load(file)
+        Dim ns As New XmlNamespaceManager(doc.NameTable)
+        ns.AddNamespace("s", "urn:schemas-microsoft-com:office:spreadsheet")
+        Dim sheets = doc.SelectNodes("//s:Worksheet", ns)
+        ' One sheet per table, before the new workbook's own empty sheet.
+        Assert.Equal(3, sheets.Count)
+        Assert.Equal(0, sheets(2).SelectNodes("s:Table/s:Row", ns).Count)
+        ' The header row and the six approved prices of both stations.
+        Dim rows = sheets(0).SelectNodes("s:Table/s:Row", ns)
+        Assert.Equal(7, rows.Count)
+        Assert.Equal("Approved_Price", rows(0).SelectNodes("s:Cell", ns)(10).InnerText)
+        Dim approved = CDbl(Yesterday("SELECT Approved_Price FROM demo.PRICE WHERE KC_ID=100 AND Product_ID=1 AND Date=@day"))
+        Assert.Equal(approved, Double.Parse(rows(1).SelectNodes("s:Cell", ns)(10).InnerText, Globalization.CultureInfo.InvariantCulture))
+        Assert.Equal(7, sheets(1).SelectNodes("s:Table/s:Row", ns).Count)
     End Sub
 End Class
