@@ -149,4 +149,179 @@ Public Class BatchTests
         Assert.Equal(approved, Double.Parse(rows(1).SelectNodes("s:Cell", ns)(10).InnerText, Globalization.CultureInfo.InvariantCulture))
         Assert.Equal(7, sheets(1).SelectNodes("s:Table/s:Row", ns).Count)
     End Sub
+    Private Function Opened(Of T As Form)() As T
+        Return Application.OpenForms.OfType(Of T).Last()
+    End Function
+
+    ''' <summary>Answers an InputBox with text.</summary>
+    Private Sub Type(ByVal d As Dialogs, ByVal text As String)
+        d.OnForm = Sub(frm) frm.Controls.OfType(Of TextBox).First().Text = text
+    End Sub
+
+    <Fact>
+    Public Sub EmailFormListsTheDaysApprovedPrices()
+        Seed()
+        Using d As New Dialogs, f = Optimised(d)
+            f.Button6.PerformClick()
+            f.butSaveBatchOpt.PerformClick()
+            Dim link As String = Nothing
+            d.OnForm = Sub(frm)
+                           Dim m = DirectCast(frm, frmEmailApproved)
+                           Assert.Equal(6, m.DataGridView1.Rows.Count)
+                           link = m.MailTo(200)
+                       End Sub
+            f.Button2.PerformClick()
+            Assert.Contains("frmEmailApproved", d.Shown)
+            Dim rec = CDbl(Yesterday("SELECT Approved_Price FROM demo.PRICE WHERE KC_ID=200 AND Product_ID=2 AND Date=@day"))
+            Assert.StartsWith("mailto:sur@example.com?subject=", link)
+            Assert.Contains(Uri.EscapeDataString("Super: " & rec.ToString("###,###,##0.##")), link)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SummarySumsUpThePeriod()
+        Seed()
+        Using d As New Dialogs, f = Main(d)
+            f.fromDTP.Value = Today.AddDays(-7)
+            f.ToDTP.Value = Today.AddDays(-1)
+            f.TreeView1.SelectedNode = Nodes(f.TreeView1.Nodes).First(Function(n) n.Level = 3 AndAlso n.Text = "SUR")
+            f.SummaryToolStripMenuItem.PerformClick()
+            Using s = Opened(Of frmSummary)()
+                Application.DoEvents()
+                Dim row = s.DataGridView1.Rows.Cast(Of DataGridViewRow).Single(Function(r) r.Cells("EDS_ID").Value = 200 AndAlso r.Cells("Product").Value = "Diesel")
+                Assert.Equal(7L, row.Cells("Days").Value)
+                Assert.Equal(CDbl(Db.Scalar("SELECT SUM(Volume) FROM demo.VOLUME WHERE EDS_ID=200 AND Product_ID=3 AND Date >= CURDATE() - INTERVAL 7 DAY")), CDbl(row.Cells("Volume").Value))
+                Assert.Equal(6, s.DataGridView1.Rows.Count)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ComplianceComparesRecommendedWithLaterPrices()
+        Seed()
+        ' Approved for day -5 at the price of day -6 (one day before): followed. Day -9 (four days
+        ' before) is 30 higher.
+        Db.Exec("INSERT INTO demo.APPROVED (DATE_APPROVED, Date, PRODUCT_ID, EDS_ID, METHOD, PRICE, PRICE_RECOM, APPROVED) " &
+                "SELECT NOW(), CURDATE() - INTERVAL 5 DAY, 1, 100, 'OPT', 3600, PRICE, 1 FROM demo.PRICE WHERE KC_ID=100 AND Product_ID=1 AND Date=CURDATE() - INTERVAL 6 DAY")
+        Db.Exec("UPDATE demo.PRICE SET PRICE = (SELECT PRICE_RECOM + 30 FROM demo.APPROVED) WHERE KC_ID=100 AND Product_ID=1 AND Date=CURDATE() - INTERVAL 9 DAY")
+        Using d As New Dialogs, f = Main(d)
+            f.TreeView1.SelectedNode = Station(f, 100)
+            f.ComplianceToolStripMenuItem.PerformClick()
+            Using c = Opened(Of frmPriceCompliance)()
+                Application.DoEvents()
+                Assert.Equal(1, c.DataGridView1.Rows.Count)
+                Assert.Equal(1L, c.DataGridView1.Rows(0).Cells("COMPLIANCE").Value)
+                Assert.Equal(-30.0, CDbl(c.DataGridView1.Rows(0).Cells("Δ 4 DAYS LATER").Value))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ComplianceOfALevelKeepsOneApprovalADay()
+        Seed()
+        For i As Integer = 1 To 2
+            Db.Exec("INSERT INTO demo.APPROVED (DATE_APPROVED, Date, PRODUCT_ID, EDS_ID, METHOD, PRICE, PRICE_RECOM, VOLUME, VOLUME_RECOM, MARGE, MARGE_RECOM, APPROVED) " &
+                    "VALUES (NOW(), CURDATE() - INTERVAL 5 DAY, 1, 200, 'OPT', 3600, 3650, 1000, 1000 - @p0 * 10, 500, 500 + @p0, 1)", i)
+        Next
+        Using d As New Dialogs, f = Main(d)
+            f.TreeView1.SelectedNode = Nodes(f.TreeView1.Nodes).First(Function(n) n.Level = 3 AndAlso n.Text = "SUR")
+            f.PriceComplianceToolStripMenuItem.PerformClick()
+            Using c = Opened(Of frmPriceCompliance)()
+                Application.DoEvents()
+                Assert.Equal(2, c.DataGridView1.Rows.Count)
+                c.RadioButton2.Checked = True
+                c.Button1.PerformClick()
+                Assert.Equal(1L, Db.Scalar("SELECT COUNT(*) FROM demo.APPROVED"))
+                Assert.Equal(1, c.DataGridView1.Rows.Count)
+                Assert.Equal(-20.0, CDbl(c.DataGridView1.Rows(0).Cells("Δ VOLUME").Value))
+                Assert.Equal(2.0, CDbl(c.DataGridView1.Rows(0).Cells("Δ MARGIN").Value))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ChangeFolderMovesTheStation()
+        Seed()
+        Using d As New Dialogs, f = Main(d)
+            f.TreeView1.SelectedNode = Station(f, 200)
+            Type(d, "OESTE")
+            f.ChangeFolderToolStripMenuItem.PerformClick()
+            Assert.Equal("Done", d.Shown.Last)
+        End Using
+        Assert.Equal("OESTE", Db.Scalar("SELECT Submarket FROM demo.MODEL WHERE EDS_ID=200 AND KC_ID=200"))
+        Assert.Equal("OESTE", Db.Scalar("SELECT Submarket FROM demo.MODEL WHERE EDS_ID=200 AND KC_ID=201"))
+    End Sub
+
+    <Fact>
+    Public Sub AutomaticRulesShiftTheCheckedStationsRanges()
+        Seed()
+        Using d As New Dialogs, f = Main(d)
+            f.AutomaticRulesToolStripMenuItem.PerformClick()
+            Using r = Opened(Of frmAutomaticsRules)()
+                Application.DoEvents()
+                Nodes(r.TreeView1.Nodes).First(Function(n) n.Level = 4 AndAlso CStr(n.Tag) = "200").Checked = True
+                r.cboProducts.SelectedValue = "1"
+                r.Button2.PerformClick()
+                Assert.Equal("Average", r.cboBenchmark.Text)
+                r.RadioButton2.Checked = True
+                r.cboOper1.Text = "-"
+                r.txtRule1.Text = "5"
+                r.cboOper2.Text = "+"
+                r.txtRule2.Text = "5"
+                r.Button1.PerformClick()
+                Assert.Equal({"Done"}, d.Shown)
+            End Using
+        End Using
+        Assert.Equal(-55, CInt(Db.Scalar("SELECT Range1 FROM demo.RULES WHERE EDS_ID=200 AND Product_ID=1")))
+        Assert.Equal(55, CInt(Db.Scalar("SELECT Range2 FROM demo.RULES WHERE EDS_ID=200 AND Product_ID=1")))
+        Assert.Equal(-50, CInt(Db.Scalar("SELECT Range1 FROM demo.RULES WHERE EDS_ID=100 AND Product_ID=1")))
+    End Sub
+
+    <Fact>
+    Public Sub FillPriceGapsCarriesThePriceForward()
+        Seed()
+        Db.Exec("DELETE FROM demo.PRICE WHERE KC_ID=101 AND Product_ID=2 AND Date BETWEEN CURDATE() - INTERVAL 11 DAY AND CURDATE() - INTERVAL 10 DAY")
+        Using d As New Dialogs, f = Main(d)
+            f.fromDTP.Value = Today.AddDays(-20)
+            f.ToDTP.Value = Today.AddDays(-1)
+            f.FillPriceGapsToolStripMenuItem.PerformClick()
+            Assert.Equal({"done"}, d.Shown)
+        End Using
+        Dim before = Db.Scalar("SELECT PRICE FROM demo.PRICE WHERE KC_ID=101 AND Product_ID=2 AND Date=CURDATE() - INTERVAL 12 DAY")
+        Assert.Equal(before, Db.Scalar("SELECT PRICE FROM demo.PRICE WHERE KC_ID=101 AND Product_ID=2 AND Date=CURDATE() - INTERVAL 11 DAY"))
+        Assert.Equal(before, Db.Scalar("SELECT PRICE FROM demo.PRICE WHERE KC_ID=101 AND Product_ID=2 AND Date=CURDATE() - INTERVAL 10 DAY"))
+    End Sub
+
+    <Fact>
+    Public Sub DayRollingAverageIsTheLastSevenDays()
+        Seed()
+        Db.Exec("UPDATE demo.VOLUME SET Rolling_Avg_Volume = NULL")
+        Using d As New Dialogs, f = Main(d)
+            f.fromDTP.Value = Today.AddDays(-1)
+            f.ToDTP.Value = Today.AddDays(-1)
+            Type(d, "100")
+            f.DayRollinAVGToolStripMenuItem.PerformClick()
+            Assert.Equal("END!!", d.Shown.Last)
+        End Using
+        Assert.Equal(CDbl(Db.Scalar("SELECT AVG(Volume) FROM demo.VOLUME WHERE EDS_ID=100 AND Product_ID=2 AND Date >= CURDATE() - INTERVAL 7 DAY")),
+                     CDbl(Db.Scalar("SELECT Rolling_Avg_Volume FROM demo.VOLUME WHERE EDS_ID=100 AND Product_ID=2 AND Date = CURDATE() - INTERVAL 1 DAY")), 0)
+    End Sub
+
+    <Fact>
+    Public Sub WinterSmoothsAnOutlierAndRunsToItsEnd()
+        Seed()
+        Db.Exec("UPDATE demo.VOLUME SET Volume = 100000 WHERE EDS_ID=100 AND Product_ID=1 AND Date = CURDATE() - INTERVAL 8 DAY")
+        ' The code opens BaseDirectory & "winter.dorvanex"; the program's BaseDirectory ends with a
+        ' separator, the test host's does not, so the placeholder is put where the code looks.
+        Dim book = AppDomain.CurrentDomain.BaseDirectory & "winter.dorvanex"
+        If Not File.Exists(book) Then File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "winter.dorvanex"), book)
+        Using d As New Dialogs, f = Main(d)
+            f.fromDTP.Value = Today.AddDays(-1)
+            f.ToDTP.Value = Today.AddDays(-1)
+            f.WinterToolStripMenuItem.PerformClick()
+            Assert.Equal({"done"}, d.Shown)
+        End Using
+        Dim avg1 = Db.Scalar("SELECT AVG1 FROM demo.VOLUME WHERE EDS_ID=100 AND Product_ID=1 AND Date = CURDATE() - INTERVAL 8 DAY")
+        Assert.InRange(CDbl(avg1), 3000.0, 5000.0)
+    End Sub
 End Class
