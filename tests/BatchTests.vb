@@ -324,4 +324,22 @@ Public Class BatchTests
         Dim avg1 = Db.Scalar("SELECT AVG1 FROM demo.VOLUME WHERE EDS_ID=100 AND Product_ID=1 AND Date = CURDATE() - INTERVAL 8 DAY")
         Assert.InRange(CDbl(avg1), 3000.0, 5000.0)
     End Sub
+    <Fact>
+    Public Sub ElasticityOfAStationScalesItsScoreInItsArea()
+        Seed()
+        Db.Clear("VVSR", "AREAS", "MODEL_TEST")
+        Db.Exec("INSERT INTO demo.MODEL_TEST (EDS_ID, KC_ID, E_EC1) VALUES (100, 100, 0)")
+        Db.Exec("INSERT INTO demo.AREAS (OUTL_ID, BOUNDS) VALUES (100, ST_GeomFromText('POLYGON((8 -80, 10 -80, 10 -79, 8 -79, 8 -80))'))")
+        ' Three outlets in the area; 100 has the middle score, 102 the highest.
+        Db.Exec("INSERT INTO demo.VVSR (OUTL_ID, BR_NAME, Ref_PROD, CALC_VOL, LATY_NUM, LONX_NUM, DMD_SCR, TRAFFIC_SCR, FAC_SCR, BA_SCR, MERCH_SCR) VALUES " &
+                "(100, 'TERPEL', 1, 1000, 8.98, -79.52, 2, 2, 2, 2, 2), (101, 'SHELL', 1, 900, 8.99, -79.51, 1, 1, 1, 1, 1), (102, 'TEXACO', 1, 800, 8.97, -79.53, 3, 3, 3, 3, 3)")
+        Using d As New Dialogs, f = Main(d)
+            f.CalcElastToolStripMenuItem.PerformClick()
+            Assert.Equal({"Finished Populating ELAST..."}, d.Shown)
+        End Using
+        Dim e = CDbl(Db.Scalar("SELECT E_EC1 FROM demo.MODEL_TEST WHERE EDS_ID=100"))
+        Assert.InRange(e, -9.2, -3.3)
+        Assert.NotEqual(-3.3, e)
+        Assert.NotEqual(-9.2, e)
+    End Sub
 End Class
