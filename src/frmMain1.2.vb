@@ -89,6 +89,11 @@ Partial Public Class frmMain1
 
         ' All five info grids are bound to dtsInfo, so row i is the same product in every grid.
         ' The per-row loop in Populate_from_Tree_Selection depends on this alignment.
+        ' Under Mono a grid bound before its window exists makes its columns anew when its tab
+        ' first shows, losing the column settings below; the windows are made first.
+        For Each grid As DataGridView In {dgvMyInfoProducts, dgvMyInfoPrice, dgvMyInfoVolume, dgvMyInfoMarge, dgvMyInfoRevenue}
+            Dim handle As IntPtr = grid.Handle
+        Next
         dgvMyInfoProducts.DataSource = dtsInfo 'este datagrid es el que define cuantas filas hay en informacion
 
         dgvMyInfoPrice.DataSource = dtsInfo
