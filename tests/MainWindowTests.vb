@@ -191,4 +191,13 @@ Public Class MainWindowTests
             Assert.True(f.IsDisposed)
         End Using
     End Sub
+    <Fact>
+    Public Sub InfoGridsKeepTheirColumnsWhenTheirTabShows()
+        Using f = OpenMain()
+            f.tsbMAIN.SelectedTab = f.Tab1
+            Application.DoEvents()
+            Assert.False(f.dgvMyInfoVolume.Columns("ProductID").Visible)
+            Assert.IsType(Of NumericUpDownColumn)(f.dgvMyInfoPrice.Columns("PriceRecom"))
+        End Using
+    End Sub
 End Class
