@@ -9,22 +9,21 @@ Namespace GalneNia
 Partial Public Class frmImportPricesPanama
     Inherits Syncfusion.Windows.Forms.MetroForm
 
-    Public Sub NewUploadVolume()
+    Public Sub NewUploadVolume(ByVal file As String, ByVal sheet As String)
 
-        Dim PathFile As String = txtFile4.Text
+        Dim PathFile As String = file
         Dim St As String
         Dim dtExcel As New DataSet
         St = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & PathFile & ";Extended Properties=Excel 12.0;"
-
+        Try
         Dim SqlConnectionObj As New OleDbConnection(St)
         Dim MyCommand As New OleDbDataAdapter
         Dim SqlCommandObj As New OleDbCommand
         SqlCommandObj.Connection = SqlConnectionObj
         ' Removing ']' keeps the sheet name from closing the bracketed name early. Excel sheets
         ' are addressed as Name$.
-        SqlCommandObj.CommandText = "SELECT * FROM [" + txtSheet4.Text.Replace("]", "") + "$]"
+        SqlCommandObj.CommandText = "SELECT * FROM [" + sheet.Replace("]", "") + "$]"
         MyCommand.SelectCommand = SqlCommandObj
-        Try
 
 
             MyCommand.Fill(dtExcel, "VOLUME_INTER")

@@ -22,6 +22,7 @@ Partial Public Class frmImportPricesPanama
         'Get the data from the sheet selected in 2. Selecting the Sheet
 
         Dim strConnection = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" + path + ";Extended Properties=Excel 12.0;"
+        Try
         Dim oleExcelConn As New OleDbConnection(strConnection)
         Dim da As New OleDbDataAdapter
         Dim cmd As New OleDbCommand
@@ -31,7 +32,6 @@ Partial Public Class frmImportPricesPanama
         cmd.CommandText = "SELECT * FROM [" & sheet & "$A3:ZZ]"
         da.SelectCommand = cmd
 
-        Try
             Dim dsPrice As New DataSet
             da.Fill(dsPrice, "PRICE_INTER")
             'Check for format in dates

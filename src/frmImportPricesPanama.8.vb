@@ -17,6 +17,7 @@ Partial Public Class frmImportPricesPanama
         Dim conStr As String
         Dim yourDataSet As New DataSet
         conStr = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & file_ & ";Extended Properties=Excel 12.0;"
+        Try
         Dim objConn As OleDb.OleDbConnection = New OleDb.OleDbConnection(conStr)
 
         Dim objDA As OleDb.OleDbDataAdapter = New OleDb.OleDbDataAdapter
@@ -27,7 +28,6 @@ Partial Public Class frmImportPricesPanama
         ' column names used below, such as "Fecha" and "DORVANEX ID".
         objCmdSelect.CommandText = "SELECT * FROM [" & sheet & "$A3:ZZ]"
         objDA.SelectCommand = objCmdSelect
-        Try
             objDA.Fill(yourDataSet, "PRICE_INTER")
 
             ' The first row that fails a check aborts the whole import before anything is staged.
@@ -275,7 +275,7 @@ Partial Public Class frmImportPricesPanama
         My.Settings.SettingImportStep = 4
         My.Settings.Save()
 
-        NewUploadVolume()
+        NewUploadVolume(txtFile4.Text, txtSheet4.Text)
 
     End Sub
 
@@ -364,7 +364,7 @@ Partial Public Class frmImportPricesPanama
         End If
     End Sub
 
-    Private Sub Button4_Click(sender As Object, e As EventArgs)
+    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
         OpenFileDialog1.InitialDirectory = "My Documents:\"
         OpenFileDialog1.Filter = "Excel files (*.xls)|*.xls|All files (*.*)|*.*"
         OpenFileDialog1.FilterIndex = 2
@@ -374,6 +374,34 @@ Partial Public Class frmImportPricesPanama
             txtFile4.Text = OpenFileDialog1.FileName
             folder = Path.GetDirectoryName(OpenFileDialog1.FileName)
         End If
+    End Sub
+
+    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
+        OpenFileDialog1.InitialDirectory = "My Documents:\"
+        OpenFileDialog1.Filter = "Excel files (*.xls)|*.xls|All files (*.*)|*.*"
+        OpenFileDialog1.FilterIndex = 2
+        OpenFileDialog1.RestoreDirectory = True
+
+        If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
+            txtFile2.Text = OpenFileDialog1.FileName
+            folder = Path.GetDirectoryName(OpenFileDialog1.FileName)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Step 3, optional between steps 2 and 4: volumes and costs of the dealers' stations, from
+    ''' their own file and sheet.
+    ''' </summary>
+    Private Sub butStep3_Click(sender As Object, e As EventArgs) Handles butStep3.Click
+        If My.Settings.SettingImportStep <> 2 And My.Settings.SettingImportStep <> 3 Then
+            MsgBox("You missed step 2")
+            Exit Sub
+        End If
+
+        My.Settings.SettingImportStep = 3
+        My.Settings.Save()
+
+        NewUploadVolume(txtFile3.Text, txtSheet3.Text)
     End Sub
 
     Private Sub frmImportPricesPanama_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -401,12 +429,12 @@ Partial Public Class frmImportPricesPanama
         If My.Settings.SettingImportStep < 6 Then MsgBox("Last time stay in step " & My.Settings.SettingImportStep)
     End Sub
 
-    Private Sub Button3_Click(sender As Object, e As EventArgs)
+    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
         Dim frm As New frmPricesCeiling
         frm.ShowDialog()
     End Sub
 
-    Private Sub CheckBox1_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox1_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox1.CheckedChanged
         If CheckBox1.Checked Then
             txtPrecios.Text = "DB PRICING COMPLETA PANAMA"
         Else
