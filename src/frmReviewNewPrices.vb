@@ -228,12 +228,12 @@ Public Class frmReviewNewPrices
         ' rows start unticked, so Import leaves them ignored unless they are ticked.
         Dim t As DataTable = BD.ConsultView( _
             "SELECT SURVEY.SURVEY_ID, USERS.NAME as SURVEYOR, " _
-            & " EDS.EDS_ID, " _
+            & " EDS.OUTL_ID, " _
             & " EDS.BRAND, EDS.EDS_NAME, SURVEY.SURVEY_DATE,PROD1 as '" & SqlText(p.Rows(0).Item("Name")) & "',PROD2 as '" & SqlText(p.Rows(1).Item("Name")) & "',PROD3 as '" & SqlText(p.Rows(2).Item("Name")) & "',PROD4 as '" & SqlText(p.Rows(3).Item("Name")) & "',PROD5 as '" & SqlText(p.Rows(4).Item("Name")) & "',PROD6 as '" & SqlText(p.Rows(5).Item("Name")) & "',PROD7 as '" & SqlText(p.Rows(6).Item("Name")) & "',PROD8  as '" & SqlText(p.Rows(7).Item("Name")) & "'" _
             & " FROM PRICING_DATA_ENTRY.SURVEY INNER JOIN PRICING_DATA_ENTRY.EDS ON EDS.OUTL_ID= SURVEY.EDS_ID " _
             & " INNER JOIN PRICING_DATA_ENTRY.USERS ON USERS.USER_ID= SURVEY.USER_ID  " _
             & " INNER JOIN PRICING_DATA_ENTRY.MARKETS ON MARKETS.Market_ID= USERS.Market_ID " _
-            & " WHERE MARKETS.Name LIKE '" & SqlText(BD.getBDname) & "' AND SURVEY.Procesed=3 AND (PROD1>0 or PROD2>0 or PROD3>0 or PROD4>0  or PROD5>0 or PROD6>0 or PROD7>0 or PROD8>0) order by USERS.NAME,  SURVEY.SURVEY_DATE,EDS.EDS_ID ")
+            & " WHERE MARKETS.Name LIKE '" & SqlText(BD.getBDname) & "' AND SURVEY.Procesed=3 AND (PROD1>0 or PROD2>0 or PROD3>0 or PROD4>0  or PROD5>0 or PROD6>0 or PROD7>0 or PROD8>0) order by USERS.NAME,  SURVEY.SURVEY_DATE,EDS.OUTL_ID ")
 
         Me.DataGridView1.DataSource = t
     End Sub

@@ -18,19 +18,35 @@ Public Class Dialogs
         tmr.Start()
     End Sub
 
+    Private ReadOnly busy As New HashSet(Of Form)
+
     Private Sub tmr_Tick(sender As Object, e As EventArgs) Handles tmr.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If Not f.Modal OrElse Not f.Visible Then Continue For
-            Dim text = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+            If Not f.Modal OrElse Not f.Visible OrElse busy.Contains(f) Then Continue For
+            ' Answered from the form's own message loop: the timer does not tick again before a
+            ' tick returns, so a dialog opened while answering (a form's closing question, a
+            ' message after a click in OnForm) would wait for ever.
+            busy.Add(f)
+            f.BeginInvoke(New Action(Sub() Reply(f)))
+        Next
+    End Sub
+
+    Private Sub Reply(ByVal f As Form)
+        Dim text = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Try
             If text IsNot Nothing Then
                 Shown.Add(CStr(text.GetValue(f)))
-                f.DialogResult = Answer
             Else
                 Shown.Add(f.GetType().Name)
                 If OnForm IsNot Nothing Then OnForm(f)
-                If f.Visible Then f.DialogResult = Answer
             End If
-        Next
+        Catch ex As Exception
+            ' recorded, so that a failing OnForm shows in Shown instead of being lost
+            Shown.Add(ex.GetType().Name & ": " & ex.Message)
+        Finally
+            If f.Visible Then f.DialogResult = Answer
+            busy.Remove(f)
+        End Try
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
