@@ -221,7 +221,7 @@ Public Class ImportTests
             My.Settings.SettingImportStep = 5
             w.butStep6.PerformClick()
             Assert.Equal(6, My.Settings.SettingImportStep)
-            Assert.EndsWith("winter.dorvanex' could not be found.", d.Shown.Last)
+            Assert.Equal("OleDb is not implemented.", d.Shown.Last)
             w.Close()
         End Using
         GC.Collect()
