@@ -8,19 +8,13 @@ Public Enum enumTipoPosto
 End Enum
 
 ''' <summary>
-''' An item of the outlet picker: its text and the index of its brand image (-1 = none).
+''' An item of the outlet picker: a ComboBoxIconItem, its text and the index of its brand image.
 ''' </summary>
 Public Class ListBoxIconItem
-    Public Property Text As String
-    Public Property ImageIndex As Integer = -1
+    Inherits ComboBoxIconItem
 
     Public Sub New(ByVal text As String, ByVal imageIndex As Integer)
-        Me.Text = text
-        Me.ImageIndex = imageIndex
+        MyBase.New(text, imageIndex)
     End Sub
-
-    Public Overrides Function ToString() As String
-        Return Text
-    End Function
 End Class
 End Namespace

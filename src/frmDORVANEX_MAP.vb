@@ -52,7 +52,7 @@ Public Class frmDORVANEX_MAP
             For Each foundFile As String In My.Computer.FileSystem.GetFiles(Logos_Dir, FileIO.SearchOption.SearchTopLevelOnly)
                 If UCase(foundFile) Like "*.PNG" Or UCase(foundFile) Like "*.BMP" Or UCase(foundFile) Like "*.JPG" Then
                     Dim dv4 As DataView = BR_NAME_tab.DefaultView.Table.DefaultView
-                    Dim Photo_name As String = foundFile.Substring(foundFile.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1).ToString
+                    Dim Photo_name As String = IO.Path.GetFileName(foundFile)
                     ' Only .PNG, .BMP and .JPG files get here, so the last four characters are
                     ' always the extension. For example "SHELL.PNG" becomes "SHELL".
                     Photo_name = Photo_name.Substring(0, Photo_name.Length - 4)
@@ -75,14 +75,14 @@ Public Class frmDORVANEX_MAP
             For Each foundFile As String In My.Computer.FileSystem.GetFiles(Logos_Dir, FileIO.SearchOption.SearchTopLevelOnly)
                 Dim dv4 As DataView = BR_NAME_tab.DefaultView.Table.DefaultView
                 If UCase(foundFile) Like "*.PNG" Or UCase(foundFile) Like "*.BMP" Or UCase(foundFile) Like "*.JPG" Then
-                    Dim Photo_name As String = foundFile.Substring(foundFile.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1).ToString
+                    Dim Photo_name As String = IO.Path.GetFileName(foundFile)
                     Photo_name = Photo_name.Substring(0, Photo_name.Length - 4)
                     dv4.RowFilter = "[BR_NAME] = '" & Photo_name.Replace("'", "''") & "'"
                     If dv4.Count > 0 Or Photo_name.ToUpper = "DORVANEX1" Or Photo_name.ToUpper = "Planner" Or Photo_name.ToUpper = DefaultLogo.Replace(".PNG", "").ToUpper Or Photo_name.ToUpper = "CVS" Or Photo_name.ToUpper = "SIN MARCA" Or Photo_name.ToUpper = "BLANCA" Or Photo_name.ToUpper = "WORLD" Or Photo_name.ToUpper = "INDEPENDIENTE" Or Photo_name.ToUpper = "BCGLOGO" Or Photo_name.ToUpper = "DORVANEX3" Or Photo_name.ToUpper = "PUMPICON" Or Photo_name.ToUpper = "CLOSED" Or Photo_name.ToUpper = "WHITE FLAG" Or Photo_name.ToUpper = "NOT INCLUDED" Or Photo_name.ToUpper = "UNDER CONSTRUCTION" Or Photo_name.ToUpper = "UNRAN_TATIC" Or Photo_name.ToUpper = "FOLDER" Or Photo_name.ToUpper = "FOLDER_OPEN" Or Photo_name.ToUpper = "SUBFOLDER" Or Photo_name.ToUpper = "SUBFOLDER_OPEN" Or Photo_name.ToUpper = "TAC_EDIT" Or Photo_name.ToUpper = "PUMPICON" Or Photo_name.ToUpper = "SUPER" Then
                         ' The image key is the file name with its extension, and PhotoListName
                         ' holds the same name in upper case.
-                        photoList.Images.Add(foundFile.Substring(foundFile.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1).ToString, Image.FromFile(foundFile))
-                        PhotoListName(i) = foundFile.Substring(foundFile.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1).ToString.ToUpper
+                        photoList.Images.Add(IO.Path.GetFileName(foundFile), Image.FromFile(foundFile))
+                        PhotoListName(i) = IO.Path.GetFileName(foundFile).ToUpper
                         i = i + 1
                     End If
                 End If

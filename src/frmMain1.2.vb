@@ -390,7 +390,7 @@ Partial Public Class frmMain1
 
     Public Sub Populate_from_Tree_Selection(ByVal EDS_ID As Integer, ByVal name As String)
 
-        Dim B As Object
+        Dim B As Integer
         If cboProducts.SelectedValue Is Nothing Then
             If (cboProducts.Items.Count > 0) Then
                 cboProducts.SelectedIndex = 0
