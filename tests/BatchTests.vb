@@ -114,6 +114,15 @@ Public Class BatchTests
         Return Nothing
     End Function
 
+    Private Function FileNameBox(ByVal c As Control) As Control
+        For Each x As Control In c.Controls
+            If x.Text.StartsWith("Recomended_Prices") Then Return x
+            Dim b = FileNameBox(x)
+            If b IsNot Nothing Then Return b
+        Next
+        Return Nothing
+    End Function
+
     <Fact>
     Public Sub ExportWritesTheDaysApprovedPrices()
         Seed()
@@ -125,7 +134,12 @@ Public Class BatchTests
             Using d As New Dialogs, f = Optimised(d)
                 f.Button6.PerformClick()
                 f.butSaveBatchOpt.PerformClick()
-                d.OnForm = Sub(frm) SaveButton(frm).PerformClick()
+                ' Mono's dialog opens in the folder it used last: the file name is given in full.
+                d.OnForm = Sub(frm)
+                               Dim name = FileNameBox(frm)
+                               name.Text = Path.Combine(dir, name.Text)
+                               SaveButton(frm).PerformClick()
+                           End Sub
                 f.btn_Generate_Excel.PerformClick()
                 Assert.Contains("Wish to open Excel file?", d.Shown)
             End Using
