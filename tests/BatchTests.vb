@@ -325,10 +325,7 @@ Public Class BatchTests
     Public Sub WinterSmoothsAnOutlierAndRunsToItsEnd()
         Seed()
         Db.Exec("UPDATE demo.VOLUME SET Volume = 100000 WHERE EDS_ID=100 AND Product_ID=1 AND Date = CURDATE() - INTERVAL 8 DAY")
-        ' The code opens BaseDirectory & "winter.dorvanex"; the program's BaseDirectory ends with a
-        ' separator, the test host's does not, so the placeholder is put where the code looks.
-        Dim book = AppDomain.CurrentDomain.BaseDirectory & "winter.dorvanex"
-        If Not File.Exists(book) Then File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "winter.dorvanex"), book)
+        Db.PlaceWinterBook()
         Using d As New Dialogs, f = Main(d)
             f.fromDTP.Value = Today.AddDays(-1)
             f.ToDTP.Value = Today.AddDays(-1)

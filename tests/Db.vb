@@ -41,4 +41,13 @@ Module Db
             Exec("DELETE FROM demo." & t)
         Next
     End Sub
+
+    ''' <summary>
+    ''' The code opens BaseDirectory &amp; "winter.dorvanex"; the program's BaseDirectory ends with a
+    ''' separator, the test host's does not, so the placeholder is put where the code looks.
+    ''' </summary>
+    Public Sub PlaceWinterBook()
+        Dim book = AppDomain.CurrentDomain.BaseDirectory & "winter.dorvanex"
+        If Not IO.File.Exists(book) Then IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "winter.dorvanex"), book)
+    End Sub
 End Module

@@ -219,6 +219,7 @@ Public Class ImportTests
             Assert.Equal({"Import Failed, OleDb is not implemented."}, d.Shown.Skip(1).Distinct())
             Assert.Equal(4, d.Shown.Count)
             My.Settings.SettingImportStep = 5
+            Db.PlaceWinterBook()
             w.butStep6.PerformClick()
             Assert.Equal(6, My.Settings.SettingImportStep)
             Assert.Equal("OleDb is not implemented.", d.Shown.Last)
