@@ -173,6 +173,8 @@ Partial Public Class Frm_NewQuery
 
         ' Find returns -1 when nothing more is found, which ends the recursion.
         If position >= StartPosition Then
+            ' Under Mono Find leaves the selection empty: the match is selected before it is styled.
+            Rich_txtbox.Select(position, SearchText.Length)
 
             ' Callers reset _Occurences before each search, so it counts matches of one term only.
             _Occurences += 1

@@ -311,20 +311,27 @@ Partial Public Class frmImportPricesPanama
         frm.ShowDialog()
 
 
-        ' Local OUTL is replaced entirely by the central list. Single quotes are doubled to keep
-        ' the Access string literals intact.
-        BD2.ConsultDelete("OUTL where 1=1")
+        ' The local copy is an Access file (OleDb): when it can't be written, that ends in its
+        ' own message and OUTL keeps the codes saved above.
+        Try
+            ' Local OUTL is replaced entirely by the central list. Single quotes are doubled to keep
+            ' the Access string literals intact.
+            BD2.ConsultDelete("OUTL where 1=1")
 
-        Dim dt As DataTable = BD.ConsultView("SELECT outl_id, PRICE_ID, outl_name, p1_Br_name,CLNT_OUTL_ID  from OUTL order by outl_Id ")
-        If dt.Rows.Count = 0 Then 'reconnection is required
-            dt = BD.ConsultView("SELECT outl_id, PRICE_ID, outl_name, p1_Br_name,CLNT_OUTL_ID  from OUTL order by outl_Id ")
-        End If
+            Dim dt As DataTable = BD.ConsultView("SELECT outl_id, PRICE_ID, outl_name, p1_Br_name,CLNT_OUTL_ID  from OUTL order by outl_Id ")
+            If dt.Rows.Count = 0 Then 'reconnection is required
+                dt = BD.ConsultView("SELECT outl_id, PRICE_ID, outl_name, p1_Br_name,CLNT_OUTL_ID  from OUTL order by outl_Id ")
+            End If
 
-        For i As Integer = 0 To dt.Rows.Count - 1
+            For i As Integer = 0 To dt.Rows.Count - 1
 
-            BD2.ConsultInsert(dt.Rows(i)("outl_id") & ",'" & dt.Rows(i)("PRICE_ID").ToString().Replace("'", "''") & "','" & dt.Rows(i)("outl_name").ToString().Replace("'", "''") & "','" & dt.Rows(i)("p1_Br_name").ToString().Replace("'", "''") & "','" & dt.Rows(i)("CLNT_OUTL_ID").ToString().Replace("'", "''") & "'", "OUTL( outl_id, PRICE_ID, outl_name, p1_Br_name,CLNT_OUTL_ID )")
+                BD2.ConsultInsert(dt.Rows(i)("outl_id") & ",'" & dt.Rows(i)("PRICE_ID").ToString().Replace("'", "''") & "','" & dt.Rows(i)("outl_name").ToString().Replace("'", "''") & "','" & dt.Rows(i)("p1_Br_name").ToString().Replace("'", "''") & "','" & dt.Rows(i)("CLNT_OUTL_ID").ToString().Replace("'", "''") & "'", "OUTL( outl_id, PRICE_ID, outl_name, p1_Br_name,CLNT_OUTL_ID )")
 
-        Next
+            Next
+        Catch ex As Exception
+            MessageBox.Show("Import Failed, " & ex.Message)
+            Exit Sub
+        End Try
 
         MsgBox("Finished")
     End Sub

@@ -44,8 +44,9 @@ Public Class frmReviewNewPrices
             Me.DataGridView1.Columns("Select").DisplayIndex = 0
             Me.DataGridView1.Columns("Select").Width = 20
             ' Every survey starts ticked, so Import takes all rows unless the user unticks some.
+            ' Mono's check box ignores TrueValue/FalseValue and draws and stores Booleans.
             For i As Integer = 0 To Me.DataGridView1.RowCount - 1 Step 1
-                Me.DataGridView1.Rows(i).Cells("Select").Value = 1
+                Me.DataGridView1.Rows(i).Cells("Select").Value = True
             Next
 
             ' Locks every column, so Select has to be unlocked again after this loop.
@@ -72,9 +73,9 @@ Public Class frmReviewNewPrices
         Dim s, s2 As String
         s = ""
         s2 = ""
-        ' Untouched or cleared cells do not equal 1, so those surveys are marked ignored.
+        ' Unticked or cleared cells are not True, so those surveys are marked ignored.
         For i As Integer = 0 To DataGridView1.RowCount - 1 Step 1
-            If DataGridView1.Rows(i).Cells("Select").Value = 1 Then
+            If CBool(DataGridView1.Rows(i).Cells("Select").Value) Then
                 If s <> "" Then s = s & ","
                 s = s & DataGridView1.Rows(i).Cells("SURVEY_ID").Value
             Else
@@ -206,7 +207,7 @@ Public Class frmReviewNewPrices
     ''' </summary>
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         For i As Integer = 0 To DataGridView1.RowCount - 1 Step 1
-            DataGridView1.Rows(i).Cells("Select").Value = 1
+            DataGridView1.Rows(i).Cells("Select").Value = True
         Next
         Me.Refresh()
     End Sub
@@ -216,7 +217,7 @@ Public Class frmReviewNewPrices
     ''' </summary>
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         For i As Integer = 0 To DataGridView1.RowCount - 1 Step 1
-            DataGridView1.Rows(i).Cells("Select").Value = 0
+            DataGridView1.Rows(i).Cells("Select").Value = False
         Next
         Me.Refresh()
     End Sub

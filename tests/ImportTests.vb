@@ -55,6 +55,13 @@ Public Class ImportTests
         Find(Of Button)(f, "OK").PerformClick()
     End Sub
 
+    ''' <summary>Clicks a row's tick box as a user does: the cell becomes current, the click toggles it, leaving commits.</summary>
+    Private Shared Sub Tick(ByVal g As DataGridView, ByVal row As Integer)
+        g.CurrentCell = g.Rows(row).Cells("Select")
+        GetType(DataGridView).GetMethod("OnCellContentClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New DataGridViewCellEventArgs(g.CurrentCell.ColumnIndex, row)})
+        g.EndEdit()
+    End Sub
+
     Private Shared Function Dbl(ByVal sql As String) As Double
         Return CDbl(Db.Scalar(sql))
     End Function
@@ -91,12 +98,14 @@ Public Class ImportTests
         Dim ignored = Survey(102, Today.AddDays(-2), 3.3, 3.6)
         My.Settings.SettingImportStep = 6
         Dim handled As New HashSet(Of Form)
+        Dim ticked As New List(Of Object)
         Using d As New Dialogs(DialogResult.Yes)
             d.OnForm = Sub(f)
                            If Not TypeOf f Is frmReviewNewPrices OrElse Not handled.Add(f) Then Return
                            Dim r = CType(f, frmReviewNewPrices)
                            For Each row As DataGridViewRow In r.DataGridView1.Rows
-                               If row.Cells("OUTL_ID").Value = 102 Then row.Cells("Select").Value = 0
+                               ticked.Add(row.Cells("Select").FormattedValue)
+                               If row.Cells("OUTL_ID").Value = 102 Then Tick(r.DataGridView1, row.Index)
                            Next
                            r.Button1.PerformClick()
                        End Sub
@@ -108,6 +117,8 @@ Public Class ImportTests
             w.Close()
         End Using
         Assert.Equal(1, My.Settings.SettingImportStep)
+        ' every survey starts ticked
+        Assert.Equal(New Object() {True, True}, ticked)
         Assert.Equal(2, CInt(Db.Scalar("SELECT Procesed FROM PRICING_DATA_ENTRY.SURVEY WHERE SURVEY_ID=" & kept)))
         Assert.Equal(3, CInt(Db.Scalar("SELECT Procesed FROM PRICING_DATA_ENTRY.SURVEY WHERE SURVEY_ID=" & ignored)))
         ' PROD2 is product 1, PROD1 product 2, both times 1000
@@ -125,14 +136,17 @@ Public Class ImportTests
         Survey(101, Today.AddDays(-1), 3.2, 3.5)
         Survey(102, Today.AddDays(-1), 3.3, 3.6, 3)
         Dim outlets As New List(Of Integer)
-        Dim ticks As New List(Of Integer)
+        Dim ticks As New List(Of Object)
         Using d As New Dialogs
             d.OnForm = Sub(f)
                            Dim r = CType(f, frmReviewNewPrices)
                            r.Button3.PerformClick()
-                           ticks.Add(r.DataGridView1.Rows(0).Cells("Select").Value)
+                           ticks.Add(r.DataGridView1.Rows(0).Cells("Select").FormattedValue)
+                           Tick(r.DataGridView1, 0)
+                           ticks.Add(r.DataGridView1.Rows(0).Cells("Select").FormattedValue)
+                           r.Button3.PerformClick()
                            r.Button4.PerformClick()
-                           ticks.Add(r.DataGridView1.Rows(0).Cells("Select").Value)
+                           ticks.Add(r.DataGridView1.Rows(0).Cells("Select").FormattedValue)
                            r.Button2.PerformClick()
                            For Each row As DataGridViewRow In r.DataGridView1.Rows
                                outlets.Add(row.Cells("OUTL_ID").Value)
@@ -143,7 +157,7 @@ Public Class ImportTests
                 r.ShowDialog()
             End Using
         End Using
-        Assert.Equal({0, 1}, ticks)
+        Assert.Equal(New Object() {False, True, True}, ticks)
         Assert.Equal({102}, outlets)
     End Sub
 
@@ -300,8 +314,9 @@ Public Class ImportTests
                            u.but_Save.PerformClick()
                        End Sub
             Dim w = Wizard()
-            ' the copy into the Access OUTL that follows has no OleDb here
-            Assert.Throws(Of NotImplementedException)(Sub() w.butUpdateSurveyCodes.PerformClick())
+            ' the copy into the Access OUTL that follows has no OleDb here: it ends in its message
+            w.butUpdateSurveyCodes.PerformClick()
+            Assert.Contains(d.Shown, Function(m) m.StartsWith("Import Failed, "))
             d.Answer = DialogResult.Yes
             w.Close()
         End Using

@@ -119,6 +119,24 @@ Public Class QueryTests
     End Sub
 
     <Fact>
+    Public Sub TypedQueryIsColoured()
+        Using f = Open()
+            ' typed as a user types, each key at the caret
+            For Each c In "OUTL_ID, OUTL_NAME "
+                f.Select_str_RT.SelectedText = c
+            Next
+            For Each c In "demo.OUTL"
+                f.FROM_STR_RT.SelectedText = c
+            Next
+            Assert.Equal("OUTL_ID, OUTL_NAME ", f.Select_str_RT.Text)
+            f.Select_str_RT.Select(7, 1)
+            Assert.Equal(Color.Blue, f.Select_str_RT.SelectionColor)
+            f.FROM_STR_RT.Select(4, 1)
+            Assert.Equal(Color.Green, f.FROM_STR_RT.SelectionColor)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub RunFillsTheGridAndTheSitePicker()
         Using f = Open()
             Query(f, "OUTL_ID, OUTL_NAME", "OUTL", "OUTL_ID >= 12")
