@@ -74,8 +74,9 @@ Public Class frmKC_DISPLAY
         ' Tagging is switched off while KC is filled from KC_YN; otherwise every loaded row would
         ' be marked as changed, saved again and prompted on close.
         flag = False
+        ' Mono draws a check box from a Boolean only: KC_YN's 1/0 goes in as True/False.
         For i As Integer = 0 To Me.DataGridView1.RowCount - 1
-            Me.DataGridView1.Rows.Item(i).Cells("KC").Value = Me.DataGridView1.Rows.Item(i).Cells("KC_YN").Value
+            Me.DataGridView1.Rows.Item(i).Cells("KC").Value = (Me.DataGridView1.Rows.Item(i).Cells("KC_YN").Value = 1)
         Next
         flag = True
         ' KC_YN is dropped once copied; saveIt writes the KC value back into that field.

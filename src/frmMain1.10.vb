@@ -287,7 +287,7 @@ Partial Public Class frmMain1
 
 #End Region
 
-    Private Sub tbOpt_Click(sender As Object, e As EventArgs) Handles tbOpt.Click
+    Private Sub tbOpt_Click(sender As Object, e As EventArgs) Handles tbOpt.Click, tbOptimize.Click
 
         fromDTP.Focus() '-- Hack para que el activecell de la grilla de Optimización no sea editable (cell negro).
 

@@ -338,8 +338,8 @@ Partial Public Class frmMain1
     End Sub
 
     Private Sub butCopyClipboard_Click(sender As System.Object, e As System.EventArgs) Handles butCopyClipboard.Click
-        ' Verify that at least one cell is selected.
-        If dgvPricesChanged.GetCellCount(DataGridViewElementStates.Selected) > 0 Then
+        ' Verify that the grid has rows: all of them are copied, whatever is selected.
+        If dgvPricesChanged.RowCount > 0 Then
             Try
                 ' Add the selection to the clipboard.
                 Clipboard.Clear()

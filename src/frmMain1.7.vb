@@ -41,11 +41,20 @@ Partial Public Class frmMain1
             Dim tdsdv As Data.DataSet = New Data.DataSet()
             tdsdv = ctl.returnModelKCbyEDS1()
             Dim i As Integer
+            ' The flags are 1/0 in MODEL, and Mono draws a check box from a Boolean value only, so
+            ' they are read into Boolean columns; Save writes True/False, which MySQL stores as 1/0.
+            Dim flags As DataTable = tdsdv.Tables(0).Clone()
+            For Each flagColumn As String In {"Active", "KC_P1", "KC_P2", "KC_P3", "KC_P4", "KC_P5", "KC_P6"}
+                flags.Columns(flagColumn).DataType = GetType(Boolean)
+            Next
+            For Each row As DataRow In tdsdv.Tables(0).Rows
+                flags.Rows.Add(row.ItemArray)
+            Next
 
             With dgvModel
 
                 .Columns.Clear()
-                .DataSource = tdsdv.Tables(0)
+                .DataSource = flags
                 .Columns.Remove("Active")
                 .Columns.Remove("KC_P1")
                 .Columns.Remove("KC_P2")

@@ -276,6 +276,7 @@ Partial Public Class frmMain1
                 With dgvMyInfoProducts
                     .ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
                     .ColumnHeadersBorderStyle = DataGridViewHeaderBorderStyle.Single
+                    .ScrollBars = ScrollBars.None
                     .Height = (.RowCount * .RowTemplate.Height + .ColumnHeadersHeight) * 1.045
                 End With
 
@@ -283,24 +284,28 @@ Partial Public Class frmMain1
                 With dgvMyInfoPrice
                     .ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
                     .ColumnHeadersBorderStyle = DataGridViewHeaderBorderStyle.Single
+                    .ScrollBars = ScrollBars.None
                     .Height = (.RowCount * .RowTemplate.Height + .ColumnHeadersHeight) * 1.045
                 End With
 
                 With dgvMyInfoVolume
                     .ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
                     .ColumnHeadersBorderStyle = DataGridViewHeaderBorderStyle.Single
+                    .ScrollBars = ScrollBars.None
                     .Height = (.RowCount * .RowTemplate.Height + .ColumnHeadersHeight) * 1.045
                 End With
 
                 With dgvMyInfoMarge
                     .ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
                     .ColumnHeadersBorderStyle = DataGridViewHeaderBorderStyle.Single
+                    .ScrollBars = ScrollBars.None
                     .Height = (.RowCount * .RowTemplate.Height + .ColumnHeadersHeight) * 1.045
                 End With
 
                 With dgvMyInfoRevenue
                     .ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
                     .ColumnHeadersBorderStyle = DataGridViewHeaderBorderStyle.Single
+                    .ScrollBars = ScrollBars.None
                     .Height = (.RowCount * .RowTemplate.Height + .ColumnHeadersHeight) * 1.045
                 End With
 
@@ -309,6 +314,7 @@ Partial Public Class frmMain1
                 With dgvCompetitors
                     .ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
                     .ColumnHeadersBorderStyle = DataGridViewHeaderBorderStyle.Single
+                    .ScrollBars = ScrollBars.None
                     .Height = (.RowCount * .RowTemplate.Height + .ColumnHeadersHeight) * 1.054
                 End With
 

@@ -149,9 +149,19 @@ Public Class StationJobsTests
             Dim price = f.dgvMyInfoPrice
             Assert.Equal(3755, CInt(price.Rows(0).Cells("PriceRecom").Value))
             Assert.Equal("OPT", price.Rows(0).Cells("Metodo").Value)
-            ' The user lowers Regular's price to 3690 and recalculates.
-            price.Rows(0).Cells("PriceRecom").Value = 3690
-            Raise(price, "OnCellEndEdit", New DataGridViewCellEventArgs(price.Columns("PriceRecom").Index, 0))
+            ' The tab stays still: painting its grids shows no scroll bar (Mono flipped them on every paint).
+            f.tsbMAIN.SelectedTab = f.Tab1
+            For Each g In {f.dgvMyInfoProducts, price, f.dgvMyInfoVolume, f.dgvMyInfoMarge, f.dgvMyInfoRevenue, f.dgvCompetitors}
+                g.Refresh()
+                g.Refresh()
+                Assert.DoesNotContain(g.Controls.OfType(Of ScrollBar), Function(b) b.Visible)
+            Next
+            ' The user types 3690 as Regular's price and recalculates.
+            price.CurrentCell = price.Rows(0).Cells("PriceRecom")
+            price.BeginEdit(True)
+            price.EditingControl.Text = "3690"
+            price.EndEdit()
+            Assert.Equal(3690, CInt(price.Rows(0).Cells("PriceRecom").Value))
             Assert.Equal("Ovr.", price.Rows(0).Cells("Metodo").Value)
             Assert.True(f.tbReCalc.Enabled)
             f.tbReCalc.PerformClick()
@@ -165,6 +175,16 @@ Public Class StationJobsTests
             Assert.Equal({"Save it"}, d.Shown)
             Assert.Equal(3690, CInt(Db.Scalar("SELECT Approved_Price FROM demo.PRICE WHERE KC_ID=100 AND Date='2024-03-10' AND Product_ID=1")))
             Assert.Equal(4070, CInt(Db.Scalar("SELECT Approved_Price FROM demo.PRICE WHERE KC_ID=100 AND Date='2024-03-10' AND Product_ID=3")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OptTablesOptimize()
+        Seed()
+        Using d As New Dialogs, f = OpenStation(d)
+            f.tbOptimize.PerformClick()
+            Assert.True(f.dgvOpt1.RowCount > 0)
+            Assert.Equal(3755, CInt(Recommended(1)))
         End Using
     End Sub
     ''' <summary>Answers an InputBox with the text given.</summary>
@@ -191,7 +211,14 @@ Public Class StationJobsTests
         Db.Exec("INSERT INTO demo.PRICE_TACTICS (SO_ID, CO_ID, REF_PROD, VOL_CHANGE) VALUES (100, 103, 1, 0.2)")
         Using d As New Dialogs, f = OpenStation(d)
             Assert.Equal(3, f.dgvModel.RowCount)
+            ' The 1/0 flags show as ticks; a click on Texaco's Regular unticks it and Save stores 0.
+            Assert.Equal(New Object() {True, True, True}, {"Active", "KC_P1", "KC_P3"}.Select(Function(c) f.dgvModel.Rows(0).Cells(c).FormattedValue))
             f.ToolStripButton1.PerformClick()
+            Dim texaco = Enumerable.Range(0, 3).First(Function(r) f.dgvModel.Rows(r).Cells("KC_ID").Value = 102)
+            f.dgvModel.CurrentCell = f.dgvModel.Rows(texaco).Cells("KC_P1")
+            Raise(f.dgvModel, "OnCellContentClick", New DataGridViewCellEventArgs(f.dgvModel.CurrentCell.ColumnIndex, texaco))
+            f.dgvModel.EndEdit()
+            Assert.Equal(False, f.dgvModel.CurrentCell.FormattedValue)
             Assert.False(f.dgvModel.Columns("E_EC1").ReadOnly)
             Assert.True(f.tbSave.Enabled)
             ' Shell (row 1) gets elasticity 4 and a range 30 wide on Regular's rule.
@@ -202,6 +229,7 @@ Public Class StationJobsTests
             f.tbSave.PerformClick()
             Assert.Equal(4.0, CDbl(Db.Scalar("SELECT E_EC1 FROM demo.MODEL WHERE EDS_ID=100 AND KC_ID=101")))
             Assert.Equal(30.0, CDbl(Db.Scalar("SELECT Range2 FROM demo.RULES WHERE EDS_ID=100 AND Product_ID=1")))
+            Assert.Equal({0, 1}, {CInt(Db.Scalar("SELECT KC_P1 FROM demo.MODEL WHERE KC_ID=102")), CInt(Db.Scalar("SELECT Active FROM demo.MODEL WHERE KC_ID=102"))})
             ' Add outlet 103 (Puma) as competitor: impact from PRICE_TACTICS.
             Answer(d, "103")
             Click(f.butAddModel)
@@ -285,8 +313,9 @@ Public Class StationJobsTests
             Click(f.butAlarm)
             Assert.Empty(d.Shown)
             Assert.True(f.dgvPricesChanged.RowCount > 0)
-            f.dgvPricesChanged.SelectAll()
+            Clipboard.SetText("-")
             Click(f.butCopyClipboard)
+            Assert.Contains("Estacion Centro", Clipboard.GetText())
             Click(f.tbAlarm2)
             Assert.Empty(d.Shown)
         End Using

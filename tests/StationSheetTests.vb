@@ -18,7 +18,7 @@ Public Class StationSheetTests
             kc.Ini(100, "Centro")
             kc.Show()
             Assert.Equal(101, kc.DataGridView1.Rows(0).Cells("KC_ID").Value)
-            Assert.Equal(True, kc.DataGridView1.Rows(0).Cells("KC").Value = 1)
+            Assert.Equal(True, kc.DataGridView1.Rows(0).Cells("KC").FormattedValue)
             GetType(DataGridView).GetMethod("OnCellMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).
                 Invoke(kc.DataGridView1, {New DataGridViewCellMouseEventArgs(1, 0, 5, 5, New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0))})
             kc.DatosToolStripMenuItem.PerformClick()
