@@ -34,10 +34,14 @@ Partial Public Class frmMain1
                 Dim rest = MessageBox.Show("Wish to open Excel file?", "Recommneded Prices", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                 If rest = Windows.Forms.DialogResult.Yes Then
                     ' Starting the saved path directly lets Windows open it with the program
-                    ' registered for that extension.
+                    ' registered for that extension; with none, that ends in a message.
                     Dim p As New Process
                     p.StartInfo.FileName = s.FileName
-                    p.Start()
+                    Try
+                        p.Start()
+                    Catch ex As Exception
+                        MsgBox("Couldn't open the Excel file" & vbCrLf & ex.Message)
+                    End Try
                 End If
             End If
         End If

@@ -164,9 +164,13 @@ Partial Public Class frmOnePAGER
 
     Private Sub PrintToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintToolStripMenuItem.Click
         ''to print menu option
-        If PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            Me.PrintDocument1.Print()
-        End If
+        Try
+            If PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                Me.PrintDocument1.Print()
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
     End Sub
 
     Private Sub PageSetupToolStripMenuItem_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PageSetupToolStripMenuItem.Click
@@ -215,9 +219,13 @@ Partial Public Class frmOnePAGER
         formEmpty = False
         IprintAll = 0
         dtPrintAll = BD.QueryView("SELECT outl_id from OUTL order by outl_id")
-        If PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            Me.PrintDocument1.Print()
-        End If
+        Try
+            If PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                Me.PrintDocument1.Print()
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
     End Sub
 
 End Class

@@ -139,9 +139,12 @@ Public Class BatchTests
                                Dim name = FileNameBox(frm)
                                name.Text = Path.Combine(dir, name.Text)
                                SaveButton(frm).PerformClick()
+                               ' Yes to open it: no program opens it here, which ends in a message
+                               d.Answer = DialogResult.Yes
                            End Sub
                 f.btn_Generate_Excel.PerformClick()
                 Assert.Contains("Wish to open Excel file?", d.Shown)
+                Assert.Contains(d.Shown, Function(m) m.StartsWith("Couldn't open the Excel file"))
             End Using
         Finally
             Environment.CurrentDirectory = old

@@ -44,7 +44,8 @@ Public Class Dialogs
             ' recorded, so that a failing OnForm shows in Shown instead of being lost
             Shown.Add(ex.GetType().Name & ": " & ex.Message)
         Finally
-            If f.Visible Then f.DialogResult = Answer
+            ' a result that OnForm gave the form (a button it clicked) stays
+            If f.Visible AndAlso (text IsNot Nothing OrElse OnForm Is Nothing OrElse f.DialogResult = DialogResult.None) Then f.DialogResult = Answer
             busy.Remove(f)
         End Try
     End Sub

@@ -200,14 +200,14 @@ Public Class MapTests
             ' the panel goes to the clipboard as a picture (Mono's clipboard gives back text only)
             one.CopyClipboardToolStripMenuItem.PerformClick()
 
-            d.Answer = DialogResult.Cancel
+            ' OK in the print dialog: with no printer that ends in a message
             one.PrintToolStripMenuItem.PerformClick()
             Assert.Equal(1, PrintPages(one.PrintDocument1))
             ' print all: one page an outlet, each filled in turn
             one.PrintAllToolStripMenuItem.PerformClick()
             Assert.Equal(3, PrintPages(one.PrintDocument1))
             Assert.Equal("13", one.TextBox89.Text)
-            Assert.Equal(2, d.Shown.Count)   ' the print dialog, each time
+            Assert.Equal(2, d.Shown.Where(Function(m) m = "No printers are installed.").Count)
         End Using
     End Sub
 
