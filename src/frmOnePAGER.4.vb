@@ -219,13 +219,8 @@ Partial Public Class frmOnePAGER
         formEmpty = False
         IprintAll = 0
         dtPrintAll = BD.QueryView("SELECT outl_id from OUTL order by outl_id")
-        Try
-            If PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                Me.PrintDocument1.Print()
-            End If
-        Catch ex As Exception
-            MessageBox.Show(ex.Message)
-        End Try
+        ' The print dialog and printing are Print's own.
+        PrintToolStripMenuItem_Click(sender, e)
     End Sub
 
 End Class
