@@ -225,6 +225,37 @@ Partial Public Class frmMain1
                 dgvMyInfoMarge.Columns("Approved").Visible = False
                 dgvMyInfoRevenue.Columns("Approved").Visible = False
 
+                Dim i As Integer
+                For i = 0 To dgvMyInfoMarge.ColumnCount - 1
+                    If Not dgvMyInfoMarge.Columns(i).ValueType Is Nothing Then
+                        If dgvMyInfoMarge.Columns(i).ValueType.Name.ToString.Contains("Int") Then
+                            ' These patterns print zero as an empty cell, because '#' shows no
+                            ' digit for zero. Columns of other types, such as Decimal, keep their
+                            ' existing format.
+                            dgvMyInfoMarge.Columns(i).DefaultCellStyle.Format = "###,###,###"
+                        ElseIf dgvMyInfoMarge.Columns(i).ValueType.Name = "Double" Or dgvMyInfoMarge.Columns(i).ValueType.Name = "Single" Then
+                            dgvMyInfoMarge.Columns(i).DefaultCellStyle.Format = "###,###,###.##"
+                        End If
+                    End If
+                Next i
+
+                ' GRIDS Formats
+                For i = 0 To dgvMyInfoRevenue.ColumnCount - 1
+                    If Not dgvMyInfoRevenue.Columns(i).ValueType Is Nothing Then
+                        If dgvMyInfoRevenue.Columns(i).ValueType.Name.ToString.Contains("Int") Then
+                            dgvMyInfoRevenue.Columns(i).DefaultCellStyle.Format = "###,###,###"
+                        ElseIf dgvMyInfoRevenue.Columns(i).ValueType.Name = "Double" Or dgvMyInfoRevenue.Columns(i).ValueType.Name = "Single" Then
+                            dgvMyInfoRevenue.Columns(i).DefaultCellStyle.Format = "###,###,###.##"
+                        End If
+                    End If
+                Next i
+
+                ' Mono sizes AllCells columns when a grid lays out, not when a value or a format changes:
+                ' the columns are sized to the new values and formats before their widths are taken.
+                For Each grid As DataGridView In {dgvMyInfoProducts, dgvMyInfoPrice, dgvMyInfoVolume, dgvMyInfoMarge, dgvMyInfoRevenue}
+                    grid.AutoResizeColumns()
+                Next
+
                 '#UBICO GRILLAS
                 dgvMyInfoProducts.Location = New Point(20, 60)
                 dgvMyInfoProducts.Width = dgvMyInfoProducts.Columns.Item("ProductName").Width + 1
@@ -326,31 +357,6 @@ Partial Public Class frmMain1
                 dgvOptimizeRules.Location = New Point(20, 140 + dgvCompetitors.Height + dgvMyInfoPrice.Height)
 
 
-
-                Dim i As Integer
-                For i = 0 To dgvMyInfoMarge.ColumnCount - 1
-                    If Not dgvMyInfoMarge.Columns(i).ValueType Is Nothing Then
-                        If dgvMyInfoMarge.Columns(i).ValueType.Name.ToString.Contains("Int") Then
-                            ' These patterns print zero as an empty cell, because '#' shows no
-                            ' digit for zero. Columns of other types, such as Decimal, keep their
-                            ' existing format.
-                            dgvMyInfoMarge.Columns(i).DefaultCellStyle.Format = "###,###,###"
-                        ElseIf dgvMyInfoMarge.Columns(i).ValueType.Name = "Double" Or dgvMyInfoMarge.Columns(i).ValueType.Name = "Single" Then
-                            dgvMyInfoMarge.Columns(i).DefaultCellStyle.Format = "###,###,###.##"
-                        End If
-                    End If
-                Next i
-
-                ' GRIDS Formats
-                For i = 0 To dgvMyInfoRevenue.ColumnCount - 1
-                    If Not dgvMyInfoRevenue.Columns(i).ValueType Is Nothing Then
-                        If dgvMyInfoRevenue.Columns(i).ValueType.Name.ToString.Contains("Int") Then
-                            dgvMyInfoRevenue.Columns(i).DefaultCellStyle.Format = "###,###,###"
-                        ElseIf dgvMyInfoRevenue.Columns(i).ValueType.Name = "Double" Or dgvMyInfoRevenue.Columns(i).ValueType.Name = "Single" Then
-                            dgvMyInfoRevenue.Columns(i).DefaultCellStyle.Format = "###,###,###.##"
-                        End If
-                    End If
-                Next i
 
             End If
         Catch ex As Exception

@@ -156,6 +156,12 @@ Public Class StationJobsTests
                 g.Refresh()
                 Assert.DoesNotContain(g.Controls.OfType(Of ScrollBar), Function(b) b.Visible)
             Next
+            ' Each info grid is as wide as its columns' values need (Email is left out by design).
+            For Each g In {f.dgvMyInfoProducts, price, f.dgvMyInfoVolume, f.dgvMyInfoMarge, f.dgvMyInfoRevenue}
+                Dim shown = g.Width
+                g.AutoResizeColumns()
+                Assert.Equal(g.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible AndAlso c.Name <> "Email").Sum(Function(c) c.Width) + 1, shown)
+            Next
             ' The user types 3690 as Regular's price and recalculates.
             price.CurrentCell = price.Rows(0).Cells("PriceRecom")
             price.BeginEdit(True)
