@@ -252,8 +252,12 @@ Partial Public Class frmMain1
 
                 ' Mono sizes AllCells columns when a grid lays out, not when a value or a format changes:
                 ' the columns are sized to the new values and formats before their widths are taken.
+                ' Mono's Tab also slides a grid sideways and keeps that offset in its hidden scroll bar:
+                ' the bar goes back to the start, and the grid, sized anew below, follows it to its first column.
                 For Each grid As DataGridView In {dgvMyInfoProducts, dgvMyInfoPrice, dgvMyInfoVolume, dgvMyInfoMarge, dgvMyInfoRevenue}
                     grid.AutoResizeColumns()
+                    grid.Controls.OfType(Of HScrollBar)().First().Value = 0
+                    grid.Width = 0
                 Next
 
                 '#UBICO GRILLAS

@@ -169,8 +169,15 @@ Public Class StationJobsTests
             price.EndEdit()
             Assert.Equal(3690, CInt(price.Rows(0).Cells("PriceRecom").Value))
             Assert.Equal("Ovr.", price.Rows(0).Cells("Metodo").Value)
+            ' Two Tabs (to Δ, then Method) slide the grid under Mono: Actual goes out of sight.
+            Dim firstShown = Function() price.Columns(price.HitTest(2, 2).ColumnIndex).Name
+            For k = 1 To 2
+                price.GetType().GetMethod("ProcessTabKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(price, {Keys.Tab})
+            Next
+            Assert.Equal("PriceRecom", firstShown())
             Assert.True(f.tbReCalc.Enabled)
             f.tbReCalc.PerformClick()
+            Assert.Equal("Price", firstShown())
             Dim dp As Single = (3690 - 3700) / 3700
             Dim eq As Single = Field(f, "Equi1"), target As Single = Field(f, "Target1")
             Dim vol As Single = dp * -3.5 * eq * Math.Exp(Math.Abs(-3.5 * dp) / 2.5) + target
