@@ -47,21 +47,26 @@ Namespace GalneNia
             Else
                 col = Col_N
             End If
+            Dim NFuente As SolidBrush = Nothing
+            Dim ALine As StringFormat = Nothing
+            Dim fcolor As SolidBrush = Nothing
+            Dim lightbrush As SolidBrush = Nothing
+            Dim FuenteSuperior As Font = Nothing
             Try
                 g.DrawRectangle(Me.Pen, New Rectangle(LocalPosition.X, LocalPosition.Y, Size.Width, Size.Height))
 
-                Dim NFuente As SolidBrush = New SolidBrush(Color.Black)
-                Dim ALine As StringFormat = New StringFormat
+                NFuente = New SolidBrush(Color.Black)
+                ALine = New StringFormat
                 Dim CSize As Integer = g.MeasureString(Captions_BOT, FuentePequena).ToSize.Width
-                Dim fcolor As SolidBrush = New SolidBrush(Color.Gray)
+                fcolor = New SolidBrush(Color.Gray)
                 ' The box is the caption width plus a tenth of the marker width (24 / 10 = 2.4, so
                 ' 2 pixels after conversion).
                 Dim rc2 As Rectangle = New Rectangle(LocalPosition.X - CSize / 2, LocalPosition.Y - g.MeasureString(Captions_BOT, FuentePequena).ToSize.Height, CSize + Size.Width / 10, g.MeasureString(Captions_BOT, FuentePequena).ToSize.Height)
-                Dim lightbrush = New SolidBrush(Color.WhiteSmoke)
+                lightbrush = New SolidBrush(Color.WhiteSmoke)
                 ALine.Alignment = StringAlignment.Center
                 g.FillRectangle(Col_N, rc2)
                 g.DrawString(Captions_BOT, FuentePequena, NFuente, rc2, ALine)
-                Dim FuenteSuperior As Font = New Font("ARIAL", 10, FontStyle.Bold)
+                FuenteSuperior = New Font("ARIAL", 10, FontStyle.Bold)
                 Dim CSize2 As Integer = g.MeasureString(Captions_TOP, FuenteSuperior).ToSize.Width
                 Dim rc3 As Rectangle = New Rectangle(LocalPosition.X + Size.Width, LocalPosition.Y + 10, CSize2 + Size.Width / 3, g.MeasureString(Captions_TOP, FuenteSuperior).ToSize.Height)
                 g.FillRectangle(col, rc3)
@@ -73,6 +78,17 @@ Namespace GalneNia
                 ' If any drawing step fails, the rest of this marker is skipped and the transform
                 ' is reset.
                 g.ResetTransform()
+            Finally
+                If NFuente IsNot Nothing Then NFuente.Dispose()
+                If ALine IsNot Nothing Then ALine.Dispose()
+                If fcolor IsNot Nothing Then fcolor.Dispose()
+                If lightbrush IsNot Nothing Then lightbrush.Dispose()
+                If FuenteSuperior IsNot Nothing Then FuenteSuperior.Dispose()
+                FuentePequena.Dispose()
+                FuenteGrande.Dispose()
+                Col_TR.Dispose()
+                Col_R.Dispose()
+                Col_N.Dispose()
             End Try
 
         End Sub
