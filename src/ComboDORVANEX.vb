@@ -29,6 +29,7 @@ Public Class ComboDORVANEX
         Catch ex As Exception
             MsgBox("Error OnKeyPress")
         End Try
+        MyBase.OnKeyPress(e)
 
     End Sub
 
