@@ -28,6 +28,7 @@ Public Class ComboIcon
         imgSize = ListaImg1.ImageSize
         Dim textBounds As New Rectangle
         textBounds = e.Bounds
+        Dim textBrush As New SolidBrush(e.ForeColor)
 
         Try
             ' Entries that are not ComboBoxIconItem, and an index of -1, throw here, and the Catch
@@ -37,19 +38,21 @@ Public Class ComboIcon
                 ImageList.Draw(e.Graphics, textBounds.Left, textBounds.Top, cbItem.ImageIndex)
                 ' Text starts one image width to the right of the icon. For example, 16-pixel
                 ' images put it at Left + 16.
-                e.Graphics.DrawString(cbItem.Text, e.Font, New _
-                SolidBrush(e.ForeColor), textBounds.Left + imgSize.Width, textBounds.Top)
+                e.Graphics.DrawString(cbItem.Text, e.Font, _
+                textBrush, textBounds.Left + imgSize.Width, textBounds.Top)
             Else
-                e.Graphics.DrawString(cbItem.Text, e.Font, New _
-                SolidBrush(e.ForeColor), textBounds.Left, textBounds.Top)
+                e.Graphics.DrawString(cbItem.Text, e.Font, _
+                textBrush, textBounds.Left, textBounds.Top)
             End If
         Catch ex As Exception
             If e.Index <> -1 Then
-                e.Graphics.DrawString(Items(e.Index).ToString, e.Font, New SolidBrush(e.ForeColor), textBounds.Left, textBounds.Top)
+                e.Graphics.DrawString(Items(e.Index).ToString, e.Font, textBrush, textBounds.Left, textBounds.Top)
             Else
                 ' Index -1 has no entry, so the control's own Text is drawn.
-                e.Graphics.DrawString(Text, e.Font, New SolidBrush(e.ForeColor), textBounds.Left, textBounds.Top)
+                e.Graphics.DrawString(Text, e.Font, textBrush, textBounds.Left, textBounds.Top)
             End If
+        Finally
+            textBrush.Dispose()
         End Try
 
         MyBase.OnDrawItem(e)
