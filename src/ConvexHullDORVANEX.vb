@@ -145,7 +145,7 @@ Public Class ConvexHullDORVANEX
         Dim cantElem As Integer = h.Count
         ' Removes as many entries as exceed top+1, the stale ones left by pops.
         For j = top + 1 To cantElem - 1
-            h.Remove(h(top + 1))
+            h.RemoveAt(top + 1)
         Next
         Return top + 1
     End Function
