@@ -11,9 +11,11 @@ Module FastExportingMethod
 
         ' Create the Excel Application object        
         Dim excelApp As New Excel.Application()
+        Dim excelWorkbook As Excel.Workbook = Nothing
+        Try
 
         ' Create a new Excel Workbook        
-        Dim excelWorkbook As Excel.Workbook = excelApp.Workbooks.Add(Type.Missing)
+        excelWorkbook = excelApp.Workbooks.Add(Type.Missing)
         Dim tableCount As Integer = 0
 
         ' Loop through each DataTable in our DataSet        
@@ -79,9 +81,11 @@ Module FastExportingMethod
 
         Catch ex As Exception
             MsgBox(ex.Message)
+            Throw
         End Try
-        ' Runs even when SaveAs failed, because the Catch only shows the message.
-        excelWorkbook.Close(True, Type.Missing, Type.Missing)
+        Finally
+        ' Runs in every case, including when SaveAs or a sheet step failed.
+        If excelWorkbook IsNot Nothing Then excelWorkbook.Close(False, Type.Missing, Type.Missing)
         excelWorkbook = Nothing
         excelApp.Quit()
         excelApp = Nothing
@@ -89,6 +93,7 @@ Module FastExportingMethod
         GC.Collect()
         ' Waits for finalizers so the COM wrappers are released and Excel can exit.
         GC.WaitForPendingFinalizers()
+        End Try
     End Sub
 End Module
 End Namespace

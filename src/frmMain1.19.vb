@@ -29,7 +29,12 @@ Partial Public Class frmMain1
             Dim res = s.ShowDialog
             If res = System.Windows.Forms.DialogResult.OK Then
                 If s.CheckPathExists Then
-                    FastExportingMethod.ExportToExcel(_result, s.FileName)
+                    Try
+                        FastExportingMethod.ExportToExcel(_result, s.FileName)
+                    Catch ex As Exception
+                        ' ExportToExcel has shown why; there is no file to open.
+                        Exit Sub
+                    End Try
                 End If
                 Dim rest = MessageBox.Show("Wish to open Excel file?", "Recommneded Prices", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                 If rest = Windows.Forms.DialogResult.Yes Then
