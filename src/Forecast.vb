@@ -17,8 +17,7 @@ Module Forecast
         Dim rg As DataRow ''''Recordset temporal
         Dim lnCycles As Long
         Dim CyclesAvg(4) As Double
-        ' Any error shows a message and resumes at the next statement, so the result can be
-        ' partial or 0.
+        ' Any error shows a message and is then raised to the caller.
         On Error GoTo err_Pronostico
         lnCycles = 4
         Dim lnVolumeToEval As Long
@@ -109,8 +108,7 @@ Module Forecast
         Exit Function
 err_Pronostico:
         MsgBox(Err.Description)
-        Err.Clear()
-        Resume Next
+        Err.Raise(Err.Number, Err.Source, Err.Description)
     End Function
 
     ''' <summary>
