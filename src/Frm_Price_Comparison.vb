@@ -60,8 +60,7 @@ Public Class Frm_Price_Comparison
             End With
 
         Catch ex As Exception
-            MessageBox.Show("Problems", "ERROR", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-            System.Threading.Thread.CurrentThread.Abort()
+            MessageBox.Show("Problems: " & ex.Message, "ERROR", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
 
 
