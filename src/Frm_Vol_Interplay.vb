@@ -42,8 +42,8 @@ Public Class Frm_Vol_Interplay
             End With
 
         Catch ex As Exception
-            MessageBox.Show("Problems", "ERROR", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-            System.Threading.Thread.CurrentThread.Abort()
+            MessageBox.Show("Problems: " & ex.Message, "ERROR", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Return
         End Try
 
 
