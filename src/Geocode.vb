@@ -97,7 +97,7 @@ Module Geocode
 
             Dim coords = GetLatLon(sad)
 
-            Dim Latlng = coords.Split(",")
+            Dim Latlng = If(coords, "").Split(",")
 
             ' The update runs only when both latitude and longitude are present.
             If Latlng.Length > 1 AndAlso Latlng IsNot Nothing Then
@@ -122,7 +122,7 @@ Module Geocode
         Dim request As System.Net.WebRequest
 
         ' Prepare the web page we will be asking for
-        Dim url As String = "https://maps.googleapis.com/maps/api/geocode/xml?address=" & addr & "&key=YOUR_GOOGLE_API_KEY"
+        Dim url As String = "https://maps.googleapis.com/maps/api/geocode/xml?address=" & Uri.EscapeDataString(addr) & "&key=YOUR_GOOGLE_API_KEY"
 
 
         request = System.Net.WebRequest.Create(url)
@@ -134,6 +134,9 @@ Module Geocode
                 ' Only the first result element is read, even when the service returns several
                 ' matches.
                 Dim locationE As XElement = dt.Element("GeocodeResponse").Element("result")
+                If locationE Is Nothing Then
+                    Return Nothing
+                End If
                 Dim geometryE As Object = Utilities.NZ(locationE.Element("geometry").Element("location"), "")
 
                 ' Latitude and longitude come back in the XML with dot decimals, so splitting on
@@ -162,9 +165,10 @@ Module Geocode
         Dim latt(14), lngg(14) As Double
         Dim adds As String
 
-        ' Only the first 21 rows are processed.
-        For i As Integer = 0 To 20
+        ' At most the first 21 rows are processed.
+        For i As Integer = 0 To Math.Min(20, rs.Rows.Count - 1)
 
+            Dim found As Boolean = False
             Dim sad = rs.Rows(i)("Address").ToString()
             Try
                 If sad.ToString().Length <> 0 Then
@@ -198,13 +202,14 @@ Module Geocode
                             If ii < 15 Then
                                 latt(ii) = pt.lat
                                 lngg(ii) = pt.lng
+                                found = True
                             End If
                             If ii = 0 Then
                                 Dim marker As New GMarkerGoogle(New PointLatLng(pt.Lat, pt.Lng), GMarkerGoogleType.green)
                                 marker.ToolTipText = adds
                                 Utilities.objectsMark.Markers.Add(marker)
                             Else
-                                Dim marker As New GMarkerGoogle(New PointLatLng(latt(0), lngg(0)), GMarkerGoogleType.green)
+                                Dim marker As New GMarkerGoogle(New PointLatLng(pt.Lat, pt.Lng), GMarkerGoogleType.green)
                                 marker.ToolTipText = adds
                                 Utilities.objectsMark.Markers.Add(marker)
                             End If
@@ -225,7 +230,9 @@ Module Geocode
 
                 End If
                 ' Saves the first point found as the station's coordinates.
-                BD.QueryUpdate("Update sicom_dorvanex set LATY_NUM=" & latt(0) & ", LONX_NUM=" & lngg(0) & " Where sicom_dorvanex.sicom_dorvanex_id=" & rs.Rows(i)("sicom_dorvanex_id").ToString())
+                If found Then
+                    BD.QueryUpdate("Update sicom_dorvanex set LATY_NUM=" & latt(0) & ", LONX_NUM=" & lngg(0) & " Where sicom_dorvanex.sicom_dorvanex_id=" & rs.Rows(i)("sicom_dorvanex_id").ToString())
+                End If
             Catch ex As Exception
                 ' An error shows its message and the loop moves on to the next row.
                 MsgBox(ex.Message)
