@@ -50,14 +50,16 @@ Public Class MyPhotos
         Else
             ToolStripButton6.Visible = False
         End If
-        If Web_Exist(Photos_Dir & nSubjectNum & "g.JPG") Then
+        If Web_Exist(Photos_Dir & nSubjectNum & "G.JPG") Then
             ToolStripButton7.Visible = True
         Else
             ToolStripButton7.Visible = False
         End If
         ' Only photo A is shown at start, even when other letters exist.
         If Web_Exist(Photos_Dir & nSubjectNum & "A.JPG") Then
+            Dim oldImage As Image = PictureBox1.Image
             PictureBox1.Image = GetImageFromURL(Photos_Dir & nSubjectNum & "A.JPG")
+            If oldImage IsNot Nothing Then oldImage.Dispose()
         Else
             PictureBox1.Image = System.Drawing.Image.FromFile(Logos_Dir & "DORVANEXLogo.jpg")
             MsgBox("No Picture available for outlet " & nSubjectNum)
@@ -79,7 +81,9 @@ Public Class MyPhotos
                         ' Copying into a new Bitmap lets the image outlive the response stream.
                         ' Image.FromStream needs its stream open for the image's lifetime, and the
                         ' Using blocks close it right after this line.
-                        result = New Bitmap(System.Drawing.Image.FromStream(stream))
+                        Using decoded = System.Drawing.Image.FromStream(stream)
+                            result = New Bitmap(decoded)
+                        End Using
                     End Using
                 End Using
             End If
@@ -103,7 +107,9 @@ Public Class MyPhotos
     ''' </summary>
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click
         If Web_Exist(Photos_Dir & nSubjectNum & "A.JPG") Then
+            Dim oldImage As Image = PictureBox1.Image
             PictureBox1.Image = GetImageFromURL(Photos_Dir & nSubjectNum & "A.JPG")
+            If oldImage IsNot Nothing Then oldImage.Dispose()
         Else
             PictureBox1.Image = System.Drawing.Image.FromFile(Logos_Dir & "DORVANEX.JPG")
             MsgBox("No Picture available for outlet " & nSubjectNum)
@@ -112,7 +118,9 @@ Public Class MyPhotos
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton2.Click
         If Web_Exist(Photos_Dir & nSubjectNum & "B.JPG") Then
+            Dim oldImage As Image = PictureBox1.Image
             PictureBox1.Image = GetImageFromURL(Photos_Dir & nSubjectNum & "B.JPG")
+            If oldImage IsNot Nothing Then oldImage.Dispose()
         Else
             PictureBox1.Image = System.Drawing.Image.FromFile(Logos_Dir & "DORVANEX.JPG")
             MsgBox("No Picture available for outlet " & nSubjectNum)
@@ -121,7 +129,9 @@ Public Class MyPhotos
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton3.Click
         If Web_Exist(Photos_Dir & nSubjectNum & "C.JPG") Then
+            Dim oldImage As Image = PictureBox1.Image
             PictureBox1.Image = GetImageFromURL(Photos_Dir & nSubjectNum & "C.JPG")
+            If oldImage IsNot Nothing Then oldImage.Dispose()
         Else
             PictureBox1.Image = System.Drawing.Image.FromFile(Logos_Dir & "DORVANEX.JPG")
             MsgBox("No Picture available for outlet " & nSubjectNum)
@@ -130,7 +140,9 @@ Public Class MyPhotos
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton4.Click
         If Web_Exist(Photos_Dir & nSubjectNum & "D.JPG") Then
+            Dim oldImage As Image = PictureBox1.Image
             PictureBox1.Image = GetImageFromURL(Photos_Dir & nSubjectNum & "D.JPG")
+            If oldImage IsNot Nothing Then oldImage.Dispose()
         Else
             PictureBox1.Image = System.Drawing.Image.FromFile(Logos_Dir & "DORVANEX.JPG")
             MsgBox("No Picture available for outlet " & nSubjectNum)
@@ -139,7 +151,9 @@ Public Class MyPhotos
 
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton5.Click
         If Web_Exist(Photos_Dir & nSubjectNum & "E.JPG") Then
+            Dim oldImage As Image = PictureBox1.Image
             PictureBox1.Image = GetImageFromURL(Photos_Dir & nSubjectNum & "E.JPG")
+            If oldImage IsNot Nothing Then oldImage.Dispose()
         Else
             PictureBox1.Image = System.Drawing.Image.FromFile(Logos_Dir & "DORVANEX.JPG")
             MsgBox("No Picture available for outlet " & nSubjectNum)
@@ -148,7 +162,9 @@ Public Class MyPhotos
 
     Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton6.Click
         If Web_Exist(Photos_Dir & nSubjectNum & "F.JPG") Then
+            Dim oldImage As Image = PictureBox1.Image
             PictureBox1.Image = GetImageFromURL(Photos_Dir & nSubjectNum & "F.JPG")
+            If oldImage IsNot Nothing Then oldImage.Dispose()
         Else
             PictureBox1.Image = System.Drawing.Image.FromFile(Logos_Dir & "DORVANEX.JPG")
             MsgBox("No Picture available for outlet " & nSubjectNum)
@@ -157,7 +173,9 @@ Public Class MyPhotos
 
     Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton7.Click, ToolStripButton7.DoubleClick
         If Web_Exist(Photos_Dir & nSubjectNum & "G.JPG") Then
+            Dim oldImage As Image = PictureBox1.Image
             PictureBox1.Image = GetImageFromURL(Photos_Dir & nSubjectNum & "G.JPG")
+            If oldImage IsNot Nothing Then oldImage.Dispose()
         Else
             PictureBox1.Image = System.Drawing.Image.FromFile(Logos_Dir & "DORVANEX.JPG")
             MsgBox("No Picture available for outlet " & nSubjectNum)
