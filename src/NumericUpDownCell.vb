@@ -15,7 +15,7 @@ Public Class NumericUpDownColumn
         End Get
         Set(value As DataGridViewCell)
             If value IsNot Nothing Then
-                If Not value.GetType().IsAssignableFrom(GetType(NumericUpDownCell)) Then
+                If Not GetType(NumericUpDownCell).IsAssignableFrom(value.GetType()) Then
                     Throw New InvalidCastException("Must be a CalendarCell")
                 End If
             End If
@@ -36,7 +36,11 @@ Public Class NumericUpDownCell
         Try
             MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
             Dim ctl As NumericUpDownEditingControl = DirectCast(DataGridView.EditingControl, NumericUpDownEditingControl)
-            ctl.Value = CDec(Value)
+            If Value Is Nothing OrElse IsDBNull(Value) Then
+                ctl.Value = ctl.Minimum
+            Else
+                ctl.Value = Math.Max(ctl.Minimum, Math.Min(ctl.Maximum, CDec(Value)))
+            End If
         Catch ex As Exception
 
         End Try
@@ -86,7 +90,7 @@ Class NumericUpDownEditingControl
 
     Public Function GetEditingControlFormattedValue(context As DataGridViewDataErrorContexts) _
         As Object Implements IDataGridViewEditingControl.GetEditingControlFormattedValue
-        Return [Value].ToString("#")
+        Return [Value].ToString("0")
     End Function
 
     Public Sub ApplyCellStyleToEditingControl(dataGridViewCellStyle As DataGridViewCellStyle) _
