@@ -59,7 +59,7 @@ Partial Module QCONTROL
             End If
             If (NZ(dr_erroecheck!DSL_GRD2_SFP, 0) > 0 And (NZ(dr_erroecheck!DSL_ATTD_GRD2_PRICE, 0) = 0 And NZ(dr_erroecheck!DSL_SELF_GRD2_PRICE, 0) = 0)) Then
                 Error_Message = "Outlet has Diesel Grade 2 fueling positions but no prices indicated"
-                Fill_In_List(Error_Message, "DSL_ATTD_GRD1_PRICE")
+                Fill_In_List(Error_Message, "DSL_ATTD_GRD2_PRICE")
             End If
             ' For example, grade positions 3 + 2 = 5 against nozzles 2 + 2 = 4 is flagged.
             If (NZ(dr_erroecheck!DSL_GRD1_SFP, 0) + NZ(dr_erroecheck!DSL_GRD2_SFP, 0) > (NZ(dr_erroecheck!DSL_ATTD_NOZ, 0) + NZ(dr_erroecheck!DSL_SELF_NOZ, 0))) Then
@@ -203,7 +203,7 @@ Partial Module QCONTROL
                     Error_Message = "Outlet has self diesel but no simultaneous fueling positions indicated"
                     Fill_In_List(Error_Message, "DSL_SELF_CANOPY_SFP")
                 End If
-                If (NZ(dr_erroecheck!DSL_SELF_NOZ, 0) > (4 * dr_erroecheck!DSL_SELF_PUMPS) And dr_erroecheck!MULTI_HOSE_MPD = 0) Then
+                If (NZ(dr_erroecheck!DSL_SELF_NOZ, 0) > (4 * NZ(dr_erroecheck!DSL_SELF_PUMPS, 0)) And dr_erroecheck!MULTI_HOSE_MPD = 0) Then
                     Error_Message = "Outlet does not have Multi Hose MPD and number of nozzles is too large"
                     Fill_In_List(Error_Message, "DSL_SELF_PUMPS")
                 End If
@@ -212,7 +212,7 @@ Partial Module QCONTROL
                     Error_Message = "Outlet has mechanical pumps and the number of Diesel self nozzles is too large"
                     Fill_In_List(Error_Message, "MECHANICAL_PUMPS")
                 End If
-                If (dr_erroecheck!DSL_SELF_CANOPY_SFP + dr_erroecheck!DSL_SELF_NO_CANOPY_SFP > dr_erroecheck!DSL_SELF_NOZ) Then
+                If (NZ(dr_erroecheck!DSL_SELF_CANOPY_SFP, 0) + NZ(dr_erroecheck!DSL_SELF_NO_CANOPY_SFP, 0) > NZ(dr_erroecheck!DSL_SELF_NOZ, 0)) Then
                     Error_Message = "The Sum of self Diesel fueling positions is > than the self number of nozzles"
                     Fill_In_List(Error_Message, "DSL_SELF_CANOPY_SFP ")
                 End If
