@@ -155,7 +155,7 @@ Partial Module QCONTROL
             ' 4 or 5, including a null read as 0, gets no secondary check at all.
             If Utilities.NZ(dr_erroecheck.Item("ADDRESS2_TRAFFIC"), 0) = 0 Then
                 Error_Message = "Site Location requires secondary gasoline Traffic (Warning for T-Int)"
-                Fill_In_List(Error_Message, "ADR2_AADT_TRAFF")
+                Fill_In_List(Error_Message, "ADDRESS2_TRAFFIC")
             End If
             If Utilities.NZ(dr_erroecheck.Item("CNG_ADDR2_TRAFF"), 0) = 0 Then
                 Error_Message = "Site Location requires secondary gasoline Traffic (Warning for T-Int)"
