@@ -121,9 +121,9 @@ Partial Module QCONTROL
                 Error_Message = "No number of thru lanes indicated for secondary street"
                 Fill_In_List(Error_Message, "ADDRESS2_THRU_LANES")
             End If
-            ' This reads the column without NZ, so the direction must not be null here. Empty and
+            ' A null direction counts as empty. Empty and
             ' the listed one-letter codes are rejected.
-            If dr_erroecheck.Item("SITE_LOCATION_DIRECTION") = "" Or dr_erroecheck.Item("SITE_LOCATION_DIRECTION") = "S" Or dr_erroecheck.Item("SITE_LOCATION_DIRECTION") = "E" Or dr_erroecheck.Item("SITE_LOCATION_DIRECTION") = "W" Then
+            If NZ(dr_erroecheck.Item("SITE_LOCATION_DIRECTION"), "") = "" Or NZ(dr_erroecheck.Item("SITE_LOCATION_DIRECTION"), "") = "N" Or NZ(dr_erroecheck.Item("SITE_LOCATION_DIRECTION"), "") = "S" Or NZ(dr_erroecheck.Item("SITE_LOCATION_DIRECTION"), "") = "E" Or NZ(dr_erroecheck.Item("SITE_LOCATION_DIRECTION"), "") = "W" Then
                 Error_Message = "Site location requires a two-Direction"
                 Fill_In_List(Error_Message, "SITE_LOCATION_DIRECTION")
             End If
@@ -133,7 +133,7 @@ Partial Module QCONTROL
             End If
         End If
         ' Location 1 is treated as an inside location. None of the secondary-street, corner or
-        ' extra-access fields may be set. These comparisons also read the columns without NZ.
+        ' extra-access fields may be set. Some of these comparisons also read the columns without NZ.
         If dr_erroecheck.Item("SITE_LOCATION") = 1 Then
 
             If NZ(dr_erroecheck.Item("Calle_Secundaria"), "") <> "" Then
@@ -149,32 +149,32 @@ Partial Module QCONTROL
                 Error_Message = "Site location requires a One-Direction"
                 Fill_In_List(Error_Message, "SITE_LOCATION_DIRECTION")
             End If
-            If dr_erroecheck.Item("ADDRESS2_NEAR_TRAFFIC_CONTROL") = 1 Then
+            If NZ(dr_erroecheck.Item("ADDRESS2_NEAR_TRAFFIC_CONTROL"), 0) = 1 Then
                 Error_Message = "Inside location should not have a traffic control on secondary"
                 Fill_In_List(Error_Message, "ADDRESS2_NEAR_TRAFFIC_CONTROL")
             End If
-            If dr_erroecheck.Item("NEAR_FAR_CORNER") > 0 Then
+            If NZ(dr_erroecheck.Item("NEAR_FAR_CORNER"), 0) > 0 Then
                 Error_Message = "Inside location does not need Near/Far corner"
                 Fill_In_List(Error_Message, "NEAR_FAR_CORNER")
             End If
-            If dr_erroecheck.Item("ADDRESS2_BARRIER") > 0 Then
+            If NZ(dr_erroecheck.Item("ADDRESS2_BARRIER"), 0) > 0 Then
                 Error_Message = "Inside location should not have a barrier on secondary"
                 Fill_In_List(Error_Message, "ADDRESS2_BARRIER")
             End If
-            If dr_erroecheck.Item("ACCESS_TO_3RD_STREET") = 1 Then
+            If NZ(dr_erroecheck.Item("ACCESS_TO_3RD_STREET"), 0) = 1 Then
                 Error_Message = "Inside location should not have access to a third street"
                 Fill_In_List(Error_Message, "ADR2_ACCESS_THIRD_STREET")
             End If
-            If dr_erroecheck.Item("ACCESS_2_PRIMARY_ST") = 1 Then
+            If NZ(dr_erroecheck.Item("ACCESS_2_PRIMARY_ST"), 0) = 1 Then
                 Error_Message = "Inside location should not have access to two primary streets"
                 Fill_In_List(Error_Message, "ACCESS_2_PRIMARY_ST")
             End If
         End If
 
         'Payments at the Pump
-        If NZ(dr_erroecheck.Item("PMT_CRED_CARD_ACCEPTOR"), 0) = 1 And NZ(dr_erroecheck.Item("CREDIT_CARD_BANK"), 0) = 0 Then
+        If NZ(dr_erroecheck.Item("PMT_CRED_CARD_ACCEPTOR"), 0) = 1 And NZ(dr_erroecheck.Item("CREDIT_CARD_BANK"), 0) = 0 And Not (NZ(dr_erroecheck.Item("TYPE_OF_OPERATION"), 0) > 0 And NZ(dr_erroecheck.Item("TYPE_OF_OPERATION"), 0) < 5) Then
             Error_Message = "Pay at the pump location is selected but Credit card option is not"
-            Fill_In_List(Error_Message, "ACCESS_2_PRIMARY_ST")
+            Fill_In_List(Error_Message, "ACPT_BANK_CARDS")
         End If
         ' Values of 5 and up mean closed or under construction. Any nonzero volume produces a
         ' single entry, filed under P1_VOL.
@@ -182,6 +182,7 @@ Partial Module QCONTROL
             If NZ(dr_erroecheck.Item("P1_VOL"), 0) > 0 Or
             NZ(dr_erroecheck.Item("P2_VOL"), 0) > 0 Or
             NZ(dr_erroecheck.Item("P3_VOL"), 0) > 0 Or
+            NZ(dr_erroecheck.Item("P4_VOL"), 0) > 0 Or
             NZ(dr_erroecheck.Item("QSR_SALES"), 0) > 0 Or
             NZ(dr_erroecheck.Item("WSH_VOL"), 0) > 0 Or
             NZ(dr_erroecheck.Item("OIL_CHANGE_VOL"), 0) > 0 Then
