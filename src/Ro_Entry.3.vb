@@ -1,4 +1,5 @@
 Imports System.Data.OleDb
+Imports System.Collections.Generic
 Imports BD.GMap
 Imports System.Data
 Imports System.Globalization
@@ -23,7 +24,7 @@ Partial Public Class RO_Entry
 
             Select Case Nombre_Array
                 Case "TYPE_OF_OPERATION"
-                    Dim OpcionesT_O() As String = {"None", "CBD", "City Street", "Rural Rd.", "Mall", "HiperMarket", "Highway"}
+                    Dim OpcionesT_O() As String = {"None", "Arrendatario", "Compania", "Distribuidor", "Other", "Closed", "U. Const."}
                     array_Options = OpcionesT_O
                 Case "DSL_ACCESS_RATE"
                     Dim Array_Accesibilidad() As String = {"None", "Inferior", "< Avg", "Avg", "> Avg", "Superior"}
@@ -46,15 +47,31 @@ Partial Public Class RO_Entry
                     Dim Array_Pedestre() As String = {"None", "Inferior", "< Avg", "Avg", "> Avg", "Superior"}
                     array_Options = Array_Pedestre
 
+                Case "ADDRESS1_BARRIER", "ADDRESS2_BARRIER"
                     Dim array_Options_barrier() As String = {"None", "Total", "Partial"}
+                    array_Options = array_Options_barrier
+                Case "NEAR_FAR_CORNER"
                     Dim array_Options_location() As String = {"None", "NEAR", "FAR"}
+                    array_Options = array_Options_location
+                Case "FORECOURT_LAYOUT"
                     Dim array_Options_layout() As String = {"None", "Paralelo", "Four Square", "SG Fila Unica", "SG Multiplas Filas", "Outros"}
+                    array_Options = array_Options_layout
                     Dim Array_Options_IslandLayout() As String = {"None", "Pump Island", "Sales Office"}
+                Case "LOTFRONT"
                     Dim Array_lotfront() As String = {"None", "20M or Less", "21-30M", "31-40M", "41-60M", "61-100M", "More than 100M"}
+                    array_Options = Array_lotfront
+                Case "CST_SELLING_AREA"
                     Dim Array_SellingArea() As String = {"None", "Less than 40", "40-80", "81-120M", "121-160", "More than 160"}
+                    array_Options = Array_SellingArea
+                Case "CST_STORE_TYPE"
                     Dim Array_StoreType() As String = {"None", "C. Store", "Snack Shop", "Stand-Alone"}
+                    array_Options = Array_StoreType
+                Case "CST_GONDOLAS_SIZE"
                     Dim Array_GondolasSize() As String = {"None", "Small", "Medium", "Large"}
+                    array_Options = Array_GondolasSize
+                Case "WSH_FAC_TYPE"
                     Dim Array_FacType() As String = {"None", "Manual", "Automatic"}
+                    array_Options = Array_FacType
             End Select
 
         ElseIf Language = "Spanish" Then
@@ -193,15 +210,44 @@ Partial Public Class RO_Entry
             Dim array_Options_GondolasS = {" ", "Pequeno", "Medio", "Grande"}
             Dim array_Options_FacType = {"Nenhum", "Manual", "Automatica"}
 
+            Select Case Nombre_Array
+                Case "TYPE_OF_OPERATION"
+                    array_Options = Array_TypeOwner
+                Case "TYPE_LOCATION"
+                    array_Options = Opciones_PO_BR
+                Case "HYPERMARKET_TYPE"
+                    array_Options = Opciones_PO_Hypermarket
+                Case "SITE_LOCATION"
+                    array_Options = Opciones_PO_BR_1
+                Case "DSL_ACCESS_RATE", "GNV_Accesibilidad", "VISIBILITY_RATING", "CST_PED_RATE", "APPEARANCE_RATING", "CST_INSIDE_APPEARANCE", "ACCESSIBILITY_RATING"
+                    array_Options = array_Options_Aparience
+                Case "ADDRESS1_BARRIER", "ADDRESS2_BARRIER"
+                    array_Options = array_Options_Barrier
+                Case "NEAR_FAR_CORNER"
+                    array_Options = array_Options_Loc
+                Case "FORECOURT_LAYOUT"
+                    array_Options = array_Options_Layout
+                Case "LOTFRONT"
+                    array_Options = Array_lotfront
+                Case "CST_SELLING_AREA"
+                    array_Options = Array_lotdetph
+                Case "CST_STORE_TYPE"
+                    array_Options = array_Options_storeT
+                Case "CST_GONDOLAS_SIZE"
+                    array_Options = array_Options_GondolasS
+                Case "WSH_FAC_TYPE"
+                    array_Options = array_Options_FacType
+            End Select
+
         End If
 
         Return array_Options
 
     End Function
     ''' <summary>
-    ''' Shared, so every open RO_Entry form works on the same table and the same current row.
+    ''' Each open RO_Entry form keeps its own current row.
     ''' </summary>
-    Private Shared dr_ROData As DataRow
+    Private dr_ROData As DataRow
 
     Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
     Friend WithEvents txtEDS As System.Windows.Forms.TextBox
@@ -211,12 +257,13 @@ Partial Public Class RO_Entry
         'Find the specific row based on the EDS NUMBER
 
         If IsDBNull(nSubjectNum) = False Then
-            ' The first matching row wins. dr_ROData is reassigned on every pass, so if nothing
-            ' matches it is left on the last row while Current_Row and the form stay as they were.
+            ' The first matching row wins. dr_ROData is set only on a match, so if nothing
+            ' matches it is left as Nothing while Current_Row and the form stay as they were.
+            dr_ROData = Nothing
             For i = 0 To dt_ROData.Rows.Count - 1
-                dr_ROData = dt_ROData.Rows(i)
                 ' The EDS_ID text is compared as a number with nSubjectNum, so "007" matches 7.
-                If dr_ROData("EDS_ID").ToString = nSubjectNum Then
+                If dt_ROData.Rows(i)("EDS_ID").ToString = nSubjectNum Then
+                    dr_ROData = dt_ROData.Rows(i)
                     Current_Row = i
                     Fill_Form()
                     Exit For
@@ -236,7 +283,7 @@ Partial Public Class RO_Entry
 
         If dtDataError.Rows.Count > 0 Then
             For i = 0 To dtDataError.Rows.Count - 1
-                _RowError = dtDataError.Rows(0)
+                _RowError = dtDataError.Rows(i)
             Next
         End If
     End Sub
@@ -256,11 +303,7 @@ Partial Public Class RO_Entry
     End Function
 
     Public Sub Insert_Attributes_to_EDS()
-        ' The EDS number goes in as quoted text with single quotes doubled, but the later WHERE
-        ' clauses need it to parse as a number.
-        BD.ConsultInsert("Insert into EDS(EDS_ID) values('" & txtEDS.Text.Replace("'", "''") & "')")
-
-        Me.Cursor = Cursors.WaitCursor
+        Dim statements As New List(Of String)
         Dim Strsql As String = ""
 
         ' Go though each tab page
@@ -311,15 +354,23 @@ Partial Public Class RO_Entry
 
             'finaly save the EDS table
             Strsql = Strsql & (" Where EDS_ID=" & NumberLiteral(txtEDS.Text))
-            ' One UPDATE runs per tab page. Each control adds "col=value, ", and the P2_BR_NAME
+            ' One UPDATE is built per tab page. Each control adds "col=value, ", and the P2_BR_NAME
             ' part always follows, so no trailing comma is left and a tab without controls still
-            ' forms a valid statement. If NumberLiteral throws on any tab, the insert and the
-            ' earlier tabs are already written.
-            BD.ConsultUpdate(Strsql)
+            ' forms a valid statement. All statements are built before anything is written, so if
+            ' NumberLiteral throws on any tab, nothing is written.
+            statements.Add(Strsql)
 
         Next
 
-        ' This line is not reached if a FormatException is thrown above, so the wait cursor stays.
+        Me.Cursor = Cursors.WaitCursor
+        ' The EDS number goes in as quoted text with single quotes doubled, but the later WHERE
+        ' clauses need it to parse as a number.
+        BD.ConsultInsert("Insert into EDS(EDS_ID) values('" & txtEDS.Text.Replace("'", "''") & "')")
+        For Each statement As String In statements
+            BD.ConsultUpdate(statement)
+        Next
+
+        ' A FormatException above is thrown before the wait cursor is set.
         Me.Cursor = Cursors.Default
         MsgBox("save it")
 
