@@ -34,8 +34,7 @@ Module WintersNew
         'this variable below replaces the lnN_T Foxpro Array to store the different seasonal indices using the winters method
         Dim lnTemRat(4) As Double
 
-        ' Any runtime error shows its message and execution resumes at the next statement, so the
-        ' result can rest on partly computed values.
+        ' Any runtime error shows its message and is then passed on to the caller.
         On Error GoTo ERR_GOT_NOW
 
         lnP = 4
@@ -73,7 +72,7 @@ Module WintersNew
         ' from the last row to the first to go oldest first.
         szGetVolume = " Select Volume, Date FROM VOLUME " &
                       " WHERE  VOLUME.EDS_ID = '" & MySql.Data.MySqlClient.MySqlHelper.EscapeString(SO_ID) & "' And VOLUME.Product_ID = '" & MySql.Data.MySqlClient.MySqlHelper.EscapeString(Product_ID) & "' And VOLUME.Volume > 0" &
-                      " And Not IsNull(VOLUME.Volume) ORDER BY VOLUME.Date DESC Limit 0, 28"
+                      " And Not IsNull(VOLUME.Volume) ORDER BY VOLUME.Date DESC Limit 0, " & lnSalesCycleNext
 
         Dim oData As DataTable
 
@@ -103,7 +102,7 @@ Module WintersNew
                         lnMaxPer = lnPerCal
                         lnTrimProm = 0
                         For lnI = 1 To lnMaxPer
-                            lnTrimProm = lnTrimProm + oData.Rows(x).Item("Volume")
+                            lnTrimProm = lnTrimProm + oData.Rows(oData.Rows.Count - ((lnJ - 1) * lnPerCal + lnI)).Item("Volume")
 
                         Next
                         lnTrimPromDesest = lnTrimProm / lnMaxPer
@@ -135,7 +134,7 @@ Module WintersNew
 
                         ' Ratio of the volume to the trend line at that position. The trend line
                         ' is centred on week (13 + 1) / 2 = 7.
-                        lnTrimPromD(lnJ - 1) = oData.Rows(x).Item("Volume") / (lnTemRat(lnTrim - 1) - ((lnPerCal + 1) / 2 - lnIndice) * lnS_T(0))
+                        lnTrimPromD(lnJ - 1) = oData.Rows(oData.Rows.Count - lnJ).Item("Volume") / (lnTemRat(lnTrim - 1) - ((lnPerCal + 1) / 2 - lnIndice) * lnS_T(0))
 
                     Next
 
@@ -178,11 +177,11 @@ Module WintersNew
 
                         ' Level, trend and seasonal updates all give a weight of 0.05 to the new
                         ' data and 0.95 to the previous estimate.
-                        lnB_t(lnJ) = (0.05 * oData.Rows(x)("Volume") / lnP_T(lnJ - 1)) + 0.95 * (lnB_t(lnJ - 1) + lnS_T(lnJ - 1))
+                        lnB_t(lnJ) = (0.05 * oData.Rows(oData.Rows.Count - lnJ)("Volume") / lnP_T(lnJ - 1)) + 0.95 * (lnB_t(lnJ - 1) + lnS_T(lnJ - 1))
 
                         lnS_T(lnJ) = 0.05 * (lnB_t(lnJ) - lnB_t(lnJ - 1)) + (0.95 * lnS_T(lnJ - 1))
 
-                        lnP_T(lnJ - 1 + lnPerCal) = (0.05 * oData.Rows(x)("Volume") / lnB_t(lnJ)) + 0.95 * lnP_T(lnJ - 1)
+                        lnP_T(lnJ - 1 + lnPerCal) = (0.05 * oData.Rows(oData.Rows.Count - lnJ)("Volume") / lnB_t(lnJ)) + 0.95 * lnP_T(lnJ - 1)
 
                     Next
 
@@ -200,9 +199,10 @@ Module WintersNew
         Exit Function
 
 ERR_GOT_NOW:
+        Dim exErr As Exception = Err.GetException()
         MsgBox(Err.Description)
         Err.Clear()
-        Resume Next
+        Throw exErr
 
     End Function
 
