@@ -90,7 +90,7 @@ Public Class clsCOST
 #Region "Metodos de actualización"
     Function Modify() As Integer
         Try
-            BD.ConsultUpdate("COST", "Total_Cost=" & Str(Total_Cost).ToString, "Product_ID=" & Product_ID.ToString & " and Date='" & Utilities.AssembleDate(Date_) & "' and EDS_ID=" & EDS_ID)
+            BD.ConsultUpdate("COST", "Total_Cost=" & If(Total_Cost Is Nothing OrElse Total_Cost = "NULL", "NULL", Str(Total_Cost).ToString), "Product_ID=" & Product_ID.ToString & " and Date='" & Utilities.AssembleDate(Date_) & "' and EDS_ID=" & EDS_ID)
             Return 1
         Catch ex As Exception
             Return 0
@@ -98,7 +98,7 @@ Public Class clsCOST
     End Function
     Sub Insert()
         Try
-            BD.ConsultInsert(EDS_ID.ToString & "," & Product_ID.ToString & ",'" & Utilities.AssembleDate(Date_) & "'," & Str(Total_Cost).ToString, "COST (EDS_ID,Product_ID,Date,Total_Cost)")
+            BD.ConsultInsert(EDS_ID.ToString & "," & Product_ID.ToString & ",'" & Utilities.AssembleDate(Date_) & "'," & If(Total_Cost Is Nothing OrElse Total_Cost = "NULL", "NULL", Str(Total_Cost).ToString), "COST (EDS_ID,Product_ID,Date,Total_Cost)")
         Catch ex As Exception
         End Try
     End Sub
