@@ -300,6 +300,7 @@ Public Class clsPRICE
         Try
             If BD.ConsultDelete("PRICE", "KC_ID=" & KC_ID & " and Product_ID =" & Product_ID & "  and Date='" & Utilities.AssembleDate(Date_) & "'") = 0 Then
                 MsgBox("Can't delete , is in use")
+                Return 0
             End If
             Return 1
         Catch ex As Exception
