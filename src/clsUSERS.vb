@@ -135,16 +135,16 @@ Public Class clsUSERS
         End Try
     End Function
     ''' <summary>
-    ''' Picks one model by INFO.NAME when validate returned 0; returns 0 for no match, several
+    ''' Picks one model by INFO_.Name_ when validate returned 0; returns 0 for no match, several
     ''' matches or an exception.
     ''' </summary>
     Function validateMarketName(ByVal MarketName1 As String) As Integer
         Try
             Dim dt As New DataTable
-            dt = BD.ConsultView("select USERS_id,user_level,user_name,0 as OUTL_ID,empresa,Name, SOURCE, UID,PWD, PORT" &
+            dt = BD.ConsultView("select USERS_id,user_level,user_name,0 as OUTL_ID,empresa,Name_, SOURCE_, UID_,PWD_, PORT_" &
                                 " from USERS inner join USERS_MODEL on USERS.USERS_ID=USERS_MODEL.USER_ID" &
-                                " inner join INFO on USERS_MODEL.MODEL_ID=INFO.ID " &
-                                " where APP_ID= " & APP_ID & " and User_Login = '" & SqlText(Login) & "' and user_password = '" & EncriptarStr(Contrasena) & "' and INFO.NAME='" & SqlText(MarketName1) & "'")
+                                " inner join INFO_ on USERS_MODEL.MODEL_ID=INFO_.ID_ " &
+                                " where APP_ID= " & APP_ID & " and User_Login = '" & SqlText(Login) & "' and user_password = '" & EncriptarStr(Contrasena) & "' and INFO_.Name_='" & SqlText(MarketName1) & "'")
 
             If dt.Rows.Count = 1 Then ' user OK
                 UserID = dt.Rows(0)(0)
