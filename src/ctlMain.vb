@@ -383,7 +383,7 @@ Public Class ctlMain
                     total_margin += Utilities.NZ(tbRes.Rows(j)(i * 4 + 4), 0)
                 Else
                     tbRes.Rows(j)(i * 4 + 4) = (Utilities.NZ(tbRes.Rows(j)(i * 4 + 3), 0) - Utilities.NZ(tbRes.Rows(j)(i * 4 + 2), 0)) * Utilities.NZ(tbRes.Rows(j)(i * 4 + 1), 0)
-                    total_margin += Utilities.NZ(tbRes.Rows(j)(i * 4 + 4), 0) * Utilities.NZ(tbRes.Rows(j)(i * 4 + 1), 0)
+                    total_margin += Utilities.NZ(tbRes.Rows(j)(i * 4 + 4), 0)
                 End If
 
                 total_volumen += Utilities.NZ(tbRes.Rows(j)(i * 4 + 1), 0)
@@ -709,7 +709,7 @@ Public Class ctlMain
                     Next
                     n = n * 3 + 2
                     tbT.Rows(j)(n) = tb.Rows(k)(4)
-                    If Not IsDBNull(tb.Rows(k)(3)) Then
+                    If Not IsDBNull(tb.Rows(k)(4)) Then
                         tbT.Rows(j)(n + 1) = Utilities.NZ(tb.Rows(k)(4), 0) - Utilities.NZ(tb.Rows(k)(5), 0)
                         tbT.Rows(j)(n + 2) = Convert.ToInt32(Utilities.NZ(tb.Rows(k)(4), 0)) - vector
                     End If

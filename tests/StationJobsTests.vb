@@ -346,6 +346,10 @@ Public Class StationJobsTests
             Click(f.Button1)
             Assert.Empty(d.Shown)
             Assert.True(f.dgvReport.RowCount > 0)
+            ' Every product earns 305 a unit on the 1st, so the volume-weighted margin is 305.
+            f.rbTotalMargin.Checked = True
+            Click(f.Button1)
+            Assert.Equal(305.0, CDbl(f.dgvReport.Rows(0).Cells("WAM").Value), 1)
             Click(f.butMontlyMargin)
             Assert.Empty(d.Shown)
             Assert.True(f.dgvMonthlyMargin.RowCount > 0)
