@@ -68,18 +68,21 @@ Public Class frmAutomaticsRules
                 If REGION <> drFila("Region").ToString.ToUpper.Trim Then
                     node2 = node1.Nodes.Add(drFila("Region"))
                     REGION = drFila("Region").ToString.ToUpper.Trim
+                    MARKET = ""
                     node2.SelectedImageKey = "WORLD.png"
                     node2.ImageKey = "WORLD.png"
                 End If
                 If MARKET <> drFila("Market").ToString.ToUpper.Trim Then
                     node3 = node2.Nodes.Add(drFila("Market"))
                     MARKET = drFila("Market").ToString.ToUpper.Trim
+                    SUBMARKET = ""
                     node3.SelectedImageKey = "WORLD.png"
                     node3.ImageKey = "WORLD.png"
                 End If
                 If SUBMARKET <> drFila("Submarket").ToString.ToUpper.Trim Then
                     nod3 = node3.Nodes.Add(drFila("Submarket"))
                     SUBMARKET = drFila("Submarket").ToString.ToUpper.Trim
+                    STORE = ""
                     nod3.SelectedImageKey = "WORLD.png"
                     nod3.ImageKey = "WORLD.png"
                 End If
@@ -173,6 +176,10 @@ L0:
             Exit Sub
         End If
         If RadioButton1.Checked = True Then
+            If Not IsNumeric(txtSpecific1.Text) Or Not IsNumeric(txtSpecific2.Text) Then
+                MsgBox("Please enter numeric values")
+                Exit Sub
+            End If
             ' Str always writes "." as the decimal separator, which SQL needs.
             strSql = "update RULES set Range1=" & Str(txtSpecific1.Text) & ",Range2=" & Str(txtSpecific2.Text) & "  where Benchmark=" & SqlText(cboBenchmark.Text) & " and Product_id= " & SqlText(cboProducts.SelectedValue) & " and ("
         Else
