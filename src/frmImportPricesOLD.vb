@@ -45,10 +45,12 @@ Partial Public Class frmImportPricesOld
         End If
 
         Dim xlApp As New Excel.Application
-        Dim xlWorkBook As Excel.Workbook = xlApp.Workbooks.Open(TextBox2.Text)
-        Dim xlWorkSheet As Excel.Worksheet = xlWorkBook.Worksheets(TextBox3.Text)
+        Dim xlWorkBook As Excel.Workbook = Nothing
+        Dim xlWorkSheet As Excel.Worksheet = Nothing
 
         Try
+            xlWorkBook = xlApp.Workbooks.Open(TextBox2.Text)
+            xlWorkSheet = xlWorkBook.Worksheets(TextBox3.Text)
             ' Only outlets with outl_id > 0 are loaded. The row filters below read table
             ' "NuevaTabla" from this set.
             Dim ds As DataSet = BD.QueryViewDataSet("select id,outl_id, region, title, address from " & "" & " OUTL_Match_Precios where outl_id>0 group by outl_id,region, title, address")
@@ -62,11 +64,11 @@ Partial Public Class frmImportPricesOld
                     ' Column 7 holds the price. Only rows where NZ gives 0 are processed; other
                     ' rows keep their price.
                     If NZ(xlWorkSheet.Cells(i, 7).Value, 0) = 0 Then
+                        Dim ordinaryImage As System.Drawing.Image = Nothing
                         Try
                             ' Photos are looked up in an img folder next to the workbook, by the
                             ' file name in column 6.
                             Dim theny As String = folder & "\img\" & xlWorkSheet.Cells(i, 6).Value
-                            Dim ordinaryImage As System.Drawing.Image
 
                             ordinaryImage = System.Drawing.Image.FromFile(folder & "\img\" & xlWorkSheet.Cells(i, 6).Value)
                             ' The canvas is at least 500x300, so a 120x80 photo lands on a 500x300
@@ -78,6 +80,7 @@ Partial Public Class frmImportPricesOld
                             ' Drawn at twice its size: a 200x100 photo covers 400x200 of the
                             ' 500x300 canvas.
                             g.DrawImage(ordinaryImage, New Rectangle(0, 0, ordinaryImage.Width * 2, ordinaryImage.Height * 2))
+                            g.Dispose()
                             ' The same temp file in the current directory is overwritten for every
                             ' row and deleted after matching.
                             bmp.Save(Directory.GetCurrentDirectory & "\test1.png", System.Drawing.Imaging.ImageFormat.Png)
@@ -88,7 +91,7 @@ Partial Public Class frmImportPricesOld
                             ' replaces it after removing "$" and line breaks.
                             If str1 Is Nothing Then
                             Else
-                                xlWorkSheet.Cells(i, 7).value = str1.ToString.Replace("$", "").Replace(vbCr, "").Replace(vbCrLf, "").Trim
+                                xlWorkSheet.Cells(i, 7).value = str1.ToString.Replace("$", "").Replace(vbCrLf, "").Replace(vbCr, "").Trim
                                 TextBox1.Text = str1
                             End If
 
@@ -105,6 +108,7 @@ Partial Public Class frmImportPricesOld
                             IO.File.Delete(Directory.GetCurrentDirectory & "\test1.png")
 
                         Catch ex As Exception
+                            If ordinaryImage IsNot Nothing Then ordinaryImage.Dispose()
                             ' Any failure in this row marks its address cell ERROR and blanks the
                             ' next row's address cell.
                             xlWorkSheet.Cells(i, 4).value = "ERROR"
@@ -127,13 +131,14 @@ Partial Public Class frmImportPricesOld
                             Dim r As New Rectangle(0, 0, Math.Max(PictureBox1.Image.Width, 500), Math.Max(PictureBox1.Image.Height, 300))
                             g.FillRectangle(Brushes.White, r)
                             g.DrawImage(PictureBox1.Image, New Rectangle(0, 0, PictureBox1.Image.Width * 2, PictureBox1.Image.Height * 2))
+                            g.Dispose()
                             bmp.Save(Directory.GetCurrentDirectory & "\test1.png", System.Drawing.Imaging.ImageFormat.Png)
                             bmp.Dispose()
 
                             Dim str1 As String = fncOCR_Text(Directory.GetCurrentDirectory & "\test1.png")
                             If str1 Is Nothing Then
                             Else
-                                xlWorkSheet.Cells(i, 7).value = str1.ToString.Replace("$", "").Replace(vbCr, "").Replace(vbCrLf, "").Trim
+                                xlWorkSheet.Cells(i, 7).value = str1.ToString.Replace("$", "").Replace(vbCrLf, "").Replace(vbCr, "").Trim
                                 TextBox1.Text = str1
                             End If
 
@@ -178,6 +183,11 @@ Partial Public Class frmImportPricesOld
                 xlWorkBook.Close(False)
                 System.Runtime.InteropServices.Marshal.ReleaseComObject(xlWorkBook)
                 xlWorkBook = Nothing
+                xlApp.Quit()
+                System.Runtime.InteropServices.Marshal.ReleaseComObject(xlApp)
+                xlApp = Nothing
+            End If
+            If xlApp IsNot Nothing Then
                 xlApp.Quit()
                 System.Runtime.InteropServices.Marshal.ReleaseComObject(xlApp)
                 xlApp = Nothing
