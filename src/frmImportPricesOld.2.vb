@@ -31,7 +31,9 @@ Partial Public Class frmImportPricesOld
                 xlWorksheet = xlWorkbook.Worksheets(TextBox3.Text)
             Catch ex As Exception
                 xlWorkbook.Close(False)
+                System.Runtime.InteropServices.Marshal.ReleaseComObject(xlWorkbook)
                 xlApp.Quit()
+                Runtime.InteropServices.Marshal.ReleaseComObject(xlApp)
                 MsgBox("no existe esa hoja")
                 Exit Sub
             End Try
@@ -44,10 +46,10 @@ Partial Public Class frmImportPricesOld
             Loop
             ' Skips at most two blank rows under the header to reach the first data row.
             Dim fila As Integer = 4 ''se inicia con 4 , asumiendo que que por estandar hay dos encabezados en la data
-            If xlWorksheet.Cells(fila, col).Value.ToString = "" Then ''loque busco aqui es un void Matrix
+            If Convert.ToString(xlWorksheet.Cells(fila, col).Value) = "" Then ''loque busco aqui es un void Matrix
                 fila = fila + 1
             End If
-            If xlWorksheet.Cells(fila, col).Value.ToString = "" Then
+            If Convert.ToString(xlWorksheet.Cells(fila, col).Value) = "" Then
                 fila = fila + 1
             End If
             ' Every cell below is read as "N - col", so the data columns are placed from the
@@ -64,7 +66,7 @@ Partial Public Class frmImportPricesOld
                     ' Column 25 supplies KC_ID and is not relative to col. Rows where it is empty
                     ' or 0 give no prices.
                     If NZ(xlWorksheet.Cells(fila, 25).Value, 0) <> 0 Then '' si tengo codigo del producto
-                        If Convert.ToString(xlWorksheet.Cells(fila, 12 - col).Value) <> "" Then 'fip Date
+                        If Convert.ToString(xlWorksheet.Cells(fila, 11 - col).Value) <> "" Then 'fip Date
                             DataInfo = dTEsheet.NewRow
                             DataInfo.Item(0) = xlWorksheet.Cells(fila, 25).Value
                             If DataInfo.Item(0) = 435 Then
@@ -250,10 +252,11 @@ Partial Public Class frmImportPricesOld
 
             MsgBox(ex.Message)
             If Not (xlWorkbook Is Nothing) Then
-                xlWorkbook.Save()
                 xlWorkbook.Close(False)
                 System.Runtime.InteropServices.Marshal.ReleaseComObject(xlWorkbook)
                 xlWorkbook = Nothing
+            End If
+            If Not (xlApp Is Nothing) Then
                 xlApp.Quit()
                 Runtime.InteropServices.Marshal.ReleaseComObject(xlApp)
                 xlApp = Nothing
