@@ -72,6 +72,7 @@ Partial Public Class frmImportPricesOld
             my_da_adaptador_local.InsertCommand.Parameters.Add("@Precio", OleDb.OleDbType.Double, 24, "Precio")
             my_da_adaptador_local.InsertCommand.Connection = Conexion_local
             my_da_adaptador_local.InsertCommand.Connection.Open()
+            Try
 
 
             ' Fill leaves rows Unchanged, and Update would then send nothing. SetAdded turns every
@@ -81,7 +82,9 @@ Partial Public Class frmImportPricesOld
             Next
 
             Dim affectedRows As Integer = my_da_adaptador_local.Update(Ds_SQL, "VOLUME_INTER")
-            my_da_adaptador_local.InsertCommand.Connection.Close()
+            Finally
+                my_da_adaptador_local.InsertCommand.Connection.Close()
+            End Try
 
 
 
@@ -101,20 +104,20 @@ Partial Public Class frmImportPricesOld
 
 
             ' IDs 1-3 are self service and 4-6 are full service. An empty Tipo_Producto counts as
-            ' self. A null one matches neither LIKE, so the row is dropped. Grouping by
-            ' Tipo_Producto gives one row per distinct type text, so "Self" and "" give two rows
-            ' for the same station and date. A summed Cantidad of 100 is stored as 378.54118.
-            BD2.ConsultInsert("insert into VOLUME(PRODUCT_ID,EDS_ID,[DATE],VOLUME) select 1, OUTL_ID, Fecha,  sum(Cantidad)* 3.7854118 as Cant FROM VOLUME_INTER where Producto='Activa 91' and (Tipo_Producto like '%Self%' or Tipo_Producto like '') group by OUTL_ID, Fecha, Producto,Tipo_Producto")
+            ' self. A null one matches neither LIKE, so the row is dropped. Grouping leaves out
+            ' Tipo_Producto, so "Self" and "" rows are summed into one row for the same station
+            ' and date. A summed Cantidad of 100 is stored as 378.54118.
+            BD2.ConsultInsert("insert into VOLUME(PRODUCT_ID,EDS_ID,[DATE],VOLUME) select 1, OUTL_ID, Fecha,  sum(Cantidad)* 3.7854118 as Cant FROM VOLUME_INTER where Producto='Activa 91' and (Tipo_Producto like '%Self%' or Tipo_Producto like '') group by OUTL_ID, Fecha, Producto")
 
-            BD2.ConsultInsert("insert into VOLUME(PRODUCT_ID,EDS_ID,[DATE],VOLUME) select 2, OUTL_ID, Fecha,  sum(Cantidad)* 3.7854118 as Cant FROM VOLUME_INTER where Producto='Activa 95' and  (Tipo_Producto like '%Self%' or Tipo_Producto like '') group by OUTL_ID, Fecha, Producto,Tipo_Producto")
+            BD2.ConsultInsert("insert into VOLUME(PRODUCT_ID,EDS_ID,[DATE],VOLUME) select 2, OUTL_ID, Fecha,  sum(Cantidad)* 3.7854118 as Cant FROM VOLUME_INTER where Producto='Activa 95' and  (Tipo_Producto like '%Self%' or Tipo_Producto like '') group by OUTL_ID, Fecha, Producto")
 
-            BD2.ConsultInsert("insert into VOLUME(PRODUCT_ID,EDS_ID,[DATE],VOLUME) select 3, OUTL_ID, Fecha,  sum(Cantidad)* 3.7854118 as Cant FROM VOLUME_INTER where Producto='Diesel' and (Tipo_Producto like '%Self%' or Tipo_Producto like '') group by OUTL_ID, Fecha, Producto,Tipo_Producto")
+            BD2.ConsultInsert("insert into VOLUME(PRODUCT_ID,EDS_ID,[DATE],VOLUME) select 3, OUTL_ID, Fecha,  sum(Cantidad)* 3.7854118 as Cant FROM VOLUME_INTER where Producto='Diesel' and (Tipo_Producto like '%Self%' or Tipo_Producto like '') group by OUTL_ID, Fecha, Producto")
 
-            BD2.ConsultInsert("insert into VOLUME(PRODUCT_ID,EDS_ID,[DATE],VOLUME) select 4, OUTL_ID, Fecha,  sum(Cantidad)* 3.7854118 as Cant FROM VOLUME_INTER where Producto='Activa 91' and Tipo_Producto like '%Full%' group by OUTL_ID, Fecha, Producto,Tipo_Producto")
+            BD2.ConsultInsert("insert into VOLUME(PRODUCT_ID,EDS_ID,[DATE],VOLUME) select 4, OUTL_ID, Fecha,  sum(Cantidad)* 3.7854118 as Cant FROM VOLUME_INTER where Producto='Activa 91' and Tipo_Producto like '%Full%' group by OUTL_ID, Fecha, Producto")
 
-            BD2.ConsultInsert("insert into VOLUME(PRODUCT_ID,EDS_ID,[DATE],VOLUME) select 5, OUTL_ID, Fecha,  sum(Cantidad)* 3.7854118 as Cant FROM VOLUME_INTER where Producto='Activa 95' and Tipo_Producto like '%Full%' group by OUTL_ID, Fecha, Producto,Tipo_Producto")
+            BD2.ConsultInsert("insert into VOLUME(PRODUCT_ID,EDS_ID,[DATE],VOLUME) select 5, OUTL_ID, Fecha,  sum(Cantidad)* 3.7854118 as Cant FROM VOLUME_INTER where Producto='Activa 95' and Tipo_Producto like '%Full%' group by OUTL_ID, Fecha, Producto")
 
-            BD2.ConsultInsert("insert into VOLUME(PRODUCT_ID,EDS_ID,[DATE],VOLUME) select 6, OUTL_ID, Fecha,  sum(Cantidad)* 3.7854118 as Cant FROM VOLUME_INTER where Producto='Diesel' and Tipo_Producto like '%Full%' group by OUTL_ID, Fecha, Producto,Tipo_Producto")
+            BD2.ConsultInsert("insert into VOLUME(PRODUCT_ID,EDS_ID,[DATE],VOLUME) select 6, OUTL_ID, Fecha,  sum(Cantidad)* 3.7854118 as Cant FROM VOLUME_INTER where Producto='Diesel' and Tipo_Producto like '%Full%' group by OUTL_ID, Fecha, Producto")
 
 
             ' The lowest Costo in the group is scaled by 1000, for example 0.85 becomes 850.
@@ -157,6 +160,7 @@ Partial Public Class frmImportPricesOld
 
 
             my_CON_BD.Open()
+            Try
 
 
             ' SELECT ... INTO creates the text file and fails if it already exists. File.Delete
@@ -170,7 +174,9 @@ Partial Public Class frmImportPricesOld
                                      "FROM VOLUME", my_CON_BD)
             cmd.ExecuteNonQuery()
 
-            my_CON_BD.Close()
+            Finally
+                my_CON_BD.Close()
+            End Try
 
 
             'Cost
@@ -179,6 +185,7 @@ Partial Public Class frmImportPricesOld
 
 
             my_CON_BD.Open()
+            Try
 
 
             System.IO.File.Delete(Directory.GetCurrentDirectory() & "\COST.csv")
@@ -188,13 +195,16 @@ Partial Public Class frmImportPricesOld
                                      "FROM COST", my_CON_BD)
             cmd.ExecuteNonQuery()
 
-            my_CON_BD.Close()
+            Finally
+                my_CON_BD.Close()
+            End Try
 
 
             my_CON_BD = New OleDb.OleDbConnection(Conn_String_access)
 
 
             my_CON_BD.Open()
+            Try
 
 
             System.IO.File.Delete(Directory.GetCurrentDirectory() & "\PRICE.csv")
@@ -205,7 +215,9 @@ Partial Public Class frmImportPricesOld
                                      "FROM PRICE2", my_CON_BD)
             cmd.ExecuteNonQuery()
 
-            my_CON_BD.Close()
+            Finally
+                my_CON_BD.Close()
+            End Try
 
 
             ' Backslashes are doubled because a MySQL string literal treats a backslash as an
