@@ -96,6 +96,7 @@ Partial Public Class frmImportPricesOld
 
             adapter.InsertCommand.Connection = connection
             adapter.InsertCommand.Connection.Open()
+            Try
             ' Rows loaded by Fill are Unchanged. Marking each one Added makes Update send an
             ' INSERT for every row; without this nothing is written.
             For Each row In myDateSet.Tables(0).Rows
@@ -108,7 +109,9 @@ Partial Public Class frmImportPricesOld
             Dim rowsAffected As Integer
             rowsAffected = adapter.Update(myDateSet, "PRICE_INTER")
 
-            adapter.InsertCommand.Connection.Close()
+            Finally
+                adapter.InsertCommand.Connection.Close()
+            End Try
 
 
             ' Rows whose code has no OUTL.PRICE_ID match keep OUTL_ID at 0 or null and are left
@@ -247,14 +250,18 @@ Partial Public Class frmImportPricesOld
             sda.InsertCommand.Parameters.Add("@Date", OleDbType.[Date], 24, "Date")
             sda.InsertCommand.Connection = conn
             sda.InsertCommand.Connection.Open()
+            Try
             sda.Update(PriceDataNew)
 
-            sda.InsertCommand.Connection.Close()
+            Finally
+                sda.InsertCommand.Connection.Close()
+            End Try
 
 
             Dim ODC2 As OleDb.OleDbCommand
             connection = New OleDbConnection(connectionString)
             connection.Open()
+            Try
 
             ' The text-driver SELECT INTO creates the file and fails if it already exists.
             ' File.Delete does not throw when the file is absent.
@@ -266,7 +273,9 @@ Partial Public Class frmImportPricesOld
             ' list below.
             ODC2 = New OleDb.OleDbCommand("Select PRODUCT_ID,KC_ID,Format(Date, ""yyyy-mm-dd"")  As `Date`,PRICE,Approved_Price,Recommended_Price INTO [Text;HDR=YES;DATABASE=" & System.IO.Directory.GetCurrentDirectory() & "\].PRICE.csv FROM PRICE", connection)
             ODC2.ExecuteNonQuery()
-            connection.Close()
+            Finally
+                connection.Close()
+            End Try
 
 
             ' Backslashes are doubled because MySQL string literals treat them as escapes. IGNORE
