@@ -18,6 +18,8 @@ Partial Public Class frmImportPricesOld
         ' the sheet name.
         dcmd.CommandText = "SELECT * FROM [" + TextBox3.Text + "$A3:ZZ]"
         da.SelectCommand = dcmd
+        Dim connection As OleDbConnection = Nothing
+        Dim connection2 As OleDbConnection = Nothing
         Try
             da.Fill(ds, "PRICE_INTER")
             'revisar fechas
@@ -55,7 +57,7 @@ Partial Public Class frmImportPricesOld
             Dim selectSQL As String = "SELECT * from PRICE_INTER WHERE 1=0"
             Dim insertSQL As String = "INSERT INTO PRICE_INTER(COD_SPDS, COND_CLI1,BANDERA, NOMBRE, DIRECCION, ZONA, DEPARTAMENTO,FECHA,HORA,SUPER, REGULAR, S_DIESEL, DIESEL, LPG, SUPER1, REGULAR1, S_DIESEL1, DIESEL1, LPG1) VALUES (@COD_SPDS, @COND_CLI1 , @BANDERA, @NOMBRE,@DIRECCION, @ZONA, @DEPARTAMENTO,@FECHA, @HORA,@SUPER, @REGULAR, @S_DIESEL, @DIESEL, @LPG, @SUPER1, @REGULAR1, @S_DIESEL1, @DIESEL1, @LPG1)"
 
-            Dim connection As New OleDbConnection(connectionString)
+            connection = New OleDbConnection(connectionString)
             Dim adapter2 As New OleDbDataAdapter(selectSQL, connection)
             adapter2.InsertCommand = New OleDbCommand(insertSQL)
             ' OLE DB parameters are matched by position, not name, so the Add order must follow
@@ -188,7 +190,7 @@ Partial Public Class frmImportPricesOld
             ' Parameter order must follow the VALUES list.
             insertSQL = "INSERT INTO PRICE(PRODUCT_ID, KC_ID, PRICE, [DATE]) VALUES (@PRODUCT_ID, @KC_ID, @PRICE, @Date)"
 
-            Dim connection2 As New OleDbConnection(connectionString)
+            connection2 = New OleDbConnection(connectionString)
             Dim adapter As New OleDbDataAdapter(selectSQL, connection2)
             adapter.InsertCommand = New OleDbCommand(insertSQL)
 
@@ -247,6 +249,9 @@ Partial Public Class frmImportPricesOld
 
         Catch ex As Exception
             MessageBox.Show("Import Failed, " + ex.Message)
+        Finally
+            If connection IsNot Nothing Then connection.Dispose()
+            If connection2 IsNot Nothing Then connection2.Dispose()
         End Try
     End Sub
 
