@@ -109,8 +109,8 @@ Partial Public Class frmImportPricesPanama
         Try
             'chequeo si la estacion tiene objetivos para GAS
             If EC(1) Or EC(2) Then
-                VGas = NZ(BD.ConsultView("select VolumeGoal,max(date) from(VOLUME_OBJ) " & _
-                                        " where EDS_ID=" & eds & " AND (Product_ID=1 or Product_ID=2) ").Rows(0)(0), 0)
+                VGas = NZ(BD.ConsultView("select (select VolumeGoal from(VOLUME_OBJ) " & _
+                                        " where EDS_ID=" & eds & " AND (Product_ID=1 or Product_ID=2) order by date desc limit 1) ").Rows(0)(0), 0)
                 If VGas = 0 Then
                     ' Crear objetivo de volumen segun promedio del historico
                     VGas = NZ(BD.ConsultView("select round(avg(tab1.sumVol),0) as AvgVol " & _
@@ -120,14 +120,15 @@ Partial Public Class frmImportPricesPanama
                                 " group by VOLUME.Date) as tab1;").Rows(0)(0), 0)
                     If VGas = 0 Then
                         EC(1) = False ' si falta volumen historico, no creo objetivos
+                        EC(2) = False
                     End If
                 End If
             End If
 
             'chequeo si la estacion tiene objetivos para lube
             If EC(3) Then
-                VLub = NZ(BD.ConsultView("select VolumeGoal,max(date) from(VOLUME_OBJ) " & _
-                    " where EDS_ID=" & eds & " AND (Product_ID=3) ").Rows(0)(0), 0)
+                VLub = NZ(BD.ConsultView("select (select VolumeGoal from(VOLUME_OBJ) " & _
+                    " where EDS_ID=" & eds & " AND (Product_ID=3) order by date desc limit 1) ").Rows(0)(0), 0)
                 If VLub = 0 Then
                     ' Crear objetivo de volumen segun promedio del historico
                     VLub = NZ(BD.ConsultView("select round(avg(tab1.sumVol),0) as AvgVol " & _
@@ -141,8 +142,8 @@ Partial Public Class frmImportPricesPanama
                 End If
             End If
             If EC(4) Then
-                VSinLub = NZ(BD.ConsultView("select VolumeGoal,max(date)  from(VOLUME_OBJ) " & _
-                      " where EDS_ID=" & eds & " AND (Product_ID=4) ").Rows(0)(0), 0)
+                VSinLub = NZ(BD.ConsultView("select (select VolumeGoal from(VOLUME_OBJ) " & _
+                      " where EDS_ID=" & eds & " AND (Product_ID=4) order by date desc limit 1) ").Rows(0)(0), 0)
                 If VSinLub = 0 Then
                     ' Crear objetivo de volumen segun promedio del historico
                     VSinLub = NZ(BD.ConsultView("select round(avg(tab1.sumVol),0) as AvgVol " & _
@@ -157,8 +158,8 @@ Partial Public Class frmImportPricesPanama
             End If
             'chequeo si la estacion tiene objetivos para diesel truck
             If EC(5) Then
-                VLPG = NZ(BD.ConsultView("select VolumeGoal,max(date) from(VOLUME_OBJ) " & _
-                                       " where EDS_ID=" & eds & " AND (Product_ID=5) ").Rows(0)(0), 0)
+                VLPG = NZ(BD.ConsultView("select (select VolumeGoal from(VOLUME_OBJ) " & _
+                                       " where EDS_ID=" & eds & " AND (Product_ID=5) order by date desc limit 1) ").Rows(0)(0), 0)
                 If VLPG = 0 Then
                     'crear objetivo de ventas en base al promedio
                     VLPG = NZ(BD.ConsultView("select round(avg(tab1.sumVol),0) as AvgVol " & _
@@ -172,9 +173,9 @@ Partial Public Class frmImportPricesPanama
                 End If
             End If
             If EC(6) Then
-                Dim dataAux As DataTable = BD.ConsultView("select VolumeGoal,max(date) from(VOLUME_OBJ) " & _
-                                       " where EDS_ID=" & eds & " AND (Product_ID=6) ")
-                If dataAux.Rows.Count = 0 Then
+                Dim dataAux As DataTable = BD.ConsultView("select (select VolumeGoal from(VOLUME_OBJ) " & _
+                                       " where EDS_ID=" & eds & " AND (Product_ID=6) order by date desc limit 1) ")
+                If dataAux.Rows.Count = 0 OrElse NZ(dataAux.Rows(0)(0), 0) = 0 Then
                     VGasNoble = NZ(BD.ConsultView("select round(avg(tab1.sumVol),0) as AvgVol " & _
                                   " from (select sum(Volume) As sumVol from(VOLUME) " & _
                                    " where EDS_ID=" & eds & " AND Date BETWEEN '" & Assembledate(fromDTP) & "'" & _
@@ -185,8 +186,7 @@ Partial Public Class frmImportPricesPanama
                         EC(6) = False
                     End If
                 Else
-                    ' A stored goal of 0 or null turns product 6 off for this run, with no
-                    ' fallback to the historical average.
+                    ' A stored goal other than 0 or null is used as it is.
                     VGasNoble = NZ(dataAux.Rows(0)(0), 0)
                     If VGasNoble = 0 Then
                         EC(6) = False
@@ -210,7 +210,7 @@ Partial Public Class frmImportPricesPanama
             'si la estacion tiene clave de gas
             If EC(1) Or EC(2) Then
                 'chequeo si hay objetivo para esa fecha
-                If ConsultView("select count(*) from VOLUME_OBJ where EDS_ID=" & eds & " and  (Product_ID=1 or Product_ID=2)  and Date = '" & Assembledate(Ctr) & "'").Rows(0)(0) > 0 Then
+                If ConsultView("select count(*) from VOLUME_OBJ where EDS_ID=" & eds & " and  Product_ID=1  and Date = '" & Assembledate(Ctr) & "'").Rows(0)(0) > 0 Then
 
                     ConsultUpdate("VOLUME_OBJ", " VolumeGoal=" & VGas, "EDS_ID=" & eds & " and Product_ID=1 and Date='" & Assembledate(Ctr) & "'")
 
