@@ -187,12 +187,12 @@ Partial Public Class frmImportPricesPanama
             BD.ConsultInsert("INSERT IGNORE INTO VOLUME_FORECASTED(EDS_ID,Product_ID,DATE,Target_Volume,AVG1) SELECT EDS_ID,Product_ID,DATE,Target_Volume,AVG1 FROM VOLUME_INTER ")
             ' The inner select is wrapped in a derived table because MySQL will not delete from a
             ' table that is also read directly in the subquery.
-            BD.ConsultDelete("VOLUME_FORECASTED WHERE ID IN  (SELECT tab1.ID  FROM (  SELECT VOLUME_FORECASTED.ID  FROM VOLUME_FORECASTED INNER JOIN VOLUME On VOLUME.EDS_ID= VOLUME_FORECASTED.EDS_ID And VOLUME.Product_ID= VOLUME_FORECASTED.Product_ID And VOLUME.Date= VOLUME_FORECASTED.Date AND (VOLUME.Target_Volume IS NOT NULL OR VOLUME.Target_Volume <>0 )) As tab1)")
+            BD.ConsultDelete("VOLUME_FORECASTED WHERE ID IN  (SELECT tab1.ID  FROM (  SELECT VOLUME_FORECASTED.ID  FROM VOLUME_FORECASTED INNER JOIN VOLUME On VOLUME.EDS_ID= VOLUME_FORECASTED.EDS_ID And VOLUME.Product_ID= VOLUME_FORECASTED.Product_ID And VOLUME.Date= VOLUME_FORECASTED.Date AND (VOLUME.Target_Volume IS NOT NULL AND VOLUME.Target_Volume <>0 )) As tab1)")
 
 
             ' Failures are judged only on the end date: outlets still without a target on that
             ' day.
-            Dim dt3 As DataTable = BD.ConsultView("Select MODEL.Name FROM MODEL INNER JOIN (Select DISTINCT VOLUME.EDS_ID  FROM VOLUME WHERE (VOLUME.Target_Volume Is NULL Or Target_Volume=0) And VOLUME.Date = '" & AssembleDate(dtpTo6.Value) & "' ) AS tab ON tab.eds_id= MODEL.EDS_ID AND MODEL.eds_id=KC_ID")
+            Dim dt3 As DataTable = BD.ConsultView("Select MODEL.Name FROM MODEL INNER JOIN (Select DISTINCT VOLUME.EDS_ID  FROM VOLUME WHERE (VOLUME.Target_Volume Is NULL Or Target_Volume=0) And VOLUME.Date = '" & AssembleDate(dtpTo6.Value) & "'" & If(ids = "0", "", " And VOLUME.EDS_ID IN (" & ids & ")") & " ) AS tab ON tab.eds_id= MODEL.EDS_ID AND MODEL.eds_id=KC_ID")
 
             If dt3.Rows.Count > 0 Then
                 Dim cadena As String = ""
@@ -206,6 +206,12 @@ Partial Public Class frmImportPricesPanama
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
+            If xlappl IsNot Nothing Then
+                xlworksheet = Nothing
+                xlBook = Nothing
+                xlappl.Quit()
+                xlappl = Nothing
+            End If
         End Try
     End Sub
 
