@@ -69,6 +69,7 @@ Partial Public Class frmImportPricesPanama
 
             data_adapter.InsertCommand.Connection = conn
             data_adapter.InsertCommand.Connection.Open()
+            Try
 
             ' Setting the row state after filling the rows is a weird thing to do but it works
             For Each row In dtExcel.Tables(0).Rows
@@ -79,7 +80,9 @@ Partial Public Class frmImportPricesPanama
 
             Dim rows_added As Integer =
                 data_adapter.Update(dtExcel, "VOLUME_INTER")
+            Finally
             data_adapter.InsertCommand.Connection.Close()
+            End Try
 
             ' Rows whose code has no match in OUTL are not touched by this update. The check below
             ' treats outl_id=0 as unmatched.
@@ -131,6 +134,7 @@ Partial Public Class frmImportPricesPanama
 
 
             ' Exporting to CSV
+            Try
             conn = New OleDbConnection(provider)
             conn.Open()
             ' SELECT ... INTO a text file fails if the file already exists.
@@ -157,7 +161,9 @@ Partial Public Class frmImportPricesPanama
             Dim SQLPRICE2 As New OleDbCommand("Select PRODUCT_ID,KC_ID,Format(Date, ""yyyy-mm-dd"")  As `Date`,PRICE,Approved_Price,Recommended_Price INTO [Text;HDR=YES;DATABASE=" & IO.Directory.GetCurrentDirectory() & "\].PRICE.csv FROM PRICE2", conn)
             SQLPRICE2.ExecuteNonQuery()
 
+            Finally
             conn.Close()
+            End Try
             ' IGNORE skips rows that collide with a unique key already in MySQL, so existing rows
             ' are kept rather than replaced. IGNORE 1 LINES drops the header row that HDR=YES
             ' writes. The path sits inside a MySQL string literal, so backslashes and quotes are
