@@ -216,8 +216,11 @@ Partial Public Class frmImportPricesPanama
             Next
 
             Dim total As Integer = 0
-            total = price_inter_adapter.Update(dsPrice, "PRICE_INTER")
-            price_inter_adapter.InsertCommand.Connection.Close()
+            Try
+                total = price_inter_adapter.Update(dsPrice, "PRICE_INTER")
+            Finally
+                price_inter_adapter.InsertCommand.Connection.Close()
+            End Try
 
             'Call updating of outl_id in PRICE_INTER
             Dim updatePriceInter As String
@@ -369,14 +372,17 @@ Partial Public Class frmImportPricesPanama
             'upload to DB with LOAD DATA
             conn = New OleDbConnection(data_source)
             conn.Open()
-            ' SELECT ... INTO a text file creates the file, so any earlier PRICE.csv is removed
-            ' first.
-            System.IO.File.Delete(Directory.GetCurrentDirectory & "\PRICE.csv")
-            ' This exports the whole local PRICE table, with the date formatted as yyyy-mm-dd. The
-            ' column order here must match the column list of the LOAD DATA below.
-            Dim cmd2 As New OleDbCommand("Select PRODUCT_ID,KC_ID,Format(Date, ""yyyy-mm-dd"")  As `Date`,PRICE,Approved_Price,Recommended_Price INTO [Text;HDR=YES;DATABASE=" & Directory.GetCurrentDirectory & "\].PRICE.csv FROM PRICE", conn)
-            cmd2.ExecuteNonQuery()
-            conn.Close()
+            Try
+                ' SELECT ... INTO a text file creates the file, so any earlier PRICE.csv is removed
+                ' first.
+                System.IO.File.Delete(Directory.GetCurrentDirectory & "\PRICE.csv")
+                ' This exports the whole local PRICE table, with the date formatted as yyyy-mm-dd. The
+                ' column order here must match the column list of the LOAD DATA below.
+                Dim cmd2 As New OleDbCommand("Select PRODUCT_ID,KC_ID,Format(Date, ""yyyy-mm-dd"")  As `Date`,PRICE,Approved_Price,Recommended_Price INTO [Text;HDR=YES;DATABASE=" & Directory.GetCurrentDirectory & "\].PRICE.csv FROM PRICE", conn)
+                cmd2.ExecuteNonQuery()
+            Finally
+                conn.Close()
+            End Try
 
             ' IGNORE skips rows whose key already exists in the target instead of replacing them.
             ' IGNORE 1 LINES drops the header row written by HDR=YES. Backslashes in the path are
