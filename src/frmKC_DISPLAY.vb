@@ -54,6 +54,12 @@ Public Class frmKC_DISPLAY
     End Sub
 
     Private Sub cboProducts_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboProducts.SelectedIndexChanged
+        For i As Integer = 0 To Me.DataGridView1.Rows.Count - 1
+            If DataGridView1.Rows(i).Cells("KC").Tag = "Changed" Then
+                If MsgBox("Desea guardar los cambios ? ", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, " Cambiando Producto ") = MsgBoxResult.Yes Then saveIt()
+                Exit For
+            End If
+        Next
         ' Clearing the source does not remove the unbound KC column, so all remaining columns are
         ' dropped first; the count is read once because RemoveAt(0) shrinks it.
         Me.DataGridView1.DataSource = Nothing
@@ -120,6 +126,7 @@ Public Class frmKC_DISPLAY
                     ' saveIt clears every tag, so after Yes no further prompt follows.
                     saveIt()
                 End If
+                Exit For
             End If
         Next
     End Sub
