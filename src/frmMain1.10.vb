@@ -200,7 +200,7 @@ Partial Public Class frmMain1
             End If
             If dgvMyInfoProducts.Rows(i).Cells("ProductName").Value.ToString.ToUpper = prod4name Then
                 dgvMyInfoPrice.Rows(i).Cells("PriceRecom").Value = op_p4
-                dgvMyInfoPrice.Rows(i).Cells("Volume").Value = Equi4
+                dgvMyInfoVolume.Rows(i).Cells("Volume").Value = Equi4
                 dgvMyInfoVolume.Rows(i).Cells("VolumeRecom").Value = op_v4 + Target4
                 If op_v4 = 0 Then
                     dgvMyInfoPrice.Rows(i).Cells("Metodo").Value = "Out"
@@ -214,7 +214,7 @@ Partial Public Class frmMain1
             End If
             If dgvMyInfoProducts.Rows(i).Cells("ProductName").Value.ToString.ToUpper = prod5name Then
                 dgvMyInfoPrice.Rows(i).Cells("PriceRecom").Value = op_p5
-                dgvMyInfoPrice.Rows(i).Cells("Volume").Value = Equi5
+                dgvMyInfoVolume.Rows(i).Cells("Volume").Value = Equi5
                 dgvMyInfoVolume.Rows(i).Cells("VolumeRecom").Value = op_v5 + Target5
 
                 If op_v5 = 0 Then
@@ -229,7 +229,7 @@ Partial Public Class frmMain1
             End If
             If dgvMyInfoProducts.Rows(i).Cells("ProductName").Value.ToString.ToUpper = prod6name Then
                 dgvMyInfoPrice.Rows(i).Cells("PriceRecom").Value = op_p6
-                dgvMyInfoPrice.Rows(i).Cells("Volume").Value = Equi6
+                dgvMyInfoVolume.Rows(i).Cells("Volume").Value = Equi6
                 dgvMyInfoVolume.Rows(i).Cells("VolumeRecom").Value = op_v6 + Target6
 
 
@@ -279,7 +279,7 @@ Partial Public Class frmMain1
         For IDX = 0 To dgvMyInfoPrice.RowCount - 1
 
             If dgvMyInfoPrice.Rows(IDX).Cells("ProductId").Value > 0 AndAlso Single.TryParse(Convert.ToString(dgvMyInfoPrice.Rows(IDX).Cells("PriceRecom").Value), precioRecom) Then
-                BD.ConsultUpdate("update PRICE set  Recommended_Price=" & precioRecom & " where kc_id=" & ctl.GetEDS_ID & " and Product_id= " & dgvMyInfoPrice.Rows(IDX).Cells("ProductId").Value & " and date='" & Utilities.AssembleDate(TodayDate) & "'")
+                BD.ConsultUpdate("update PRICE set  Recommended_Price=" & precioRecom.ToString(System.Globalization.CultureInfo.InvariantCulture) & " where kc_id=" & ctl.GetEDS_ID & " and Product_id= " & dgvMyInfoPrice.Rows(IDX).Cells("ProductId").Value & " and date='" & Utilities.AssembleDate(TodayDate) & "'")
             End If
         Next
 
@@ -293,7 +293,7 @@ Partial Public Class frmMain1
 
         Cursor.Current = Cursors.WaitCursor
         Optimizacion()
-        Cursor.Current = Cursors.UpArrow
+        Cursor.Current = Cursors.Default
 
 
     End Sub
@@ -322,8 +322,8 @@ Partial Public Class frmMain1
 
         Dim delta_p As Single
 
-        ' Stops one row short of RowCount, so the last grid row is never processed.
-        For i = 0 To dgvMyInfoProducts.RowCount - 2
+        ' Runs through every grid row, up to RowCount - 1.
+        For i = 0 To dgvMyInfoProducts.RowCount - 1
 
             ' Rows with ProductID 0 are left exactly as they were.
             If dgvMyInfoProducts.Rows(i).Cells("ProductID").Value <> 0 Then
@@ -340,11 +340,18 @@ Partial Public Class frmMain1
                     delta_p = (dgvMyInfoVolume.Rows(i).Cells("PriceRecom").Value - dgvMyInfoVolume.Rows(i).Cells("Price").Value) / dgvMyInfoVolume.Rows(i).Cells("Price").Value
                     dgvMyInfoVolume.Rows(i).Cells("VolumeRecom").Value = delta_p * E_EC3 * Equi3 * Math.Exp((Math.Abs(E_EC3 * delta_p)) / 2.5) + Target3
                 End If
-                ' Only products 1 to 4 get a new volume here. Products 5 and 6 keep their previous
-                ' VolumeRecom but still get fresh deltas and margins.
+                ' Products 1 to 6 all get a new volume here, then fresh deltas and margins.
                 If dgvMyInfoProducts.Rows(i).Cells("ProductName").Value.ToString.ToUpper = prod4name Then
                     delta_p = (dgvMyInfoVolume.Rows(i).Cells("PriceRecom").Value - dgvMyInfoVolume.Rows(i).Cells("Price").Value) / dgvMyInfoVolume.Rows(i).Cells("Price").Value
                     dgvMyInfoVolume.Rows(i).Cells("VolumeRecom").Value = delta_p * E_EC4 * Equi4 * Math.Exp((Math.Abs(E_EC4 * delta_p)) / 2.5) + Target4
+                End If
+                If dgvMyInfoProducts.Rows(i).Cells("ProductName").Value.ToString.ToUpper = prod5name Then
+                    delta_p = (dgvMyInfoVolume.Rows(i).Cells("PriceRecom").Value - dgvMyInfoVolume.Rows(i).Cells("Price").Value) / dgvMyInfoVolume.Rows(i).Cells("Price").Value
+                    dgvMyInfoVolume.Rows(i).Cells("VolumeRecom").Value = delta_p * E_EC5 * Equi5 * Math.Exp((Math.Abs(E_EC5 * delta_p)) / 2.5) + Target5
+                End If
+                If dgvMyInfoProducts.Rows(i).Cells("ProductName").Value.ToString.ToUpper = prod6name Then
+                    delta_p = (dgvMyInfoVolume.Rows(i).Cells("PriceRecom").Value - dgvMyInfoVolume.Rows(i).Cells("Price").Value) / dgvMyInfoVolume.Rows(i).Cells("Price").Value
+                    dgvMyInfoVolume.Rows(i).Cells("VolumeRecom").Value = delta_p * E_EC6 * Equi6 * Math.Exp((Math.Abs(E_EC6 * delta_p)) / 2.5) + Target6
                 End If
 
                 dgvMyInfoPrice.Rows(i).Cells("PriceDelta").Value = Utilities.NZ(dgvMyInfoPrice.Rows(i).Cells("PriceRecom").Value, 0) - Utilities.NZ(dgvMyInfoPrice.Rows(i).Cells("Price").Value, 0)
