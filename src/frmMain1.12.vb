@@ -15,8 +15,8 @@ Partial Public Class frmMain1
     Private Sub TreeView1_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TreeView1.MouseUp
         If e.Button = MouseButtons.Right Then
             Dim P As System.Drawing.Point = New System.Drawing.Point(e.X, e.Y)
-            ' The node under the pointer is selected only while the menu is shown, then the
-            ' previous selection is put back. Levels 1 to 3 get the submarket menu, level 4 the
+            ' The node under the pointer is selected while the menu is shown; once the menu has
+            ' closed the previous selection is put back. Levels 1 to 3 get the submarket menu, level 4 the
             ' station menu, and level 0 none.
             Dim chooseNode As TreeNode = Me.TreeView1.GetNodeAt(P)
             If Not (chooseNode Is Nothing) Then
@@ -31,11 +31,21 @@ Partial Public Class frmMain1
                         Me.menuStrip.Show(Me.TreeView1, P)
                     Case 3
                         Me.cmsSubmercado.Show(Me.TreeView1, P)
+                    Case Else
+                        Me.TreeView1.SelectedNode = m_OldSelectNode
+                        Me.m_OldSelectNode = Nothing
                 End Select
-                Me.TreeView1.SelectedNode = m_OldSelectNode
-                Me.m_OldSelectNode = Nothing
             End If
         End If
+    End Sub
+
+    Private Sub TreeMenu_Closed(ByVal sender As Object, ByVal e As ToolStripDropDownClosedEventArgs) Handles cmsSubmercado.Closed, menuStrip.Closed
+        Me.BeginInvoke(New MethodInvoker(AddressOf RestoreOldSelection))
+    End Sub
+
+    Private Sub RestoreOldSelection()
+        Me.TreeView1.SelectedNode = m_OldSelectNode
+        Me.m_OldSelectNode = Nothing
     End Sub
     Private Sub tsmSubmercadoGraficar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmSubmercadoGraficar.Click
         Dim selectedNode As TreeNode = TreeView1.SelectedNode
@@ -71,8 +81,9 @@ Partial Public Class frmMain1
             CreateGrapVolAdjust(zcgVolumenObjetivo, TreeView1.SelectedNode.Text)
             SetSize(Me.zcgVolumenObjetivo)
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
-        Cursor.Current = Cursors.UpArrow
+        Cursor.Current = Cursors.Default
     End Sub
 
     Function oneDaymore(ByVal Date1 As Date) As Date
@@ -240,7 +251,7 @@ Partial Public Class frmMain1
                 For i As Integer = 0 To NumDays - 1
                     .Columns(i * 3 + 1).DisplayIndex = i + 1
                     .Columns(i * 3 + 2).DisplayIndex = NumDays + 1 + i
-                    .Columns(i * 3 + 3).DisplayIndex = NumDays + 4 + i
+                    .Columns(i * 3 + 3).DisplayIndex = 2 * NumDays + 1 + i
                 Next
             ElseIf rbMonthlyMargin.Checked = True Then ' Margin
                 For i As Integer = 0 To NumDays - 1
@@ -319,7 +330,7 @@ Partial Public Class frmMain1
 
             If e.ColumnIndex > 0 And e.ColumnIndex < (dgvMonthlyMargin.ColumnCount - 1) Then
                 e.CellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-                If ((e.ColumnIndex + 2) Mod Days = 0) And e.ColumnIndex > 0 And e.ColumnIndex < (dgvMonthlyMargin.ColumnCount - 1) Then
+                If ((e.ColumnIndex + 2) Mod 3 = 0) And e.ColumnIndex > 0 And e.ColumnIndex < (dgvMonthlyMargin.ColumnCount - 1) Then
                     e.CellStyle.Format = "##"
                     If NZ(e.Value, 0) = 0 Then
                     ElseIf e.Value >= 100 Then
@@ -378,10 +389,10 @@ Partial Public Class frmMain1
 
             ' Seed values come from rows dated before the start day. With no such row the seed is
             ' 0, so days before the first real price are inserted as 0.
-            Price1 = CSng(NZ(BD.ConsultView("select PRICE, max(Date) from PRICE where KC_ID=" & kc & " and Product_ID=1  and Date < '" & AssembleDate(tempDate1) & "' order by  Date desc").Rows(0).Item(0), 0))
-            Price2 = CSng(NZ(BD.ConsultView("select PRICE, max(Date) from PRICE where KC_ID=" & kc & " and Product_ID=2  and Date < '" & AssembleDate(tempDate1) & "' order by  Date desc").Rows(0).Item(0), 0))
-            Price3 = CSng(NZ(BD.ConsultView("select PRICE, max(Date) from PRICE where KC_ID=" & kc & " and Product_ID=3  and Date < '" & AssembleDate(tempDate1) & "' order by  Date desc").Rows(0).Item(0), 0))
-            Price4 = CSng(NZ(BD.ConsultView("select PRICE, max(Date) from PRICE where KC_ID=" & kc & " and Product_ID=4  and Date < '" & AssembleDate(tempDate1) & "' order by  Date desc").Rows(0).Item(0), 0))
+            Price1 = CSng(NZ(BD.ConsultView("select (select PRICE from PRICE where KC_ID=" & kc & " and Product_ID=1  and Date < '" & AssembleDate(tempDate1) & "' order by  Date desc limit 1)").Rows(0).Item(0), 0))
+            Price2 = CSng(NZ(BD.ConsultView("select (select PRICE from PRICE where KC_ID=" & kc & " and Product_ID=2  and Date < '" & AssembleDate(tempDate1) & "' order by  Date desc limit 1)").Rows(0).Item(0), 0))
+            Price3 = CSng(NZ(BD.ConsultView("select (select PRICE from PRICE where KC_ID=" & kc & " and Product_ID=3  and Date < '" & AssembleDate(tempDate1) & "' order by  Date desc limit 1)").Rows(0).Item(0), 0))
+            Price4 = CSng(NZ(BD.ConsultView("select (select PRICE from PRICE where KC_ID=" & kc & " and Product_ID=4  and Date < '" & AssembleDate(tempDate1) & "' order by  Date desc limit 1)").Rows(0).Item(0), 0))
 
             Dim dtaux As DataTable
             While tempDate1 <= tempDate2
