@@ -59,7 +59,7 @@ Partial Public Class frmMain1
             Fila = tba.Select("Date='" & AssembleDate(date1) & "'")
             If Fila.Length > 0 And NN > 0 Then
                 If NZ(Fila(0)("Volume"), 0) < NN * 0.8 Or NZ(Fila(0)("Volume"), 0) > NN * 1.2 Then
-                    value = Fila(0)("Volume")
+                    value = NZ(Fila(0)("Volume"), 0)
                     ' Writing the weekday average back into tba means later days' windows, and the
                     ' forecast input in the second loop, see the smoothed volume instead of the
                     ' outlier.
@@ -79,10 +79,14 @@ Partial Public Class frmMain1
         Do Until date_aux > date2
             dv_aux = New DataView(tba, "Date >= '" & DateAdd("d", -28, date_aux) & "' and Date < '" & date_aux & "'", "", DataViewRowState.CurrentRows)
             tb2 = dv_aux.ToTable()
+            ' A separate ctlMain is used so that setting this station does not change the EDS_ID
+            ' held by the shared ctl.
+            Dim ctl_aux As ctlMain = New ctlMain
+            ctl_aux.SetEDS_ID(eds)
             ' The workbook needs exactly 28 daily volumes (B11:B38), so a shorter history takes
             ' the 7-day path and skips the forecast.
             If tb2.Rows.Count < 28 Then
-                ctl.returnAVGVolumen(DateAdd("d", -7, date_aux), date_aux, Product_ID)
+                avg = NZ(ctl_aux.returnAVGVolumen(DateAdd("d", -7, date_aux), date_aux, Product_ID).Rows(0)(0), 0)
             Else
                 avg = 0
                 Try
@@ -112,14 +116,10 @@ Partial Public Class frmMain1
                         End With
                     End With
                 Catch ex As Exception
-
+                    avg = NZ(ctl_aux.returnAVGVolumen(DateAdd("d", -7, date_aux), date_aux, Product_ID).Rows(0)(0), 0)
                 End Try
             End If
             cont = cont + 1
-            ' A separate ctlMain is used so that setting this station does not change the EDS_ID
-            ' held by the shared ctl.
-            Dim ctl_aux As ctlMain = New ctlMain
-            ctl_aux.SetEDS_ID(eds)
             ctl_aux.UpdateTarget(avg, date_aux, Product_ID)
 
             date_aux = oneDaymore(date_aux)
@@ -167,6 +167,7 @@ Partial Public Class frmMain1
         ' The workbook is opened once and kept in xlBook because winter_Fix_Anomalies reads it for
         ' every station and product.
         xlappl = New Excel.Application
+        Try
         With xlappl
             .Visible = False
             xlBook = .Workbooks.Open(AppDomain.CurrentDomain.BaseDirectory & "winter.dorvanex")
@@ -197,15 +198,19 @@ Partial Public Class frmMain1
             Next
 
         Next
+        Finally
+        If Me.xlBook IsNot Nothing Then
         With Me.xlBook
             ' Closing without saving leaves the forecasting file on disk unchanged for the next
             ' run.
             .Close(False)
         End With
+        End If
         Me.xlworksheet = Nothing
         Me.xlBook = Nothing
         Me.xlappl.Quit()
         Me.xlappl = Nothing
+        End Try
 
     End Sub
 
@@ -381,8 +386,9 @@ Partial Public Class frmMain1
     End Function
 
     Private Sub butUpdateVolOBJ_Click(sender As Object, e As EventArgs) Handles butUpdateModelVolOBJ.Click
-        ' AndAlso keeps CDbl from running on an empty box.
-        If txtAvg_Volume.Text.Length > 0 AndAlso CDbl(txtAvg_Volume.Text) > 0 Then
+        ' AndAlso keeps the value from being parsed on an empty box.
+        Dim volObj As Double
+        If txtAvg_Volume.Text.Length > 0 AndAlso Double.TryParse(txtAvg_Volume.Text, volObj) AndAlso volObj > 0 Then
             ctl.UpdateMODELVolObj(cboProducts.SelectedValue, txtAvg_Volume.Text, fromDTP.Value, ToDTP.Value, False)
         Else
             MsgBox("Por favor llene la casilla de texto.")

@@ -338,6 +338,23 @@ Public Class BatchTests
         Dim avg1 = Db.Scalar("SELECT AVG1 FROM demo.VOLUME WHERE EDS_ID=100 AND Product_ID=1 AND Date = CURDATE() - INTERVAL 8 DAY")
         Assert.InRange(CDbl(avg1), 3000.0, 5000.0)
     End Sub
+
+    <Fact>
+    Public Sub WinterWithAShortHistoryTargetsTheWeeksAverage()
+        Seed()
+        Db.Exec("DELETE FROM demo.VOLUME WHERE Date < CURDATE() - INTERVAL 10 DAY")
+        Db.PlaceWinterBook()
+        Using d As New Dialogs, f = Main(d)
+            f.fromDTP.Value = Today.AddDays(-1)
+            f.ToDTP.Value = Today.AddDays(-1)
+            f.WinterToolStripMenuItem.PerformClick()
+            Assert.Equal({"done"}, d.Shown)
+        End Using
+        ' Under 28 days of history the target is the last week's average of the daily gasoline totals.
+        Dim week = Db.Scalar("SELECT ROUND(AVG(s)) FROM (SELECT SUM(Volume) s FROM demo.VOLUME WHERE EDS_ID=100 AND Product_ID IN (1, 2) " &
+                             "AND Date BETWEEN CURDATE() - INTERVAL 8 DAY AND CURDATE() - INTERVAL 1 DAY GROUP BY Date) t")
+        Assert.Equal(CDbl(week), CDbl(Db.Scalar("SELECT Target_Volume FROM demo.VOLUME WHERE EDS_ID=100 AND Product_ID=1 AND Date = CURDATE() - INTERVAL 1 DAY")))
+    End Sub
     <Fact>
     Public Sub ElasticityOfAStationScalesItsScoreInItsArea()
         Seed()
