@@ -78,7 +78,7 @@ Partial Public Class frmMain1
         ' Runs after binding because the grid's columns are created from the table when it is
         ' bound.
         If chbVsOSMensual.Checked = False Then dgvVsSO.Columns("Days").Visible = False
-        Cursor.Current = Cursors.UpArrow
+        Cursor.Current = Cursors.Default
     End Sub
 
     Private Sub dgvZeroAxes_CellFormatting(sender As System.Object, e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgvVsSO.CellFormatting
