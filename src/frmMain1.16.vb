@@ -198,7 +198,7 @@ Partial Public Class frmMain1
         Next
 
 
-        Cursor.Current = Cursors.UpArrow
+        Cursor.Current = Cursors.Default
 
         If msgStr.Length > 0 Then
             MsgBox(msgStr & vbCrLf)
@@ -441,9 +441,10 @@ FIN:
 
         If e.Button = Windows.Forms.MouseButtons.Right Then
 
-            Dim pt As New Point(e.X, e.Y)
+            Dim cellRect As Rectangle = dgvOptSub.GetCellDisplayRectangle(e.ColumnIndex, e.RowIndex, False)
+            Dim pt As New Point(cellRect.X + e.X, cellRect.Y + e.Y)
             ' A right-click on the header row stores -1. The detail handler then fails inside its
-            ' Try and does nothing.
+            ' Try and only shows the error.
             rowIndexBatch = e.RowIndex
             cmsBatchOPT.Show(dgvOptSub, pt)
         End If
@@ -458,11 +459,11 @@ FIN:
             ' Cell 0 holds "EDS_ID/Name". For example, "12/Main" gives id "12" and name "Main". A
             ' name containing "/" keeps only its part before the slash.
             Dim info = dgvOptSub.Rows(rowIndexBatch).Cells(0).Value.ToString.Split("/"c)
+            lblStationName.Text = "Outlet " & info(1) & "(" & info(0) & ")"
             ctl.SetEDS_ID(info(0))
             Optimizacion()
-            lblStationName.Text = "Outlet " & info(1) & "(" & info(0) & ")"
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
 
