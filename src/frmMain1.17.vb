@@ -20,7 +20,8 @@ Partial Public Class frmMain1
         End If
 
 
-        ' A tree node must be selected, because SelectedNode is read without a check.
+        ' Without a selected tree node there is no station to draw.
+        If TreeView1.SelectedNode Is Nothing Then Exit Sub
         EDS_NOMBRE = TreeView1.SelectedNode.Text
         Dim EDS_ID As Integer
 
@@ -67,6 +68,7 @@ Partial Public Class frmMain1
         ' SeqNum order.
         For i As Integer = 0 To coor.Rows.Count - 1
             points.Add(New GMap.NET.PointLatLng(Double.Parse(coor.Rows(i)("lat").ToString), Double.Parse(coor.Rows(i)("lon").ToString)))
+            Last = coor.Rows(i)("ZONE_ID")
         Next
 
         Dim polygon As New GMapPolygon(points, "polygon")
@@ -343,11 +345,10 @@ Partial Public Class frmMain1
                 ' ToDTP.
                 If DtNew.Rows.Count > 50 Then
                     Dim lastDate As Date = DtNew.Rows(DtNew.Rows.Count - 1)("date")
-                    ' This is declared Integer, so a fractional price is rounded to a whole number
-                    ' for the tail, while the gap rows above keep the stored value.
-                    Dim lastPrice As Integer = DtNew.Rows(DtNew.Rows.Count - 1)("price")
+                    ' The tail keeps the stored value, like the gap rows above.
+                    Dim lastPrice As Object = DtNew.Rows(DtNew.Rows.Count - 1)("price")
                     If lastDate > ToDTP.Value.AddDays(-14) Then
-                        While lastDate < ToDTP.Value
+                        While lastDate < ToDTP.Value.Date
                             lastDate = lastDate.AddDays(1)
                             BD.ConsultInsert(OUTL_ID.ToString & "," & j.ToString & ",'" & AssembleDate(lastDate) & "'," & lastPrice, "PRICE(KC_ID,Product_ID,Date,PRICE)")
                         End While
