@@ -48,7 +48,7 @@ Partial Public Class frmMain1
                           " and PRICE.DATE=APPROVED.DATE " & _
                          "SET PRICE.Approved_Price = APPROVED.PRICE_RECOM," & _
                          " PRICE.Recommended_Price = APPROVED.PRICE_RECOM" & _
-                         " WHERE APPROVED.APPROVED=true and  APPROVED.ID>=" & lastApprovedID)
+                         " WHERE APPROVED.APPROVED=true and  APPROVED.ID>" & lastApprovedID)
 
     End Sub
 
@@ -116,7 +116,8 @@ Partial Public Class frmMain1
     End Sub
 
     Private Sub Button8_Click(sender As System.Object, e As System.EventArgs) Handles butUpdateVolOBJ.Click
-        If txtAvg_Volume.Text.Length > 0 AndAlso txtAvg_Volume.Text > 0 Then
+        Dim avgVolume As Double
+        If txtAvg_Volume.Text.Length > 0 AndAlso Double.TryParse(txtAvg_Volume.Text, avgVolume) AndAlso avgVolume > 0 Then
             ctl.UpdateVolObj(cboProducts.SelectedValue, CInt(txtAvg_Volume.Text), ToDTP.Value.AddDays(-1), ToDTP.Value)
         Else
             MsgBox("Por favor llene la casilla de texto.")
@@ -271,22 +272,22 @@ Partial Public Class frmMain1
         ' Check if both products from EDS and from Every KC are set in the model.
         Dim dtComp As DataTable = BD.ConsultView("SET @outlid=" & edS_id.ToString & ";  SELECT *  FROM(  " _
                                                 & "SELECT MODEL.KC_ID , Price " _
-                                                & "FROM MODEL left JOIN PRICE ON PRICE.KC_ID = MODEL.KC_ID And  DATE = '" & Utilities.AssembleDate(TodayDate) & "' AND Product_id=1  " _
+                                                & "FROM MODEL left JOIN PRICE ON PRICE.KC_ID = MODEL.KC_ID And  DATE = '" & Utilities.AssembleDate(TodaysDate) & "' AND Product_id=1  " _
                                                 & "WHERE MODEL.eds_Id=@outlid  AND  MODEL.eds_Id<>MODEL.kc_id AND Active=1 AND KC_P1=1  union  " _
                                                 & "SELECT MODEL.KC_ID , Price " _
-                                                & "FROM MODEL left JOIN PRICE ON PRICE.KC_ID = MODEL.KC_ID AND  DATE = '" & Utilities.AssembleDate(TodayDate) & "' AND Product_id=2  " _
+                                                & "FROM MODEL left JOIN PRICE ON PRICE.KC_ID = MODEL.KC_ID AND  DATE = '" & Utilities.AssembleDate(TodaysDate) & "' AND Product_id=2  " _
                                                 & "WHERE MODEL.eds_Id=@outlid  And  MODEL.eds_Id<>MODEL.kc_id And Active=1 And KC_P2=1  union  " _
                                                 & "SELECT MODEL.KC_ID , Price " _
-                                                & "FROM MODEL left JOIN PRICE ON PRICE.KC_ID = MODEL.KC_ID And  DATE = '" & Utilities.AssembleDate(TodayDate) & "' AND Product_id=3  " _
+                                                & "FROM MODEL left JOIN PRICE ON PRICE.KC_ID = MODEL.KC_ID And  DATE = '" & Utilities.AssembleDate(TodaysDate) & "' AND Product_id=3  " _
                                                 & "WHERE MODEL.eds_Id=@outlid  AND  MODEL.eds_Id<>MODEL.kc_id AND Active=1 AND KC_P3=1  union  " _
                                                 & "SELECT MODEL.KC_ID , Price " _
-                                                & "FROM MODEL left JOIN PRICE ON PRICE.KC_ID = MODEL.KC_ID AND  DATE = '" & Utilities.AssembleDate(TodayDate) & "' AND Product_id=4  " _
+                                                & "FROM MODEL left JOIN PRICE ON PRICE.KC_ID = MODEL.KC_ID AND  DATE = '" & Utilities.AssembleDate(TodaysDate) & "' AND Product_id=4  " _
                                                 & "WHERE MODEL.eds_Id=@outlid  And  MODEL.eds_Id<>MODEL.kc_id And Active=1 And KC_P4=1  union  " _
                                                 & "SELECT MODEL.KC_ID , Price " _
-                                                & "FROM MODEL left JOIN PRICE ON PRICE.KC_ID = MODEL.KC_ID And  DATE = '" & Utilities.AssembleDate(TodayDate) & "' AND Product_id=5  " _
+                                                & "FROM MODEL left JOIN PRICE ON PRICE.KC_ID = MODEL.KC_ID And  DATE = '" & Utilities.AssembleDate(TodaysDate) & "' AND Product_id=5  " _
                                                 & "WHERE MODEL.eds_Id=@outlid  AND  MODEL.eds_Id<>MODEL.kc_id AND Active=1 AND KC_P5=1  union  " _
                                                 & "Select MODEL.KC_ID ,  Price " _
-                                                & "FROM MODEL left JOIN PRICE ON PRICE.KC_ID = MODEL.KC_ID And  DATE = '" & Utilities.AssembleDate(TodayDate) & "' AND Product_id=6   " _
+                                                & "FROM MODEL left JOIN PRICE ON PRICE.KC_ID = MODEL.KC_ID And  DATE = '" & Utilities.AssembleDate(TodaysDate) & "' AND Product_id=6   " _
                                                 & "WHERE MODEL.eds_Id=@outlid  And  MODEL.eds_Id<>MODEL.kc_id And Active=1 And KC_P6=1 " _
                                                 & ") AS tab1  WHERE tab1.price Is null")
 
