@@ -156,7 +156,7 @@ Partial Public Class frmMain1
             iRow.ProductID = 0
             ' Both inserts use the same index, so the subtotal ends up just above the blank row.
             ' The blank is left out when the table had exactly two rows.
-            If (rowLimit <> 1) And (vInfoRowsCount = False) Then
+            If (vInfoRowsCount = False) Then
                 dts.Rows.InsertAt(iRow, rowAuxDeleted)
             End If
 
