@@ -583,7 +583,6 @@ Partial Public Class frmMain1
                                     End If
                                 Case 2
                                     If KC2.Checked Then
-                                        If row_count = myPriceDS.Tables(0).Rows.Count - 1 Then KC2_List.Add(myDate, Row("Price"))
                                         Dim myCurve As LineItem = myPane.AddCurve(KC_Brand & "-" & KC_Name, KC2_List, Color.Brown, SymbolType.Square)
                                         Logo_Line(KC_Brand, myCurve)
                                         myCurve.Line.Width = 2
@@ -768,7 +767,7 @@ Partial Public Class frmMain1
 
             ' The height is put into the SQL text as a constant column, so every holiday row
             ' carries the same value.
-            holidays_dt = BD.ConsultView("select Name, Date, " & Max * 0.9 & " as Holiday from HOLIDAYS where date between " & "'" & AssembleDate(fromDTP.Value) & "'" & " AND " & "'" & AssembleDate(ToDTP.Value) & "'")
+            holidays_dt = BD.ConsultView("select Name, Date, " & (Max * 0.9).ToString(System.Globalization.CultureInfo.InvariantCulture) & " as Holiday from HOLIDAYS where date between " & "'" & AssembleDate(fromDTP.Value) & "'" & " AND " & "'" & AssembleDate(ToDTP.Value) & "'")
 
             ' Holidays are added after AxisChange, so they play no part in the computed axis
             ' range.
