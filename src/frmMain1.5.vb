@@ -11,11 +11,10 @@ Partial Public Class frmMain1
 
         ' Look for a brand logo, if not use the pump.
         If System.IO.File.Exists(Logos_Dir & KC_Brand & ".png") Then
-            ' FromFile returns an Image that Option Strict Off narrows to Bitmap; the file stays
-            ' locked while the image exists.
-            C1 = Bitmap.FromFile(Logos_Dir & KC_Brand & ".png", True)
+            ' The logo is copied into memory so the file is not kept locked.
+            C1 = Load_Logo(Logos_Dir & KC_Brand & ".png")
         Else
-            C1 = Bitmap.FromFile(Logos_Dir & "Pumpicon.png", True)
+            C1 = Load_Logo(Logos_Dir & "Pumpicon.png")
         End If
         myCurve.Symbol.Size = 8
         myCurve.Symbol.Border.IsVisible = False
@@ -23,6 +22,12 @@ Partial Public Class frmMain1
         myCurve.Symbol.Fill = New ZedGraph.Fill(C1, System.Drawing.Drawing2D.WrapMode.Clamp)
 
     End Sub
+
+    Private Shared Function Load_Logo(ByVal path As String) As System.Drawing.Bitmap
+        Using img As System.Drawing.Image = System.Drawing.Image.FromFile(path, True)
+            Return New System.Drawing.Bitmap(img)
+        End Using
+    End Function
 
 
 End Class
