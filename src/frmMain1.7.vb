@@ -143,7 +143,7 @@ Partial Public Class frmMain1
                     For r = 0 To .RowCount - 1
                         ' A column stays visible only if some row passes this test, so with no
                         ' rows at all every column from index 1 on is hidden.
-                        If Not IsDBNull(.Rows(r).Cells(i).Value) Or IsDBNull(.Rows(r).Cells(i).Value.ToString <> "") Then
+                        If .Rows(r).Cells(i).Value IsNot Nothing AndAlso Not IsDBNull(.Rows(r).Cells(i).Value) AndAlso .Rows(r).Cells(i).Value.ToString <> "" Then
                             Visible = True
                             Exit For
                         End If
@@ -333,16 +333,16 @@ Partial Public Class frmMain1
 
     Private Sub tsbFirstNode_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbFirstNode.Click
         ClearAll()
-        ' The selected node must have a parent, since the jump goes to its first sibling.
-        TreeView1.SelectedNode = TreeView1.SelectedNode.Parent.FirstNode
+        ' The jump goes to the first sibling of the selected node.
+        TreeView1.SelectedNode = If(TreeView1.SelectedNode.Parent Is Nothing, TreeView1.Nodes(0), TreeView1.SelectedNode.Parent.FirstNode)
         TreeView1.Focus()
         If TreeView1.SelectedNode.Level = 4 Then Me.Populate_from_Tree_Selection(TreeView1.SelectedNode.Tag, TreeView1.SelectedNode.Text)
     End Sub
 
     Private Sub tsbLastNode_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbLastNode.Click
         ClearAll()
-        ' The selected node must have a parent, since the jump goes to its last sibling.
-        TreeView1.SelectedNode = TreeView1.SelectedNode.Parent.LastNode
+        ' The jump goes to the last sibling of the selected node.
+        TreeView1.SelectedNode = If(TreeView1.SelectedNode.Parent Is Nothing, TreeView1.Nodes(TreeView1.Nodes.Count - 1), TreeView1.SelectedNode.Parent.LastNode)
         TreeView1.Focus()
         If TreeView1.SelectedNode.Level = 4 Then Me.Populate_from_Tree_Selection(TreeView1.SelectedNode.Tag, TreeView1.SelectedNode.Text)
     End Sub
@@ -381,9 +381,9 @@ Partial Public Class frmMain1
                     MsgBox("Must Select a valid node...", MsgBoxStyle.OkOnly)
             End Select
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
-        Cursor.Current = Cursors.UpArrow
+        Cursor.Current = Cursors.Default
     End Sub
 
     Private Sub ToolStripButton7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -445,7 +445,7 @@ Partial Public Class frmMain1
         ' Editing is enabled after either branch, even when a message box stopped the load.
         butDataEdit.Enabled = True
 
-        Cursor.Current = Cursors.UpArrow
+        Cursor.Current = Cursors.Default
     End Sub
 
 
@@ -496,7 +496,7 @@ Partial Public Class frmMain1
                 MsgBox("Must Select a valid node...", MsgBoxStyle.OkOnly)
         End Select
 
-        Cursor.Current = Cursors.UpArrow
+        Cursor.Current = Cursors.Default
         Return
     End Sub
 
