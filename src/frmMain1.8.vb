@@ -46,10 +46,9 @@ Partial Public Class frmMain1
                 e.CellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
 
                 If IsNumeric(e.Value) Then
-                    ' CInt rounds before the test, so only values that round to -1 or below turn
-                    ' red. For example, -0.4 and -0.5 round to 0 and keep the default colour,
-                    ' while -0.6 is shown in red.
-                    If CInt(e.Value) < 0 Then
+                    ' The value is tested without rounding, so any value below zero turns
+                    ' red. For example, -0.4 and -0.5 are shown in red, as is -0.6.
+                    If CDbl(e.Value) < 0 Then
                         'COLOR VALUE FORE_RED
                         e.CellStyle.ForeColor = Color.Red
                         e.CellStyle.SelectionBackColor = Color.DarkRed
@@ -57,7 +56,7 @@ Partial Public Class frmMain1
                 End If
             End If
 
-            If e.ColumnIndex = dgvMyInfoMarge.Columns.Item("Marge").Index Then
+            If sender Is dgvMyInfoMarge AndAlso e.ColumnIndex = dgvMyInfoMarge.Columns.Item("Marge").Index Then
                 If Not e.Value Is Nothing Then
                     cell = dgvMyInfoMarge.Rows.Item(e.RowIndex).Cells(e.ColumnIndex)
                     ' The tooltip shows margin per unit of volume, e.g. Marge 1500 over Volume
@@ -69,7 +68,7 @@ Partial Public Class frmMain1
             End If
 
 
-            If e.ColumnIndex = dgvMyInfoMarge.Columns.Item("MargeRecom").Index Then
+            If sender Is dgvMyInfoMarge AndAlso e.ColumnIndex = dgvMyInfoMarge.Columns.Item("MargeRecom").Index Then
                 If Not e.Value Is Nothing Then
                     cell = dgvMyInfoMarge.Rows.Item(e.RowIndex).Cells(e.ColumnIndex)
                     cell.ToolTipText = "" & (Utilities.NZ(e.Value, 0) / Utilities.NZ(dgvMyInfoMarge.Rows.Item(e.RowIndex).Cells("VolumeRecom").Value, 1))
@@ -78,7 +77,7 @@ Partial Public Class frmMain1
             End If
 
 
-            If e.ColumnIndex = dgvMyInfoPrice.Columns.Item("PriceDelta").Index Then
+            If sender Is dgvMyInfoPrice AndAlso e.ColumnIndex = dgvMyInfoPrice.Columns.Item("PriceDelta").Index Then
                 If Not e.Value Is Nothing Then
                     cell = dgvMyInfoPrice.Rows.Item(e.RowIndex).Cells(e.ColumnIndex)
                     ' The tooltip shows the delta as a percentage of the price, e.g. delta 0.05 on
@@ -130,8 +129,8 @@ Partial Public Class frmMain1
             If e.ColumnIndex > 4 And Not IsDBNull(e.Value) And e.ColumnIndex < 10 Then
 
                 e.CellStyle.Format = "f4"
-                ' The same rounding applies here: a model value of -0.3000 is not painted red.
-                If CInt(Utilities.EsNumero(CStr(e.Value))) < 0 Then
+                ' No rounding applies here either: a model value of -0.3000 is painted red.
+                If CDbl(Utilities.EsNumero(CStr(e.Value))) < 0 Then
                     e.CellStyle.ForeColor = Color.Red
                     e.CellStyle.SelectionBackColor = Color.DarkRed
                 End If
@@ -193,13 +192,14 @@ Partial Public Class frmMain1
             Next i
             dgvDataEnter.Columns("Email").ReadOnly = False
             ' This line is reached only if the update and the reload did not throw. Any failure is
-            ' swallowed, and the button keeps its previous state.
+            ' reported, and the button keeps its previous state.
             tbEmail.Enabled = True
 
         Catch ex As Exception
+            MsgBox("Couldn't load the list" & vbCrLf & ex.Message)
         End Try
 
-        Cursor.Current = Cursors.UpArrow
+        Cursor.Current = Cursors.Default
     End Sub
 
 
