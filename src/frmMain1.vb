@@ -108,12 +108,15 @@ Partial Public Class frmMain1
                 If TRegion <> RowData("Region").ToString.ToUpper.Trim() Then
                     nodeRegion = nodet.Nodes.Add(RowData("Region"))
                     TRegion = RowData("Region").ToString.ToUpper.Trim
+                    TLocation = ""
+                    TSubmarket = ""
                     nodeRegion.SelectedImageKey = "WORLD.png"
                     nodeRegion.ImageKey = "WORLD.png"
                 End If
                 If TLocation <> RowData("Market").ToString.ToUpper.Trim Then
                     nodeTempo = nodeRegion.Nodes.Add(RowData("Market"))
                     TLocation = RowData("Market").ToString.ToUpper.Trim
+                    TSubmarket = ""
                     nodeTempo.SelectedImageKey = "WORLD.png"
                     nodeTempo.ImageKey = "WORLD.png"
                 End If
@@ -121,14 +124,15 @@ Partial Public Class frmMain1
                 If TSubmarket <> RowData("Submarket").ToString.ToUpper.Trim Then
                     nodeSubmarket = nodeTempo.Nodes.Add(RowData("Submarket"))
                     TSubmarket = RowData("Submarket").ToString.ToUpper.Trim
+                    Tstation = ""
                     nodeSubmarket.SelectedImageKey = "WORLD.png"
                     nodeSubmarket.ImageKey = "WORLD.png"
                 End If
                 ' Station names are compared as returned, without trimming or case folding. A null
                 ' name counts as an empty string here.
                 If Tstation <> NZ(RowData("NAME"), "") Then
-                    nodeEDS = nodeSubmarket.Nodes.Add(RowData("NAME"))
-                    Tstation = RowData("NAME")
+                    nodeEDS = nodeSubmarket.Nodes.Add(NZ(RowData("NAME"), ""))
+                    Tstation = NZ(RowData("NAME"), "")
                     nodeEDS.Tag = RowData("eds_id").ToString
 
                     ' The brand text plus ".png" must match a key in ImageList1 for the station to
