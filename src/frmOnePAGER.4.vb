@@ -27,7 +27,7 @@ Partial Public Class frmOnePAGER
                             comboBCGa.SelectedValue = IIf(IsDBNull(dr.Item(comboBCGa.Tag)), 0, dr.Item(comboBCGa.Tag)).ToString
                         End If
                     End If
-                    If NZ(dr.Item(comboBCGa.Tag)) <> NZ(dr2.Item(comboBCGa.Tag)) Then
+                    If comboBCGa.Tag <> "" AndAlso NZ(dr.Item(comboBCGa.Tag)) <> NZ(dr2.Item(comboBCGa.Tag)) Then
                         If IsDBNull(dr2.Item(comboBCGa.Tag)) Then
                             ToolTip1.SetToolTip(comboBCGa, "NULL")
                         Else
@@ -132,6 +132,7 @@ Partial Public Class frmOnePAGER
         Panel1.DrawToBitmap(MyImage, Panel1.ClientRectangle)
         ' The panel image is drawn 20 units in from the page's top-left corner.
         e.Graphics.DrawImage(MyImage, 20, 20)
+        MyImage.Dispose()
         Me.BackColor = Color.WhiteSmoke
 
     End Sub
