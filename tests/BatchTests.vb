@@ -216,11 +216,11 @@ Public Class BatchTests
     <Fact>
     Public Sub ComplianceComparesRecommendedWithLaterPrices()
         Seed()
-        ' Approved for day -5 at the price of day -6 (one day before): followed. Day -9 (four days
-        ' before) is 30 higher.
+        ' Approved for day -6 at the price of day -5 (one day later): followed. Day -2 (four days
+        ' later) is 30 higher.
         Db.Exec("INSERT INTO demo.APPROVED (DATE_APPROVED, Date, PRODUCT_ID, EDS_ID, METHOD, PRICE, PRICE_RECOM, APPROVED) " &
-                "SELECT NOW(), CURDATE() - INTERVAL 5 DAY, 1, 100, 'OPT', 3600, PRICE, 1 FROM demo.PRICE WHERE KC_ID=100 AND Product_ID=1 AND Date=CURDATE() - INTERVAL 6 DAY")
-        Db.Exec("UPDATE demo.PRICE SET PRICE = (SELECT PRICE_RECOM + 30 FROM demo.APPROVED) WHERE KC_ID=100 AND Product_ID=1 AND Date=CURDATE() - INTERVAL 9 DAY")
+                "SELECT NOW(), CURDATE() - INTERVAL 6 DAY, 1, 100, 'OPT', 3600, PRICE, 1 FROM demo.PRICE WHERE KC_ID=100 AND Product_ID=1 AND Date=CURDATE() - INTERVAL 5 DAY")
+        Db.Exec("UPDATE demo.PRICE SET PRICE = (SELECT PRICE_RECOM + 30 FROM demo.APPROVED) WHERE KC_ID=100 AND Product_ID=1 AND Date=CURDATE() - INTERVAL 2 DAY")
         Using d As New Dialogs, f = Main(d)
             f.TreeView1.SelectedNode = Station(f, 100)
             f.ComplianceToolStripMenuItem.PerformClick()
