@@ -91,9 +91,9 @@ Public Class frmPricesCeiling
 
 
                 BD.ConsultInsert("INSERT INTO PRICES_CEILING_INFO(GAS_95,GAS_91,DSL,PRICE_CEILING_ID,AREA_PRICE_CEILING_ID) values ( " & _
-                                 CDec(Utilities.NZ(DataGridView1.Rows(pos).Cells("GAS_95").Value, 0)) & "," & _
-                                 CDec(Utilities.NZ(DataGridView1.Rows(pos).Cells("GAS_91").Value, 0)) & "," & _
-                                 CDec(Utilities.NZ(DataGridView1.Rows(pos).Cells("DSL").Value, 0)) & "," & _
+                                 CDec(Utilities.NZ(DataGridView1.Rows(pos).Cells("GAS_95").Value, 0)).ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & _
+                                 CDec(Utilities.NZ(DataGridView1.Rows(pos).Cells("GAS_91").Value, 0)).ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & _
+                                 CDec(Utilities.NZ(DataGridView1.Rows(pos).Cells("DSL").Value, 0)).ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & _
                                  PRICE_CEILING_ID & "," & CLng(Utilities.NZ(DataGridView1.Rows(pos).Cells("ID").Value, 0)) & ")")
             End If
 
