@@ -237,6 +237,10 @@ Public Class frmReviewNewPrices
             & " WHERE MARKETS.Name LIKE '" & SqlText(BD.getBDname) & "' AND SURVEY.Procesed=3 AND (PROD1>0 or PROD2>0 or PROD3>0 or PROD4>0  or PROD5>0 or PROD6>0 or PROD7>0 or PROD8>0) order by USERS.NAME,  SURVEY.SURVEY_DATE,EDS.OUTL_ID ")
 
         Me.DataGridView1.DataSource = t
+        Me.DataGridView1.Columns("SURVEY_ID").Visible = False
+        For Each c As DataGridViewColumn In Me.DataGridView1.Columns
+            c.ReadOnly = (c.Name <> "Select")
+        Next
     End Sub
  
 End Class
