@@ -44,7 +44,7 @@ Public Class frmUpdatePriceID
     Private Sub but_Save_Click(sender As Object, e As EventArgs) Handles but_Save.Click
         Try
             Dim tb As DataTable = ds.Tables("OUTL")
-            DataGridView1.BindingContext(tb).EndCurrentEdit()
+            bsource.EndEdit()
             ' Only changed rows are sent. On an error the message is shown and the form stays open
             ' with the edits kept.
             da.Update(tb)
