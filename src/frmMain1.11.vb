@@ -40,7 +40,7 @@ Partial Public Class frmMain1
         dgvModelBenchmark.ReadOnly = True
         dgvModel.ReadOnly = True
         tbSave.Enabled = False
-        Cursor.Current = Cursors.UpArrow
+        Cursor.Current = Cursors.Default
     End Sub
 
     Private Sub dgvModel_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvModel.CellEndEdit
@@ -91,7 +91,7 @@ Partial Public Class frmMain1
         dgvReport.DataSource = Nothing
         dgvReport.DataSource = dv
 
-        Cursor.Current = Cursors.UpArrow
+        Cursor.Current = Cursors.Default
     End Sub
 
 
@@ -192,7 +192,7 @@ Partial Public Class frmMain1
 
         butDataSave.Enabled = False
         dgvData.ReadOnly = True
-        Cursor.Current = Cursors.UpArrow
+        Cursor.Current = Cursors.Default
     End Sub
 
     Private Sub cboProducts_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboProducts.SelectedValueChanged

@@ -360,7 +360,7 @@ Partial Public Class frmMain1
             TreeView1.SelectedNode = e.Node
         End If
         lblStationName.Text = Me.Text
-        Cursor.Current = Cursors.UpArrow
+        Cursor.Current = Cursors.Default
 
     End Sub
 
