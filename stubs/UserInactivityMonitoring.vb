@@ -1,5 +1,5 @@
 ' Stand-in for the UserInactivityMonitoring library (MonitorCreator, MonitorType, IInactivityMonitor) used by
-' frmMain1.2.vb. It watches the program's own keyboard and mouse messages through an IMessageFilter and
+' frmMain1.Tree.vb. It watches the program's own keyboard and mouse messages through an IMessageFilter and
 ' raises Elapsed after Interval ms without input, and Reactivated on the first input after that.
 Imports System.ComponentModel
 Imports System.Diagnostics
