@@ -17,7 +17,7 @@ Partial Public Class Frm_NewQuery
     ''' Keeps the layer-name box and create-layer button visible only while TS_CkBX_Layer is
     ''' checked.
     ''' </summary>
-    Private Sub ToolStripCheckBox1_CheckedChanged(sender As Object, e As EventArgs) Handles TS_CkBX_Layer.CheckedChanged
+    Private Sub TS_CkBX_Layer_CheckedChanged(sender As Object, e As EventArgs) Handles TS_CkBX_Layer.CheckedChanged
         ' Both controls read the same Checked value, so neither is shown without the other.
         TS_TXT_LAYER_NAME.Visible = TS_CkBX_Layer.Checked
         TS_BTN_CREATE_LAYER.Visible = TS_CkBX_Layer.Checked

@@ -140,7 +140,7 @@ Partial Public Class Frm_NewQuery
         End If
     End Sub
 
-    Private Sub ToolStripMenuItem3_Click(sender As Object, e As EventArgs) Handles TS_MNU_MAP.Click
+    Private Sub TS_MNU_MAP_Click(sender As Object, e As EventArgs) Handles TS_MNU_MAP.Click
         'Get coordinates
         'Center the map according to the selected coordinates
         If DataGridView1.Columns.Contains("LATY_NUM") Then
@@ -209,7 +209,7 @@ Partial Public Class Frm_NewQuery
     End Sub
 
 
-    Private Sub ToolStripButton2_Click_1(sender As Object, e As EventArgs) Handles TS_btn_leaflet.Click
+    Private Sub TS_btn_leaflet_Click(sender As Object, e As EventArgs) Handles TS_btn_leaflet.Click
 
     End Sub
 

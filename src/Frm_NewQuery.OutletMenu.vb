@@ -335,7 +335,7 @@ Partial Public Class Frm_NewQuery
         mouseLocation = location
     End Sub
 
-    Private Sub ToolStripButton4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TS_btn_CollapseGrid.Click
+    Private Sub TS_btn_CollapseGrid_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TS_btn_CollapseGrid.Click
         ' Tag 1 means the grid panel is showing. Any other Tag, including none, restores it.
         If TS_btn_CollapseGrid.Tag = 1 Then
             SplitContainerAdv1.Panel2Collapsed = True
@@ -383,7 +383,7 @@ Partial Public Class Frm_NewQuery
 
     End Function
 
-    Private Sub ToolStripButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TS_btn_Run_Query.Click
+    Private Sub TS_btn_Run_Query_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TS_btn_Run_Query.Click
         Try
             'this is used in case to make sure that a user will never run a query with * = "" in which case could throw a server crash
             If ApplicationEmpresaUser <> "DORVANEX" Then

@@ -186,7 +186,7 @@ Partial Public Class Frm_NewQuery
         End Try
     End Sub
 
-    Private Sub ToolStripMenuItem4_Click(sender As Object, e As EventArgs) Handles TS_MNU_Item_FindAddress.Click
+    Private Sub TS_MNU_Item_FindAddress_Click(sender As Object, e As EventArgs) Handles TS_MNU_Item_FindAddress.Click
         Try
             TS_StatusLabel1.Text = "Search starts..."
             For Each Dgw As DataGridViewRow In DataGridView1.Rows

@@ -105,7 +105,7 @@ Public Class MyPhotos
     ''' Existence is checked again on every click, so a photo removed after the form loaded falls
     ''' back to the logo instead of failing the download.
     ''' </summary>
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click
+    Private Sub ToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click
         If Web_Exist(Photos_Dir & nSubjectNum & "A.JPG") Then
             Dim oldImage As Image = PictureBox1.Image
             PictureBox1.Image = GetImageFromURL(Photos_Dir & nSubjectNum & "A.JPG")
@@ -116,7 +116,7 @@ Public Class MyPhotos
         End If
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton2.Click
+    Private Sub ToolStripButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton2.Click
         If Web_Exist(Photos_Dir & nSubjectNum & "B.JPG") Then
             Dim oldImage As Image = PictureBox1.Image
             PictureBox1.Image = GetImageFromURL(Photos_Dir & nSubjectNum & "B.JPG")
@@ -127,7 +127,7 @@ Public Class MyPhotos
         End If
     End Sub
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton3.Click
+    Private Sub ToolStripButton3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton3.Click
         If Web_Exist(Photos_Dir & nSubjectNum & "C.JPG") Then
             Dim oldImage As Image = PictureBox1.Image
             PictureBox1.Image = GetImageFromURL(Photos_Dir & nSubjectNum & "C.JPG")
@@ -138,7 +138,7 @@ Public Class MyPhotos
         End If
     End Sub
 
-    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton4.Click
+    Private Sub ToolStripButton4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton4.Click
         If Web_Exist(Photos_Dir & nSubjectNum & "D.JPG") Then
             Dim oldImage As Image = PictureBox1.Image
             PictureBox1.Image = GetImageFromURL(Photos_Dir & nSubjectNum & "D.JPG")
@@ -149,7 +149,7 @@ Public Class MyPhotos
         End If
     End Sub
 
-    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton5.Click
+    Private Sub ToolStripButton5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton5.Click
         If Web_Exist(Photos_Dir & nSubjectNum & "E.JPG") Then
             Dim oldImage As Image = PictureBox1.Image
             PictureBox1.Image = GetImageFromURL(Photos_Dir & nSubjectNum & "E.JPG")
@@ -160,7 +160,7 @@ Public Class MyPhotos
         End If
     End Sub
 
-    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton6.Click
+    Private Sub ToolStripButton6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton6.Click
         If Web_Exist(Photos_Dir & nSubjectNum & "F.JPG") Then
             Dim oldImage As Image = PictureBox1.Image
             PictureBox1.Image = GetImageFromURL(Photos_Dir & nSubjectNum & "F.JPG")
@@ -171,7 +171,7 @@ Public Class MyPhotos
         End If
     End Sub
 
-    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton7.Click, ToolStripButton7.DoubleClick
+    Private Sub ToolStripButton7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton7.Click, ToolStripButton7.DoubleClick
         If Web_Exist(Photos_Dir & nSubjectNum & "G.JPG") Then
             Dim oldImage As Image = PictureBox1.Image
             PictureBox1.Image = GetImageFromURL(Photos_Dir & nSubjectNum & "G.JPG")

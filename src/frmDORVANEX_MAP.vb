@@ -477,7 +477,7 @@ tsZoom12.Click, tsZoom13.Click, tsZoom14.Click, tsZoom15.Click, tsZoom16.Click, 
     ''' <summary>
     ''' Despite its name, this handler is wired to Ckbx_OUTL_SQUARES.
     ''' </summary>
-    Private Sub CheckBox1_CheckedChanged(sender As Object, e As EventArgs) Handles Ckbx_OUTL_SQUARES.CheckedChanged
+    Private Sub Ckbx_OUTL_SQUARES_CheckedChanged(sender As Object, e As EventArgs) Handles Ckbx_OUTL_SQUARES.CheckedChanged
         objectsSquare.IsVisibile = Ckbx_OUTL_SQUARES.Checked
         DORVANEXMap.Refresh()
     End Sub

@@ -8,7 +8,7 @@ Partial Public Class frmImportPricesPanama
     Inherits Syncfusion.Windows.Forms.MetroForm
 
 
-    Private Sub Button8_Click(ByVal sender As Object, ByVal e As EventArgs) Handles butStep6.Click
+    Private Sub butStep6_Click(ByVal sender As Object, ByVal e As EventArgs) Handles butStep6.Click
 
         Try
 

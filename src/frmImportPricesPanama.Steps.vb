@@ -265,7 +265,7 @@ Partial Public Class frmImportPricesPanama
 
     End Sub
 
-    Private Sub Button9_Click(sender As Object, e As EventArgs) Handles butStep4.Click
+    Private Sub butStep4_Click(sender As Object, e As EventArgs) Handles butStep4.Click
         ' Step 4 is allowed only after step 2 or 3, or as a rerun of step 4.
         If My.Settings.SettingImportStep <> 2 And My.Settings.SettingImportStep <> 3 And My.Settings.SettingImportStep <> 4 Then
             MsgBox("You missed step 2-3")
@@ -337,7 +337,7 @@ Partial Public Class frmImportPricesPanama
     End Sub
 
 
-    Private Sub Button3_Click_1(sender As Object, e As EventArgs) Handles butStep1.Click
+    Private Sub butStep1_Click(sender As Object, e As EventArgs) Handles butStep1.Click
         Dim frm As New frmReviewNewPrices
         frm.ShowDialog()
 

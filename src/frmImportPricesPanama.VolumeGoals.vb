@@ -2,7 +2,7 @@ Namespace GalneNia
 Partial Public Class frmImportPricesPanama
     Inherits Syncfusion.Windows.Forms.MetroForm
 
-    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butStep5.Click
+    Private Sub butStep5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butStep5.Click
         ' The step is accepted when the last finished step is 3, 4 or 5, so it can be run again.
         If My.Settings.SettingImportStep <> 3 And My.Settings.SettingImportStep <> 4 And My.Settings.SettingImportStep <> 5 Then
             MsgBox("You cannot do this step until step 4 is completed", MsgBoxStyle.OkOnly)

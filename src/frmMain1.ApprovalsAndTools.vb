@@ -72,7 +72,7 @@ Partial Public Class frmMain1
         End If
     End Sub
 
-    Private Sub Button2_Click(sender As System.Object, e As System.EventArgs) Handles butImportData.Click
+    Private Sub butImportData_Click(sender As System.Object, e As System.EventArgs) Handles butImportData.Click
         Dim _frmImportPricesPanama As New frmImportPricesPanama()
         _frmImportPricesPanama.ShowDialog()
         checkNewPrices()
@@ -115,7 +115,7 @@ Partial Public Class frmMain1
 
     End Sub
 
-    Private Sub Button8_Click(sender As System.Object, e As System.EventArgs) Handles butUpdateVolOBJ.Click
+    Private Sub butUpdateVolOBJ_Click(sender As System.Object, e As System.EventArgs) Handles butUpdateVolOBJ.Click
         Dim avgVolume As Double
         If txtAvg_Volume.Text.Length > 0 AndAlso Double.TryParse(txtAvg_Volume.Text, avgVolume) AndAlso avgVolume > 0 Then
             ctl.UpdateVolObj(cboProducts.SelectedValue, CInt(txtAvg_Volume.Text), ToDTP.Value.AddDays(-1), ToDTP.Value)
@@ -238,7 +238,7 @@ Partial Public Class frmMain1
         _frmSummary.Show()
     End Sub
 
-    Private Sub Button2_Click_1(sender As System.Object, e As System.EventArgs) Handles butBrands.Click
+    Private Sub butBrands_Click(sender As System.Object, e As System.EventArgs) Handles butBrands.Click
         CheckedListBox1.Visible = True
     End Sub
 

@@ -372,7 +372,7 @@ FIN:
     ''' Volume and margin round to whole numbers, so 1234.6 shows "1,235". The CAG columns keep two
     ''' decimals.
     ''' </summary>
-    Private Sub gridGroupingControl1_QueryCellStyleInfo(ByVal sender As Object, ByVal e As Syncfusion.Windows.Forms.Grid.Grouping.GridTableCellStyleInfoEventArgs) Handles GridGroupingControl2.QueryCellStyleInfo
+    Private Sub GridGroupingControl2_QueryCellStyleInfo(ByVal sender As Object, ByVal e As Syncfusion.Windows.Forms.Grid.Grouping.GridTableCellStyleInfoEventArgs) Handles GridGroupingControl2.QueryCellStyleInfo
         If e.TableCellIdentity.TableCellType = GridTableCellType.RecordFieldCell OrElse e.TableCellIdentity.TableCellType = GridTableCellType.AlternateRecordFieldCell Then
             If e.TableCellIdentity.Column.MappingName = "Volume" Or e.TableCellIdentity.Column.MappingName = "VolumeRecom" Or e.TableCellIdentity.Column.MappingName = "VolumeDelta" Or e.TableCellIdentity.Column.MappingName = "Marge" Or e.TableCellIdentity.Column.MappingName = "MargeDelta" Or e.TableCellIdentity.Column.MappingName = "MargeRecom" Then
 
@@ -387,7 +387,7 @@ FIN:
         End If
     End Sub
 
-    Private Sub DataGridView1_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgvOptSub.CellFormatting
+    Private Sub dgvOptSub_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgvOptSub.CellFormatting
         Try
             ' Every column after the first two gets whole-number formatting.
             If Not IsDBNull(e.Value) And e.ColumnIndex > 1 Then

@@ -390,7 +390,7 @@ Partial Public Class frmMain1
         What_to_Graph()
     End Sub
 
-    Private Sub ToolStripButton9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbCollapse.Click
+    Private Sub tsbCollapse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbCollapse.Click
 
         ' Tag holds 1 while the tree panel is shown and 0 while it is collapsed.
         If tsbCollapse.Tag = 1 Then
@@ -500,7 +500,7 @@ Partial Public Class frmMain1
         Return
     End Sub
 
-    Private Sub dgvAlarm_CellFormatting(ByVal sender As Object, ByVal e As DataGridViewCellFormattingEventArgs) Handles dgvPricesChanged.CellFormatting
+    Private Sub dgvPricesChanged_CellFormatting(ByVal sender As Object, ByVal e As DataGridViewCellFormattingEventArgs) Handles dgvPricesChanged.CellFormatting
         ' Only columns from index 5 on are styled as numbers, and null cells are left alone.
         If e.ColumnIndex >= 5 And Not IsDBNull(e.Value) Then
             e.CellStyle.ApplyStyle(ColumnaMiles.DefaultCellStyle)

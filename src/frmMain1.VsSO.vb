@@ -81,7 +81,7 @@ Partial Public Class frmMain1
         Cursor.Current = Cursors.Default
     End Sub
 
-    Private Sub dgvZeroAxes_CellFormatting(sender As System.Object, e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgvVsSO.CellFormatting
+    Private Sub dgvVsSO_CellFormatting(sender As System.Object, e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgvVsSO.CellFormatting
         ' And binds tighter than Or, so column 0 is formatted even when null, while columns 2 and
         ' up are formatted only when not null.
         If e.ColumnIndex >= 2 And Not IsDBNull(e.Value) Or e.ColumnIndex = 0 Then

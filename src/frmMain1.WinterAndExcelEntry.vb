@@ -385,7 +385,7 @@ Partial Public Class frmMain1
 
     End Function
 
-    Private Sub butUpdateVolOBJ_Click(sender As Object, e As EventArgs) Handles butUpdateModelVolOBJ.Click
+    Private Sub butUpdateModelVolOBJ_Click(sender As Object, e As EventArgs) Handles butUpdateModelVolOBJ.Click
         ' AndAlso keeps the value from being parsed on an empty box.
         Dim volObj As Double
         If txtAvg_Volume.Text.Length > 0 AndAlso Double.TryParse(txtAvg_Volume.Text, volObj) AndAlso volObj > 0 Then
