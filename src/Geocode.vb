@@ -204,15 +204,9 @@ Module Geocode
                                 lngg(ii) = pt.lng
                                 found = True
                             End If
-                            If ii = 0 Then
-                                Dim marker As New GMarkerGoogle(New PointLatLng(pt.Lat, pt.Lng), GMarkerGoogleType.green)
-                                marker.ToolTipText = adds
-                                Utilities.objectsMark.Markers.Add(marker)
-                            Else
-                                Dim marker As New GMarkerGoogle(New PointLatLng(pt.Lat, pt.Lng), GMarkerGoogleType.green)
-                                marker.ToolTipText = adds
-                                Utilities.objectsMark.Markers.Add(marker)
-                            End If
+                            Dim marker As New GMarkerGoogle(New PointLatLng(pt.Lat, pt.Lng), GMarkerGoogleType.green)
+                            marker.ToolTipText = adds
+                            Utilities.objectsMark.Markers.Add(marker)
                             ii += 1
                         Next
                     Else

@@ -183,9 +183,6 @@ Partial Public Class frmImportPricesOld
                 xlWorkBook.Close(False)
                 System.Runtime.InteropServices.Marshal.ReleaseComObject(xlWorkBook)
                 xlWorkBook = Nothing
-                xlApp.Quit()
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(xlApp)
-                xlApp = Nothing
             End If
             If xlApp IsNot Nothing Then
                 xlApp.Quit()

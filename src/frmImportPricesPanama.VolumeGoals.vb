@@ -173,21 +173,15 @@ Partial Public Class frmImportPricesPanama
                 End If
             End If
             If EC(6) Then
-                Dim dataAux As DataTable = BD.ConsultView("select (select VolumeGoal from(VOLUME_OBJ) " & _
-                                       " where EDS_ID=" & eds & " AND (Product_ID=6) order by date desc limit 1) ")
-                If dataAux.Rows.Count = 0 OrElse NZ(dataAux.Rows(0)(0), 0) = 0 Then
+                VGasNoble = NZ(BD.ConsultView("select (select VolumeGoal from(VOLUME_OBJ) " & _
+                                       " where EDS_ID=" & eds & " AND (Product_ID=6) order by date desc limit 1) ").Rows(0)(0), 0)
+                If VGasNoble = 0 Then
                     VGasNoble = NZ(BD.ConsultView("select round(avg(tab1.sumVol),0) as AvgVol " & _
                                   " from (select sum(Volume) As sumVol from(VOLUME) " & _
                                    " where EDS_ID=" & eds & " AND Date BETWEEN '" & Assembledate(fromDTP) & "'" & _
                                                                             " AND '" & Assembledate(ToDTP) & "'" & _
                                       " AND (Product_ID=6) " & _
                                       " group by VOLUME.Date) as tab1;").Rows(0)(0), 0)
-                    If VGasNoble = 0 Then
-                        EC(6) = False
-                    End If
-                Else
-                    ' A stored goal other than 0 or null is used as it is.
-                    VGasNoble = NZ(dataAux.Rows(0)(0), 0)
                     If VGasNoble = 0 Then
                         EC(6) = False
                     End If
