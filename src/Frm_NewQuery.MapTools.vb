@@ -157,7 +157,7 @@ Partial Public Class Frm_NewQuery
                 DataGridView1.Rows(mouseLocation.RowIndex).Cells("LATY_NUM").Value = _myDORVANEXMap.Position.Lat
                 DataGridView1.Rows(mouseLocation.RowIndex).Cells("LONX_NUM").Value = _myDORVANEXMap.Position.Lng
                 'Now Update Table DMD
-                QueryUpdate("Update D set LATY_NUM=" & _myDORVANEXMap.Position.Lat & ", LONX_NUM=" & _myDORVANEXMap.Position.Lng & " Where DMD_ID=" & DataGridView1.Rows(mouseLocation.RowIndex).Cells("DMD_ID").Value & ";")
+                QueryUpdate("Update D set LATY_NUM=" & _myDORVANEXMap.Position.Lat.ToString(CultureInfo.InvariantCulture) & ", LONX_NUM=" & _myDORVANEXMap.Position.Lng.ToString(CultureInfo.InvariantCulture) & " Where DMD_ID=" & DataGridView1.Rows(mouseLocation.RowIndex).Cells("DMD_ID").Value & ";")
             Else
                 MsgBox("This function requires LATY_NUM and LONX_NUM to be part of the DGV...", MsgBoxStyle.OkOnly)
             End If
@@ -196,7 +196,7 @@ Partial Public Class Frm_NewQuery
                     Exit Sub
                 End If
             End If
-            _myDORVANEXMap.Position = New PointLatLng(Double.Parse(pointAdr.Value.Lat, CultureInfo.InvariantCulture), Double.Parse(pointAdr.Value.Lng, CultureInfo.InvariantCulture))
+            _myDORVANEXMap.Position = New PointLatLng(pointAdr.Value.Lat, pointAdr.Value.Lng)
             'Done to place the marker
             mk = New GMarkerGoogle(pointAdr.Value, GMarkerGoogleType.blue_dot)
             mk.ToolTipText = putAdr
@@ -280,9 +280,9 @@ Partial Public Class Frm_NewQuery
                     NewISertRowVal &= max_Tactic_ID & ","
                     'New Ones    
                     NewIsertRow &= " LONX_NUM,"
-                    NewISertRowVal &= CDbl(DGV_Row.Cells("LONX_NUM").Value) & ","
+                    NewISertRowVal &= CDbl(DGV_Row.Cells("LONX_NUM").Value).ToString(CultureInfo.InvariantCulture) & ","
                     NewIsertRow &= " LATY_NUM"
-                    NewISertRowVal &= CDbl(DGV_Row.Cells("LATY_NUM").Value)
+                    NewISertRowVal &= CDbl(DGV_Row.Cells("LATY_NUM").Value).ToString(CultureInfo.InvariantCulture)
 
                     If i = 1 Then New_Outl_CSV_writter.WriteLine(NewIsertRow & ") Values ")
                     New_Outl_CSV_writter.WriteLine(NewISertRowVal & "),")
@@ -356,6 +356,7 @@ Partial Public Class Frm_NewQuery
 
     End Sub
     Private Sub ListBox1_SelectedIndexChanged(sender As Object, e As EventArgs)
+        If ListBox1.SelectedItem Is Nothing Then Exit Sub
         SelectedItems.Text = ListBox1.SelectedItem.ToString
         ListBox1.Visible = False
     End Sub
@@ -370,6 +371,14 @@ Partial Public Class Frm_NewQuery
         End If
         Return MyBase.ProcessCmdKey(msg, keyData)
     End Function
+    ' The typed text is matched as it stands: quotes are doubled and [ ] * % are put in brackets.
+    Private Function LikeText(ByVal text As String) As String
+        Dim escaped As String = ""
+        For Each c As Char In text
+            If "[]*%".IndexOf(c) >= 0 Then escaped &= "[" & c & "]" Else escaped &= c
+        Next
+        Return escaped.Replace("'", "''")
+    End Function
     Private Sub cboOutlets_KeyUp(sender As System.Object, e As System.Windows.Forms.KeyEventArgs)
 
         If e.KeyCode = Keys.Escape Then
@@ -379,10 +388,10 @@ Partial Public Class Frm_NewQuery
         Else
             If (e.KeyCode = Keys.Left Or e.KeyCode = Keys.Right Or e.KeyCode = Keys.Up Or e.KeyCode = Keys.Delete Or e.KeyCode = Keys.Down Or e.KeyCode = Keys.PageUp Or e.KeyCode = Keys.PageDown Or e.KeyCode = Keys.Home Or e.KeyCode = Keys.End) Then Exit Sub
             ListBox1.Items.Clear()
-            Dim rowNum As Integer = tbAutoComplete.Select("word like '%" + SelectedItems.Text + "%'", "word asc").Count
+            Dim rowNum As Integer = tbAutoComplete.Select("word like '%" + LikeText(SelectedItems.Text) + "%'", "word asc").Count
             'New
             Dim totalWidth As Double = SelectedItems.ComboBox.DropDownWidth + 20
-            For Each row As DataRow In tbAutoComplete.Select("word like '%" + SelectedItems.Text + "%'", "word asc")
+            For Each row As DataRow In tbAutoComplete.Select("word like '%" + LikeText(SelectedItems.Text) + "%'", "word asc")
                 ListBox1.Items.Add(New ListBoxIconItem(CStr(row("word")), Key_Num(NZ(row("brand"), ""))))
             Next
             If rowNum = 1 Then

@@ -205,7 +205,7 @@ Partial Public Class Frm_NewQuery
                         Dim data() As String = LatLng.Split(",")
                         CenterMap(Double.Parse(data(0), System.Globalization.CultureInfo.InvariantCulture), Double.Parse(data(1), System.Globalization.CultureInfo.InvariantCulture))
                         'Create the marker that will show the address info
-                        Dim marker As New GMarkerGoogle(New PointLatLng(data(0), data(1)),
+                        Dim marker As New GMarkerGoogle(New PointLatLng(Double.Parse(data(0), System.Globalization.CultureInfo.InvariantCulture), Double.Parse(data(1), System.Globalization.CultureInfo.InvariantCulture)),
                         GMap.NET.WindowsForms.Markers.GMarkerGoogleType.green) With {
                                 .ToolTipText = Dgw.Cells("Address").Value
                             }

@@ -215,8 +215,8 @@ Module Geocode
                         ' and centres the map on the result.
                         Dim coords = GetLatLon(sad)
                         Dim Latlng = coords.Split(",")
-                        myMap.Position = New PointLatLng(Latlng(0), Latlng(1))
-                        Dim marker As New GMarkerGoogle(New PointLatLng(Latlng(0), Latlng(1)), GMarkerGoogleType.green)
+                        myMap.Position = New PointLatLng(Double.Parse(Latlng(0), Globalization.CultureInfo.InvariantCulture), Double.Parse(Latlng(1), Globalization.CultureInfo.InvariantCulture))
+                        Dim marker As New GMarkerGoogle(New PointLatLng(Double.Parse(Latlng(0), Globalization.CultureInfo.InvariantCulture), Double.Parse(Latlng(1), Globalization.CultureInfo.InvariantCulture)), GMarkerGoogleType.green)
                         marker.ToolTipText = sad
                         Utilities.objectsMark.Markers.Add(marker)
 
@@ -225,7 +225,7 @@ Module Geocode
                 End If
                 ' Saves the first point found as the station's coordinates.
                 If found Then
-                    BD.QueryUpdate("Update sicom_dorvanex set LATY_NUM=" & latt(0) & ", LONX_NUM=" & lngg(0) & " Where sicom_dorvanex.sicom_dorvanex_id=" & rs.Rows(i)("sicom_dorvanex_id").ToString())
+                    BD.QueryUpdate("Update sicom_dorvanex set LATY_NUM=" & latt(0).ToString(Globalization.CultureInfo.InvariantCulture) & ", LONX_NUM=" & lngg(0).ToString(Globalization.CultureInfo.InvariantCulture) & " Where sicom_dorvanex.sicom_dorvanex_id=" & rs.Rows(i)("sicom_dorvanex_id").ToString())
                 End If
             Catch ex As Exception
                 ' An error shows its message and the loop moves on to the next row.

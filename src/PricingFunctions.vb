@@ -320,8 +320,8 @@ Module PricingFunctions
                 If RST.Rows.Count() > 0 Then
 
                     ' The loop stops at the second-to-last row because each pass compares a row
-                    ' with the next older one. With a single row it never runs, so PRICE(i) stays
-                    ' 0 and no missing-price error is raised.
+                    ' with the next older one. With a single row it never runs, so that row's
+                    ' price is read and checked after the loop.
                     For j As Integer = 0 To RST.Rows.Count() - 2
                         row = RST.Rows(j)
                         row2 = RST.Rows(j + 1)
@@ -346,6 +346,11 @@ Module PricingFunctions
                             Exit For
                         End If
                     Next
+                    If RST.Rows.Count() = 1 AndAlso RST.Rows(0)("Date") = TodaysDate.Date Then PRICE(i) = Utilities.NZ(RST.Rows(0)("Price"), 0)
+                End If
+                If PRICE(i) = 0 Then
+                    errors = "Subject Outlet is missing today's price - " + EDS_ID.ToString() + " / " + getName(EDS_ID)
+                    Return Nothing
                 End If
             End If
         Next
@@ -449,12 +454,12 @@ Module PricingFunctions
                         If AuxC("KC_P" + i.ToString()) = 1 Then
 
                             Dim variationPrice As Double = 0
-                            If Utilities.NZ(AuxC("Price"), 0) = 0 Then
+                            If Utilities.NZ(AuxC("Price"), 0) = 0 OrElse Utilities.NZ(AuxC("TodaysPrice"), 0) = 0 Then
                                 variationPrice = 0
                             Else
                                 ' The relative change divides by today's price, not the old one.
                                 ' Example: old 100 and today 95 give -5 / 95 ≈ -0.0526. A null old
-                                ' price counts as no change.
+                                ' or today's price counts as no change.
                                 variationPrice = (AuxC("TodaysPrice") - AuxC("Price")) / AuxC("TodaysPrice")
                             End If
                             ' A flagged competitor with a null or non-positive E_EC stops the
@@ -755,12 +760,12 @@ Module PricingFunctions
             ' the threshold. When none qualify, the lowest candidate price, Range1 + driver, is
             ' reported with Volume 0.
             If optimizados.Count > 0 Then
-                Price1 = optimizados(0).Row("Price1")
-                Volume1 = optimizados(0).Row("Volume1")
-                Target1 = optimizados(0).Row("Target1")
+                Price1 = Utilities.NZ(optimizados(0).Row("Price1"), 0)
+                Volume1 = Utilities.NZ(optimizados(0).Row("Volume1"), 0)
+                Target1 = Utilities.NZ(optimizados(0).Row("Target1"), 0)
 
-                ' NZ is needed because the Price2, Volume2 and Target2 cells are null when only
-                ' product 1 is active.
+                ' NZ is needed because the cells of product 1 or 2 are null when only the other
+                ' one is active.
                 Price2 = Utilities.NZ(optimizados(0).Row("Price2"), 0)
                 Volume2 = Utilities.NZ(optimizados(0).Row("Volume2"), 0)
                 Target2 = Utilities.NZ(optimizados(0).Row("Target2"), 0)
@@ -826,12 +831,13 @@ Module PricingFunctions
             End If
             
             If optimizados3.Count > 0 Then
-                Price4 = optimizados3(0).Row("Price4")
-                Volume4 = optimizados3(0).Row("Volume4")
-                Target4 = optimizados3(0).Row("Target4")
-                Price5 = optimizados3(0).Row("Price5")
-                Volume5 = optimizados3(0).Row("Volume5")
-                Target5 = optimizados3(0).Row("Target5")
+                ' The cells of products 4 and 5 are null when only the other one is active.
+                Price4 = Utilities.NZ(optimizados3(0).Row("Price4"), 0)
+                Volume4 = Utilities.NZ(optimizados3(0).Row("Volume4"), 0)
+                Target4 = Utilities.NZ(optimizados3(0).Row("Target4"), 0)
+                Price5 = Utilities.NZ(optimizados3(0).Row("Price5"), 0)
+                Volume5 = Utilities.NZ(optimizados3(0).Row("Volume5"), 0)
+                Target5 = Utilities.NZ(optimizados3(0).Row("Target5"), 0)
             Else
                 Price4 = Range1(4) + Val(BenchmarkDrivers(4))
                 Volume4 = 0

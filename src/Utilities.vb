@@ -286,9 +286,9 @@ Module Utilities
         Dim rw As DataRow
         If FirstEmpty Then
             rw = NewTb.NewRow
-            rw(0) = 0
+            rw(0) = DBNull.Value
             If Text = "" Then
-                rw(1) = ""
+                rw(1) = DBNull.Value
             Else
                 rw(1) = Text
             End If

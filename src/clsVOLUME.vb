@@ -323,12 +323,12 @@ Public Class clsVOLUME
         End Try
     End Function
     ''' <summary>
-    ''' This returns the stored Volume of the matching row, not an ID, or -1 when the station, date
-    ''' and product have no row.
+    ''' This returns the stored Volume of the matching row (0 when it is NULL), not an ID, or -1 when
+    ''' the station, date and product have no row.
     ''' </summary>
     Public Function Exists() As Integer
         Dim d As DataTable = BD.ConsultView("VOLUME", "VOLUME", "EDS_ID = " & EDS_ID.ToString & " and Date = '" & AssembleDate(Date_) & "' and Product_ID=" & Product_ID.ToString)
-        If d.Rows.Count Then Return d.Rows(0)(0) Else Return -1
+        If d.Rows.Count Then Return NZ(d.Rows(0)(0), 0) Else Return -1
     End Function
     ''' <summary>
     ''' Modify only updates an existing row and returns 1 even when none matched. Use Exists first
@@ -337,7 +337,7 @@ Public Class clsVOLUME
     Public Function Modify() As Integer
 
         Try
-            BD.ConsultUpdate("VOLUME", "Volume=" & Str(Volume.ToString) & ",Rolling_Avg_Volume=" & Str(Rolling_Avg_Volume.ToString), "Product_ID=" & Product_ID.ToString & " and Date='" & AssembleDate(Date_) & "' and EDS_ID=" & EDS_ID)
+            BD.ConsultUpdate("VOLUME", "Volume=" & If(Volume = "NULL", Volume, Str(Volume.ToString)) & ",Rolling_Avg_Volume=" & Str(Rolling_Avg_Volume.ToString), "Product_ID=" & Product_ID.ToString & " and Date='" & AssembleDate(Date_) & "' and EDS_ID=" & EDS_ID)
             Return 1
 
         Catch ex As Exception
@@ -349,7 +349,7 @@ Public Class clsVOLUME
         Try
             ' Target_Volume and Adjusted_Volume are not written here. Any failure, including a
             ' duplicate key, is swallowed silently.
-            BD.ConsultInsert(EDS_ID.ToString & "," & Product_ID.ToString & ",'" & AssembleDate(Date_) & "'," & Str(Volume.ToString) & "," & Str(Rolling_Avg_Volume.ToString), "VOLUME (EDS_ID,Product_ID,Date,Volume,Rolling_Avg_Volume)")
+            BD.ConsultInsert(EDS_ID.ToString & "," & Product_ID.ToString & ",'" & AssembleDate(Date_) & "'," & If(Volume = "NULL", Volume, Str(Volume.ToString)) & "," & Str(Rolling_Avg_Volume.ToString), "VOLUME (EDS_ID,Product_ID,Date,Volume,Rolling_Avg_Volume)")
         Catch ex As Exception
         End Try
     End Sub

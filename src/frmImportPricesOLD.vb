@@ -109,11 +109,9 @@ Partial Public Class frmImportPricesOld
 
                         Catch ex As Exception
                             If ordinaryImage IsNot Nothing Then ordinaryImage.Dispose()
-                            ' Any failure in this row marks its address cell ERROR and blanks the
-                            ' next row's address cell.
+                            ' Any failure in this row marks its address cell ERROR.
                             xlWorkSheet.Cells(i, 4).value = "ERROR"
                             TextBox1.Text = "ERROR"
-                            xlWorkSheet.Cells(i + 1, 4).value = ""
                         End Try
                     End If
                 Else
@@ -152,7 +150,6 @@ Partial Public Class frmImportPricesOld
                         Catch ex As Exception
                             xlWorkSheet.Cells(i, 4).value = "ERROR"
                             TextBox1.Text = "ERROR"
-                            xlWorkSheet.Cells(i + 1, 4).value = ""
                         End Try
                     End If
                 End If

@@ -103,15 +103,15 @@ Partial Public Class frmImportPricesOld
             BD2.ConsultDelete("PRICE2 where 1=1")
 
 
-            ' IDs 1-3 are self service and 4-6 are full service. An empty Tipo_Producto counts as
-            ' self. A null one matches neither LIKE, so the row is dropped. Grouping leaves out
-            ' Tipo_Producto, so "Self" and "" rows are summed into one row for the same station
-            ' and date. A summed Cantidad of 100 is stored as 378.54118.
-            BD2.ConsultInsert("insert into VOLUME(PRODUCT_ID,EDS_ID,[DATE],VOLUME) select 1, OUTL_ID, Fecha,  sum(Cantidad)* 3.7854118 as Cant FROM VOLUME_INTER where Producto='Activa 91' and (Tipo_Producto like '%Self%' or Tipo_Producto like '') group by OUTL_ID, Fecha, Producto")
+            ' IDs 1-3 are self service and 4-6 are full service. An empty or null Tipo_Producto
+            ' counts as self. Grouping leaves out Tipo_Producto, so "Self" and "" rows are summed
+            ' into one row for the same station and date. A summed Cantidad of 100 is stored as
+            ' 378.54118.
+            BD2.ConsultInsert("insert into VOLUME(PRODUCT_ID,EDS_ID,[DATE],VOLUME) select 1, OUTL_ID, Fecha,  sum(Cantidad)* 3.7854118 as Cant FROM VOLUME_INTER where Producto='Activa 91' and (Tipo_Producto like '%Self%' or Tipo_Producto like '' or Tipo_Producto is null) group by OUTL_ID, Fecha, Producto")
 
-            BD2.ConsultInsert("insert into VOLUME(PRODUCT_ID,EDS_ID,[DATE],VOLUME) select 2, OUTL_ID, Fecha,  sum(Cantidad)* 3.7854118 as Cant FROM VOLUME_INTER where Producto='Activa 95' and  (Tipo_Producto like '%Self%' or Tipo_Producto like '') group by OUTL_ID, Fecha, Producto")
+            BD2.ConsultInsert("insert into VOLUME(PRODUCT_ID,EDS_ID,[DATE],VOLUME) select 2, OUTL_ID, Fecha,  sum(Cantidad)* 3.7854118 as Cant FROM VOLUME_INTER where Producto='Activa 95' and  (Tipo_Producto like '%Self%' or Tipo_Producto like '' or Tipo_Producto is null) group by OUTL_ID, Fecha, Producto")
 
-            BD2.ConsultInsert("insert into VOLUME(PRODUCT_ID,EDS_ID,[DATE],VOLUME) select 3, OUTL_ID, Fecha,  sum(Cantidad)* 3.7854118 as Cant FROM VOLUME_INTER where Producto='Diesel' and (Tipo_Producto like '%Self%' or Tipo_Producto like '') group by OUTL_ID, Fecha, Producto")
+            BD2.ConsultInsert("insert into VOLUME(PRODUCT_ID,EDS_ID,[DATE],VOLUME) select 3, OUTL_ID, Fecha,  sum(Cantidad)* 3.7854118 as Cant FROM VOLUME_INTER where Producto='Diesel' and (Tipo_Producto like '%Self%' or Tipo_Producto like '' or Tipo_Producto is null) group by OUTL_ID, Fecha, Producto")
 
             BD2.ConsultInsert("insert into VOLUME(PRODUCT_ID,EDS_ID,[DATE],VOLUME) select 4, OUTL_ID, Fecha,  sum(Cantidad)* 3.7854118 as Cant FROM VOLUME_INTER where Producto='Activa 91' and Tipo_Producto like '%Full%' group by OUTL_ID, Fecha, Producto")
 
@@ -121,11 +121,11 @@ Partial Public Class frmImportPricesOld
 
 
             ' The lowest Costo in the group is scaled by 1000, for example 0.85 becomes 850.
-            BD2.ConsultInsert("insert into COST(PRODUCT_ID,EDS_ID,[DATE],Cost_Before_Taxes) select 1, OUTL_ID, Fecha,  min(Costo)* 1000 as Cost FROM VOLUME_INTER where Producto='Activa 91' and (Tipo_Producto like '%Self%' or Tipo_Producto like '') group by OUTL_ID, Fecha, Producto,Tipo_Producto")
+            BD2.ConsultInsert("insert into COST(PRODUCT_ID,EDS_ID,[DATE],Cost_Before_Taxes) select 1, OUTL_ID, Fecha,  min(Costo)* 1000 as Cost FROM VOLUME_INTER where Producto='Activa 91' and (Tipo_Producto like '%Self%' or Tipo_Producto like '' or Tipo_Producto is null) group by OUTL_ID, Fecha, Producto,Tipo_Producto")
 
-            BD2.ConsultInsert("insert into COST(PRODUCT_ID,EDS_ID,[DATE],Cost_Before_Taxes) select 2, OUTL_ID, Fecha,  min(Costo)* 1000 as Cost FROM VOLUME_INTER where Producto='Activa 95' and  (Tipo_Producto like '%Self%' or Tipo_Producto like '') group by OUTL_ID, Fecha, Producto,Tipo_Producto")
+            BD2.ConsultInsert("insert into COST(PRODUCT_ID,EDS_ID,[DATE],Cost_Before_Taxes) select 2, OUTL_ID, Fecha,  min(Costo)* 1000 as Cost FROM VOLUME_INTER where Producto='Activa 95' and  (Tipo_Producto like '%Self%' or Tipo_Producto like '' or Tipo_Producto is null) group by OUTL_ID, Fecha, Producto,Tipo_Producto")
 
-            BD2.ConsultInsert("insert into COST(PRODUCT_ID,EDS_ID,[DATE],Cost_Before_Taxes) select 3, OUTL_ID, Fecha,  min(Costo)* 1000 as Cost FROM VOLUME_INTER where Producto='Diesel' and (Tipo_Producto like '%Self%' or Tipo_Producto like '') group by OUTL_ID, Fecha, Producto,Tipo_Producto")
+            BD2.ConsultInsert("insert into COST(PRODUCT_ID,EDS_ID,[DATE],Cost_Before_Taxes) select 3, OUTL_ID, Fecha,  min(Costo)* 1000 as Cost FROM VOLUME_INTER where Producto='Diesel' and (Tipo_Producto like '%Self%' or Tipo_Producto like '' or Tipo_Producto is null) group by OUTL_ID, Fecha, Producto,Tipo_Producto")
 
             BD2.ConsultInsert("insert into COST(PRODUCT_ID,EDS_ID,[DATE],Cost_Before_Taxes) select 4, OUTL_ID, Fecha,  min(Costo)* 1000 as Cost FROM VOLUME_INTER where Producto='Activa 91' and Tipo_Producto like '%Full%' group by OUTL_ID, Fecha, Producto,Tipo_Producto")
 
@@ -138,11 +138,11 @@ Partial Public Class frmImportPricesOld
 
             ' Stations that already have any row in PRICE are skipped, so only stations with no
             ' price yet get one.
-            BD2.ConsultInsert("insert into PRICE2(PRODUCT_ID,KC_ID,[DATE],PRICE) select 1, OUTL_ID, Fecha,  min(PRECIO)* 1000 as Cost FROM VOLUME_INTER where Producto='Activa 91' and (Tipo_Producto like '%Self%' or Tipo_Producto like '')  and OUTL_ID not in (select DISTINCT KC_ID from PRICE) group by OUTL_ID, Fecha, Producto,Tipo_Producto")
+            BD2.ConsultInsert("insert into PRICE2(PRODUCT_ID,KC_ID,[DATE],PRICE) select 1, OUTL_ID, Fecha,  min(PRECIO)* 1000 as Cost FROM VOLUME_INTER where Producto='Activa 91' and (Tipo_Producto like '%Self%' or Tipo_Producto like '' or Tipo_Producto is null)  and OUTL_ID not in (select DISTINCT KC_ID from PRICE) group by OUTL_ID, Fecha, Producto,Tipo_Producto")
 
-            BD2.ConsultInsert("insert into PRICE2(PRODUCT_ID,KC_ID,[DATE],PRICE) select 2, OUTL_ID, Fecha,  min(PRECIO)* 1000 as Cost FROM VOLUME_INTER where Producto='Activa 95' and  (Tipo_Producto like '%Self%' or Tipo_Producto like '')  and OUTL_ID not in (select DISTINCT KC_ID from PRICE) group by OUTL_ID, Fecha, Producto,Tipo_Producto")
+            BD2.ConsultInsert("insert into PRICE2(PRODUCT_ID,KC_ID,[DATE],PRICE) select 2, OUTL_ID, Fecha,  min(PRECIO)* 1000 as Cost FROM VOLUME_INTER where Producto='Activa 95' and  (Tipo_Producto like '%Self%' or Tipo_Producto like '' or Tipo_Producto is null)  and OUTL_ID not in (select DISTINCT KC_ID from PRICE) group by OUTL_ID, Fecha, Producto,Tipo_Producto")
 
-            BD2.ConsultInsert("insert into PRICE2(PRODUCT_ID,KC_ID,[DATE],PRICE) select 3, OUTL_ID, Fecha,  min(PRECIO)* 1000 as Cost FROM VOLUME_INTER where Producto='Diesel' and (Tipo_Producto like '%Self%' or Tipo_Producto like '')  and OUTL_ID not in (select DISTINCT KC_ID from PRICE) group by OUTL_ID, Fecha, Producto,Tipo_Producto")
+            BD2.ConsultInsert("insert into PRICE2(PRODUCT_ID,KC_ID,[DATE],PRICE) select 3, OUTL_ID, Fecha,  min(PRECIO)* 1000 as Cost FROM VOLUME_INTER where Producto='Diesel' and (Tipo_Producto like '%Self%' or Tipo_Producto like '' or Tipo_Producto is null)  and OUTL_ID not in (select DISTINCT KC_ID from PRICE) group by OUTL_ID, Fecha, Producto,Tipo_Producto")
 
             BD2.ConsultInsert("insert into PRICE2(PRODUCT_ID,KC_ID,[DATE],PRICE) select 4, OUTL_ID, Fecha,  min(PRECIO)* 1000 as Cost FROM VOLUME_INTER where Producto='Activa 91' and Tipo_Producto like '%Full%'  and OUTL_ID not in (select DISTINCT KC_ID from PRICE) group by OUTL_ID, Fecha, Producto,Tipo_Producto")
 

@@ -80,7 +80,7 @@ Partial Public Class frmMain1
                       "(Select AVG(PRICE) from PRICE inner join MODEL on MODEL.KC_ID=PRICE.KC_ID where Active=1 and MODEL.EDS_ID= RULES.EDS_ID and MODEL.KC_ID<>MODEL.EDS_ID AND PRoduct_ID= RULES.PRODUCT_ID And date='" & Utilities.AssembleDate(TodayDate) & "'), " & _
                        " if(Benchmark=""Grade1""," & _
                       "(Select PRICE from PRICE inner join MODEL on MODEL.KC_ID=PRICE.KC_ID where Active=1 and " & _
-                      " MODEL.EDS_ID= RULES.EDS_ID and MODEL.KC_ID=MODEL.EDS_ID AND PRoduct_ID= RULES.PRODUCT_ID And date='" & Utilities.AssembleDate(TodayDate) & "'), " & _
+                      " MODEL.EDS_ID= RULES.EDS_ID and MODEL.KC_ID=MODEL.EDS_ID AND PRoduct_ID= RULES.RULE_PROD And date='" & Utilities.AssembleDate(TodayDate) & "'), " & _
                        " if(Benchmark=""COST""," & _
                       "(Select  Total_Cost from COST where COST.EDS_ID= RULES.EDS_ID and PRoduct_ID= RULES.PRODUCT_ID And date='" & Utilities.AssembleDate(TodayDate) & "'), " & _
                       " (select PRICE from PRICE inner join MODEL on PRICE.KC_ID=MODEL.KC_ID where Active=1 and MODEL.EDS_ID=RULES.EDS_ID and PRoduct_ID=RULES.RULE_PROD" & _

@@ -434,7 +434,7 @@ Partial Public Class frmMain1
         "where Active=1 " & _
         "and  MODEL.EDS_ID= RULES.EDS_ID " & _
         "and MODEL.KC_ID=MODEL.EDS_ID " & _
-        "AND PRoduct_ID= RULES.PRODUCT_ID " & _
+        "AND PRoduct_ID= RULES.RULE_PROD " & _
         "And date='" & AssembleDate(TodayDate) & "'), " & _
        "if(Benchmark=""COST"",(Select  Total_Cost " & _
         "from COST " & _

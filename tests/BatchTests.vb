@@ -80,6 +80,17 @@ Public Class BatchTests
     End Sub
 
     <Fact>
+    Public Sub BatchDriverOfAGradeOneRuleIsTheRuleProduct()
+        Seed()
+        Db.Exec("UPDATE demo.RULES SET Benchmark='Grade1', RULE_PROD=2 WHERE EDS_ID=100 AND Product_ID=1")
+        Using d As New Dialogs, f = Optimised(d)
+            Dim driver = f.dgvOptSub.Rows.Cast(Of DataGridViewRow).Single(Function(r) Convert.ToString(r.Cells("ProductID").Value) = "100/Estacion Centro DEMO")
+            ' The station's own Super of yesterday.
+            Assert.Equal(3805, CInt(driver.Cells(2).Value))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ApprovedBatchIsSaved()
         Seed()
         Using d As New Dialogs, f = Optimised(d)

@@ -224,9 +224,54 @@ Public Class QueryTests
             Assert.Same(f.ContextMenuStrip2, f.DataGridView1.ContextMenuStrip)
             map.Position = New PointLatLng(4.25, -73.5)
             Hover(f, 0)
-            f.ToolStripMenuItem5.PerformClick()
+            Using d As New Dialogs
+                WithComma(Sub() f.ToolStripMenuItem5.PerformClick())
+                Assert.Empty(d.Shown)
+            End Using
             Assert.Equal(4.25, Db.Scalar("SELECT LATY_NUM FROM demo.D WHERE DMD_ID = 7"))
             Assert.Equal(-73.5, Db.Scalar("SELECT LONX_NUM FROM demo.D WHERE DMD_ID = 7"))
+        End Using
+    End Sub
+
+    ''' <summary>Runs a step under a culture that writes decimals with a comma.</summary>
+    Private Sub WithComma(ByVal run As Action)
+        Dim was = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-ES")
+        Try
+            run()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = was
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub NewSiteSearchWritesTheTickedSites()
+        Using f = Open()
+            Db.Exec("DELETE FROM demo.OUTL_TEMPLATE")
+            Db.Exec("INSERT INTO demo.OUTL_TEMPLATE (PLantilla_Name, OUTL_NAME) VALUES ('NEW SITE SEARCH', 'Nuevo')")
+            Query(f, "OUTL_ID, OUTL_NAME AS ADDRESS, 1 AS BARRIER, 'D' AS Departamento, 'M' AS Municipio, 10 AS GASOLINE_TRAFFIC, 20 AS DIESEL_TRAFFIC, LATY_NUM, LONX_NUM", "OUTL")
+            RunAndTick(f, 0)
+            My.Settings.SettingPermissFolder = IO.Path.GetTempPath()
+            Using d As New Dialogs
+                WithComma(Sub() f.NewSiteSearchToolStripMenuItem.PerformClick())
+            End Using
+            Dim rows = IO.File.ReadAllLines(IO.Path.GetTempPath() & "NSS_OUTL_TAC " & Market_Name & ".csv")
+            Assert.Equal(2, rows.Length)
+            Assert.EndsWith(",-74.1,4.5),", rows(1))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SitePickerTakesTheTypedTextAsItStands()
+        Using f = Open()
+            Dim type = Sub(text As String)
+                           f.SelectedItems.Text = text
+                           GetType(ToolStripControlHost).GetMethod("OnKeyUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.SelectedItems, {New KeyEventArgs(Keys.A)})
+                       End Sub
+            type("O'N [")
+            Assert.Equal(0, f.ListBox1.Items.Count)
+            type("orth")
+            Assert.Equal(1, f.ListBox1.Items.Count)
         End Using
     End Sub
 

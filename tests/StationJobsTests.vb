@@ -192,6 +192,40 @@ Public Class StationJobsTests
     End Sub
 
     <Fact>
+    Public Sub OptimiseWithGapsInTheData()
+        Seed()
+        ' Regular is not sold; Super's price did not move today and Shell has no Super price today;
+        ' Diesel has no history before today.
+        Db.Exec("UPDATE demo.MODEL SET KC_P1=0 WHERE KC_ID=100")
+        Db.Exec("DELETE FROM demo.VOLUME WHERE Product_ID=1")
+        Db.Exec("DELETE FROM demo.VOLUME_OBJ WHERE Product_ID=1")
+        Db.Exec("UPDATE demo.PRICE SET PRICE=3845 WHERE KC_ID=100 AND Product_ID=2 AND Date='2024-03-10'")
+        Db.Exec("DELETE FROM demo.PRICE WHERE (KC_ID=101 AND Product_ID=2 AND Date='2024-03-10') OR (KC_ID=100 AND Product_ID=3 AND Date<'2024-03-10')")
+        Using d As New Dialogs, f = OpenStation(d)
+            f.tbOpt.PerformClick()
+            Assert.Empty(d.Shown)
+            Assert.Equal(3890, CInt(Recommended(2)))
+            Assert.Equal(4070, CInt(Recommended(3)))
+            ' No Diesel price at all: the run stops with the message.
+            Db.Exec("DELETE FROM demo.PRICE WHERE KC_ID=100 AND Product_ID=3")
+            f.tbOpt.PerformClick()
+            Assert.Contains(d.Shown, Function(m) m.StartsWith("Subject Outlet is missing today's price"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub GradeOneRuleReadsTheRuleProductsPrice()
+        Seed()
+        ' Regular follows the station's own Super, 3850 on 03-10.
+        Db.Exec("UPDATE demo.RULES SET Benchmark='Grade1', RULE_PROD=2 WHERE EDS_ID=100 AND Product_ID=1")
+        Using d As New Dialogs, f = OpenStation(d)
+            Dim rule = f.dgvOptimizeRules.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells("Prod_Name").Value) = "Regular")
+            Assert.EndsWith("-> 3850", CStr(rule.Cells("Precio").Value))
+            Assert.Equal(3800, CInt(rule.Cells("PrecioRange1").Value))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub OptTablesOptimize()
         Seed()
         Using d As New Dialogs, f = OpenStation(d)
@@ -416,5 +450,10 @@ Public Class StationJobsTests
         End Using
         Assert.Equal(0L, CLng(Db.Scalar("SELECT COUNT(*) FROM demo.VOLUME WHERE EDS_ID=100 AND Product_ID=1 AND Date='2024-03-10'")))
         Assert.Equal(30L, CLng(Db.Scalar("SELECT COUNT(*) FROM demo.PRICE WHERE KC_ID=100")))
+        ' An empty volume for a day with no row is written as NULL.
+        ctl.SaveVolume(1, #3/11/2024#, "")
+        Assert.True(IsDBNull(Db.Scalar("SELECT Volume FROM demo.VOLUME WHERE EDS_ID=100 AND Product_ID=1 AND Date='2024-03-11'")))
+        ctl.SaveVolume(1, #3/11/2024#, "3000")
+        Assert.Equal(3000, CInt(Db.Scalar("SELECT Volume FROM demo.VOLUME WHERE EDS_ID=100 AND Product_ID=1 AND Date='2024-03-11'")))
     End Sub
 End Class
