@@ -203,9 +203,10 @@ Partial Public Class Frm_NewQuery
                         ' GetLatLon is expected to return "lat,lon" with invariant-culture
                         ' decimals: data(0) is latitude and data(1) is longitude.
                         Dim data() As String = LatLng.Split(",")
-                        CenterMap(Double.Parse(data(0), System.Globalization.CultureInfo.InvariantCulture), Double.Parse(data(1), System.Globalization.CultureInfo.InvariantCulture))
+                        Dim point As New PointLatLng(Double.Parse(data(0), System.Globalization.CultureInfo.InvariantCulture), Double.Parse(data(1), System.Globalization.CultureInfo.InvariantCulture))
+                        CenterMap(point.Lat, point.Lng)
                         'Create the marker that will show the address info
-                        Dim marker As New GMarkerGoogle(New PointLatLng(Double.Parse(data(0), System.Globalization.CultureInfo.InvariantCulture), Double.Parse(data(1), System.Globalization.CultureInfo.InvariantCulture)),
+                        Dim marker As New GMarkerGoogle(point,
                         GMap.NET.WindowsForms.Markers.GMarkerGoogleType.green) With {
                                 .ToolTipText = Dgw.Cells("Address").Value
                             }

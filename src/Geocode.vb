@@ -215,8 +215,9 @@ Module Geocode
                         ' and centres the map on the result.
                         Dim coords = GetLatLon(sad)
                         Dim Latlng = coords.Split(",")
-                        myMap.Position = New PointLatLng(Double.Parse(Latlng(0), Globalization.CultureInfo.InvariantCulture), Double.Parse(Latlng(1), Globalization.CultureInfo.InvariantCulture))
-                        Dim marker As New GMarkerGoogle(New PointLatLng(Double.Parse(Latlng(0), Globalization.CultureInfo.InvariantCulture), Double.Parse(Latlng(1), Globalization.CultureInfo.InvariantCulture)), GMarkerGoogleType.green)
+                        Dim point As New PointLatLng(Double.Parse(Latlng(0), Globalization.CultureInfo.InvariantCulture), Double.Parse(Latlng(1), Globalization.CultureInfo.InvariantCulture))
+                        myMap.Position = point
+                        Dim marker As New GMarkerGoogle(point, GMarkerGoogleType.green)
                         marker.ToolTipText = sad
                         Utilities.objectsMark.Markers.Add(marker)
 

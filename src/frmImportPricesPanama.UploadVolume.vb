@@ -105,9 +105,10 @@ Partial Public Class frmImportPricesPanama
             BD2.ConsultDelete("PRICE2 where 1=1")
 
             ' Products 1-3 are Self rows or rows with an empty type, and 4-6 are Full rows. LIKE
-            ' '' matches only an empty string, so a Null type is asked for on its own. 3.7854118 converts US gallons to litres,
-            ' so 100 gallons becomes 378.54118. Because Tipo_Producto is in the GROUP BY, each
-            ' distinct type text gives its own row for the same outlet, day and product.
+            ' '' matches only an empty string, so a Null type is asked for on its own. 3.7854118
+            ' converts US gallons to litres, so 100 gallons becomes 378.54118. Because Tipo_Producto
+            ' is in the GROUP BY, each distinct type text gives its own row for the same outlet, day
+            ' and product.
             BD2.ConsultInsert("insert into VOLUME(PRODUCT_ID,EDS_ID,[DATE],VOLUME) select 1, OUTL_ID, Fecha,  sum(Cantidad)* 3.7854118 as Cant FROM VOLUME_INTER where Producto='Activa 91' and (Tipo_Producto like '%Self%' or Tipo_Producto like '' or Tipo_Producto is null) group by OUTL_ID, Fecha, Producto,Tipo_Producto")
             BD2.ConsultInsert("insert into VOLUME(PRODUCT_ID,EDS_ID,[DATE],VOLUME) select 2, OUTL_ID, Fecha,  sum(Cantidad)* 3.7854118 as Cant FROM VOLUME_INTER where Producto='Activa 95' and  (Tipo_Producto like '%Self%' or Tipo_Producto like '' or Tipo_Producto is null) group by OUTL_ID, Fecha, Producto,Tipo_Producto")
             BD2.ConsultInsert("insert into VOLUME(PRODUCT_ID,EDS_ID,[DATE],VOLUME) select 3, OUTL_ID, Fecha,  sum(Cantidad)* 3.7854118 as Cant FROM VOLUME_INTER where Producto='Diesel' and (Tipo_Producto like '%Self%' or Tipo_Producto like '' or Tipo_Producto is null) group by OUTL_ID, Fecha, Producto,Tipo_Producto")
